@@ -1,0 +1,304 @@
+Imports System.Linq
+Namespace BSfunction
+Public Class ListObject
+    Public Function Flatten(Of T)(list As List(Of List(Of T))) As List(Of T)
+        Return list.SelectMany(Function(x) x).ToList()
+    End Function
+
+    Public Function stringtodouble(a As List(Of String)) As List(Of Double)
+        Return a.Select(Function(x) CDbl(x)).ToList
+    End Function
+
+    Public Function Getlistviewdata(lv As ListView, subitem_n As Integer)
+        Return lv.Items.Cast(Of ListViewItem).Select(Of String)(Function(o) o.SubItems(subitem_n).Text).ToList
+    End Function
+
+    Public Function sortByKey(listtosort As List(Of String), keytosort As List(Of Double)) As List(Of String)
+        Dim dicesort As New Dictionary(Of Double, String)
+        For i = 0 To listtosort.Count - 1
+            dicesort.Add(keytosort(i), listtosort(i))
+        Next
+        Dim OrderDictionary = From entry In dicesort Order By (entry.Key) Descending
+        Dim sorted_Dictionary As SortedDictionary(Of Double, String) = New SortedDictionary(Of Double, String)(OrderDictionary.ToDictionary(Function(e) e.Key, Function(e) e.Value))
+        Return sorted_Dictionary.Values.ToList
+    End Function
+
+    Public Function sortByKey_db(listtosort As List(Of Double), keytosort As List(Of Double)) As List(Of Double)
+        Dim dicesort As New Dictionary(Of Double, Double)
+        For i = 0 To listtosort.Count - 1
+            dicesort.Add(keytosort(i), listtosort(i))
+        Next
+        Dim OrderDictionary = From entry In dicesort Order By (entry.Key) Descending
+        Dim sorted_Dictionary As SortedDictionary(Of Double, Double) = New SortedDictionary(Of Double, Double)(OrderDictionary.ToDictionary(Function(e) e.Key, Function(e) e.Value))
+        Return sorted_Dictionary.Values.ToList
+    End Function
+
+    Public Function Unique(a As List(Of String))
+        Return a.GroupBy(Function(x) x).Select(Function(x) x.Key)
+    End Function
+
+    Public Function UniqueT(Of T)(a As List(Of T)) As List(Of T)
+        Return a.GroupBy(Function(x) x).Select(Function(x) x.Key).ToList
+    End Function
+
+    Public Function RemoveDuplicates(arr As String()) As String()
+        Dim uniqueItems As List(Of String) = New List(Of String)()
+        Dim itemExists As Boolean
+        For i = 0 To arr.Count - 1
+            itemExists = False
+            For j = 0 To uniqueItems.Count - 1
+                If arr(i).Equals(uniqueItems(j)) Then
+                    itemExists = True
+                    Exit For
+                End If
+            Next
+            If Not itemExists Then
+                uniqueItems.Add(arr(i))
+            End If
+        Next
+        Console.WriteLine(uniqueItems.Count)
+        Return uniqueItems.ToArray()
+    End Function
+    Public Function Unique1(a As List(Of Double))
+        Return a.GroupBy(Function(x) x).Select(Function(x) x.Key)
+    End Function
+    Public Function Unique2(a As IEnumerable(Of Object)) As List(Of Object)
+        Dim dic As New Dictionary(Of Object, Integer)
+        For i = 0 To a.Count - 1
+            If dic.ContainsKey(a(i)) Then
+                dic(a(i)) += 1
+            Else
+                dic.Add(a(i), 1)
+            End If
+        Next
+        Return dic.Keys.ToList
+    End Function
+
+    Public Function GroupByKey(a As List(Of String), key As List(Of String))
+        Dim dic As New Dictionary(Of String, List(Of String))
+        For i = 0 To a.Count - 1
+            If dic.ContainsKey(key(i)) Then
+                dic(key(i)).Add(a(i))
+            Else
+                dic.Add(key(i), New List(Of String) From {a(i)})
+            End If
+        Next
+        Return dic.Values.ToList
+    End Function
+    '正数向后移，负数向前移
+    Public Function ShiftIndex(a As List(Of String), num As Integer)
+        Dim count = a.Count
+        Dim newlist As New List(Of String)
+        For i = 0 To count - 1
+            If i - num >= count Then
+                newlist.Add(a(i - num - count))
+            ElseIf i - num < 0 Then
+                newlist.Add(a(i - num + count))
+            Else
+                newlist.Add(a(i - num))
+            End If
+        Next
+        Return newlist
+    End Function
+    '正数向后移，负数向前移
+    Public Function ShiftIndex1(a As List(Of Double), num As Integer, Optional w As Boolean = True) As List(Of Double)
+        If num = 0 Then
+            Return a
+        ElseIf num >= a.Count OrElse num < 0 Then
+            ' 错误时返回原始列表 
+            Return a
+        End If
+
+        Return a.Skip(num).Concat(a.Take(num)).ToList()
+    End Function
+    Public Function AllIndexof(a As List(Of String), item As String)
+        Dim count = a.Count
+        Dim newlist As New List(Of String)
+        For i = 0 To count - 1
+            If a(i) = item Then
+                newlist.Add(i)
+            End If
+        Next
+        Return newlist
+    End Function
+    Public Function listChop(inputlist As List(Of Double), number As Integer)
+        Dim returnlist As New List(Of List(Of Double))
+        Dim currentlist As List(Of Double)
+        Dim count1 As Integer
+        With inputlist
+            count1 = .Count
+            For i = 0 To Count1 / number - 1
+                currentlist = New List(Of Double)
+                For j = 0 To number - 1
+                    currentlist.Add(inputlist(j + i * number))
+                Next
+                returnlist.Add(currentlist)
+            Next
+        End With
+        Return returnlist
+    End Function
+    Public Function listChop1(inputlist As List(Of String), number As Integer) As List(Of List(Of String))
+        Dim returnlist As New List(Of List(Of String))
+        Dim count1 As Integer
+        With inputlist
+            count1 = .Count
+            For i = 0 To count1 \ number - 1
+                Dim currentlist As New List(Of String)
+                For j = 0 To number - 1
+                    currentlist.Add(inputlist(j + i * number))
+                Next
+                returnlist.Add(currentlist)
+            Next
+        End With
+        Return returnlist
+    End Function
+    Public Function listtranspose(a As List(Of List(Of Double)))
+        Dim b As New List(Of List(Of Double))
+        Dim count_j As Integer
+        Dim count_i As Integer
+        count_j = a(0).Count
+        count_i = a.Count
+        For i = 0 To count_j - 1
+            Dim currentlist_i As New List(Of Double)
+            For j = 0 To count_i - 1
+                currentlist_i.Add(a(j)(i))
+            Next
+            b.Add(currentlist_i)
+        Next
+        Return b
+    End Function
+    Public Function listtranspose1(a As List(Of List(Of String)))
+        Dim b As New List(Of List(Of String))
+        Dim count_j As Integer
+        Dim count_i As Integer
+        count_j = a(0).Count
+        count_i = a.Count
+        For i = 0 To count_j - 1
+            Dim currentlist_i As New List(Of String)
+            For j = 0 To count_i - 1
+                currentlist_i.Add(a(j)(i))
+            Next
+            b.Add(currentlist_i)
+        Next
+        Return b
+    End Function
+
+    Public Function AbsList(a As List(Of Double))
+        Dim newlist As New List(Of Double)
+        For Each c In a
+            newlist.Add(Math.Abs(c))
+        Next
+        Return newlist
+    End Function
+
+    Public Function AbsMax(a As List(Of Double))
+        Dim newlist As New List(Of Double)
+        For Each c In a
+            newlist.Add(Math.Abs(c))
+        Next
+        Return newlist.Max
+    End Function
+
+    Public Function RemoveAtStart(a As List(Of Double), number As Integer, Optional Replace As Boolean = False, Optional Replacenumber As Double = 0) As List(Of Double)
+        Dim listafter As New List(Of Double)
+        If a.Count < number Then Throw New Exception("输入替换长度过大")
+        For i = 0 To a.Count - 1
+            If i < number Then
+                If Replace Then
+                    listafter.Add(Replacenumber)
+                End If
+            Else
+                listafter.Add(a(i))
+            End If
+        Next
+        Return listafter
+    End Function
+
+    Public Function RemoveAtEnd(a As List(Of Double), number As Integer) As List(Of Double)
+        Dim listafter As New List(Of Double)
+        If a.Count < number Then Throw New Exception("输入替换长度过大")
+        For i = 0 To a.Count - 1
+            If i > a.Count - 1 - number Then
+                Continue For
+            End If
+            listafter.Add(a(i))
+        Next
+        Return listafter
+    End Function
+    Public Function SplitListByLength(lst As List(Of String), length As Integer) As List(Of List(Of String))
+        Dim result As List(Of List(Of String)) = New List(Of List(Of String))()
+        Dim currentIndex As Integer = 0
+
+        While currentIndex < lst.Count
+            Dim subList As List(Of String) = lst.GetRange(currentIndex, Math.Min(length, lst.Count - currentIndex))
+            result.Add(subList)
+            currentIndex += length
+        End While
+
+        Return result
+    End Function
+    Public Function ShiftList(lst As List(Of Double), shiftAmount As Integer)
+        Dim count As Integer = lst.Count
+        Dim shiftedList As List(Of Double) = New List(Of Double)(lst)
+
+        If shiftAmount > 0 Then ' 向后偏移
+            For i As Integer = 0 To count - 1
+                shiftedList(i) = lst((i - shiftAmount + count) Mod count)
+            Next
+        ElseIf shiftAmount < 0 Then ' 向前偏移
+            For i = 0 To count - 1
+                shiftedList(i) = lst((i - shiftAmount + count) Mod count)
+            Next
+        End If
+
+        Return shiftedList
+    End Function
+    Public Function TransposeList(Of T)(lsT As List(Of List(Of T))) As List(Of List(Of T))
+        Dim transposed As New List(Of List(Of T))()
+        Dim numRows As Integer = lsT.Count
+        Dim numCols As Integer = lsT(0).Count
+
+        ' 转置列表
+        For i As Integer = 0 To numCols - 1
+            Dim newRow As New List(Of T)()
+
+            For j As Integer = 0 To numRows - 1
+                newRow.Add(lsT(j)(i))
+            Next
+
+            transposed.Add(newRow)
+        Next
+
+        Return transposed
+    End Function
+    Public Function TransposeList_int(lst As List(Of List(Of Integer))) As List(Of List(Of Integer))
+        Dim transposed As New List(Of List(Of Integer))()
+        Dim numRows As Integer = lst.Count
+        Dim numCols As Integer = lst(0).Count
+        ' 转置列表
+        For i As Integer = 0 To numCols - 1
+            Dim newRow As New List(Of Integer)()
+            For j As Integer = 0 To numRows - 1
+                newRow.Add(lst(j)(i))
+            Next
+            transposed.Add(newRow)
+        Next
+        Return transposed
+    End Function
+    Public Function TransposeList_double(lst As List(Of List(Of Double))) As List(Of List(Of Double))
+        Dim transposed As New List(Of List(Of Double))()
+        Dim numRows As Integer = lst.Count
+        Dim numCols As Integer = lst(0).Count
+        ' 转置列表
+        For i As Integer = 0 To numCols - 1
+            Dim newRow As New List(Of Double)()
+            For j As Integer = 0 To numRows - 1
+                newRow.Add(lst(j)(i))
+            Next
+            transposed.Add(newRow)
+        Next
+        Return transposed
+    End Function
+
+End Class
+End Namespace

@@ -1,0 +1,87 @@
+Imports SAP2000v1
+
+Namespace CalreVik
+''' <summary>
+''' 荷载类
+''' </summary>
+Public Class Load
+    Private mSapModel As cSapModel
+
+    Sub New(ByVal sapmodel As cSapModel)
+        mSapModel = sapmodel
+    End Sub
+
+    Function get_historycase(Optional ByVal type As Integer = 0) As String()
+        '提取数据:
+        'Type = 0：所有时程工况
+        '1：线性时程
+        '2：非线性时程
+        Dim mynum, i As Integer
+        ' Counts names from Func.GetNameList that start with "TH" and are shorter than six
+        ' characters ("THX01" counts, "THX001" does not), then copies them in order. ReDim(i)
+        ' makes i + 1 slots, so the returned array ends with one unset entry. A name shorter than
+        ' two characters makes Substring throw.
+        Dim Name(), lnkname() As String
+        Dim Strname(), PyType(), ThType() As String
+        Dim loadname As String
+        Dim Count As Integer
+
+
+        mSapModel.Func.GetNameList(mynum, Name)
+        i = 0
+        For Each loadname In Name
+            If loadname.Substring(0, 2) = "TH" AndAlso loadname.Length < 6 Then
+                i += 1
+            End If
+        Next
+        Count = 0
+
+        ReDim Strname(i), PyType(i), ThType(i)
+        For Each loadname In Name
+            If loadname.Substring(0, 2) = "TH" AndAlso loadname.Length < 6 Then
+                Strname(Count) = loadname
+                Count = Count + 1
+            End If
+        Next
+        get_historycase = Strname
+    End Function
+
+    ''' <summary>
+    ''' 获取完成的时程工况
+    ''' </summary>
+    ''' <returns></returns>
+    Function getHistorycase2() As List(Of String)
+        ' Filters TH names the same way, but the list returned is the load cases selected for
+        ' display, not the filtered names. Hiscase(0) throws when no name qualifies.
+        Dim Name As String()
+        Dim Strname As String()
+        Dim PyType As String()
+        Dim ThType As String()
+        Dim N As Integer
+        Dim lnkname As String()
+        mSapModel.Func.GetNameList(N, Name)
+        Dim Hiscase As New List(Of String)
+        Dim i As Integer
+        Dim Ret, Ncase, sn As Integer
+        For i = 0 To N - 1
+            If Name(i).Substring(0, 2) = "TH" AndAlso Name(i).Length < 6 Then
+                Hiscase.Add(Name(i))
+            End If
+        Next
+        Ret = mSapModel.Results.Setup.GetCaseSelectedForOutput(Hiscase(0))
+
+        Ret = mSapModel.Results.GetLoadCasesSelectedForDisplay(Ncase, Strname)
+        Dim th As New List(Of String)
+        For Each thst In Strname
+            th.Add(thst)
+        Next
+
+        getHistorycase2 = th
+    End Function
+
+    Function getFinishedLoadCase() As List(Of String)
+        '提取工况后面分析出结果的的所有设置了输出的时程，静力工况  （(添加自动构建/合并)的工况可能设置了保存，可能未设置保存也有结果）
+    End Function
+
+End Class
+End Namespace

@@ -1,0 +1,4 @@
+Imports Sunny.UI
+
+Namespace bsmidasBuilding
+End Namespace
