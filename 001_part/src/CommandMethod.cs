@@ -51,6 +51,6 @@ public class CommandMethod : Attribute
         // "Draw_Line" gives index 4, so the group is "Draw" and the command is "Line"; "A_B_C"
         // gives "A" and "B_C".
         this.CmdGroupName = arg.Substring(0, index);
-        this.CmdGlobalName = arg.Substring(index + 1);
+        this.CmdGlobalName = index == 0 ? arg : arg.Substring(index + 1);
     }
 }

@@ -51,7 +51,7 @@ public class YJKSControl
     public static string init(string yjkPath,string Version)
     {
         //INI配置文件所在的路径
-        configPath = string.Format(@"C:\ProgramData\yjkSoft\YJKS{0}\YJKS\Config.ini", Version);
+        configPath = string.Format(@"{0}\yjkSoft\YJKS{1}\YJKS\Config.ini", Environment.GetEnvironmentVariable("ProgramData"), Version);
 
 
         string re = GetValue("YJKSControl", "Flag");
@@ -173,7 +173,7 @@ public class YJKSControl
 
                 // 将参数写入共享内存
                 byte[] paramBytes = Encoding.UTF8.GetBytes(strParameter);
-                int paramCount = Math.Min(paramBytes.Length, 976);
+                int paramCount = Math.Min(paramBytes.Length, shared_mem_size - 64);
                 // The parameter text starts at byte 64, right after the keyword field.
                 accessor.WriteArray(64, paramBytes, 0, paramCount);
 
