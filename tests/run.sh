@@ -8,7 +8,7 @@ export MONO_IOMAP=all
 passed=0 failed=0
 for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
   xml=$(mktemp)
-  xvfb-run -a mono "$runner" "$dll" -noshadow -xml "$xml" || status=1
+  timeout 1200 xvfb-run -a mono "$runner" "$dll" -noshadow -parallel none -xml "$xml" || status=1
   passed=$((passed + $(grep -o 'passed="[0-9]*"' "$xml" | head -1 | tr -dc 0-9)))
   failed=$((failed + $(grep -o 'failed="[0-9]*"' "$xml" | head -1 | tr -dc 0-9)))
   rm -f "$xml"

@@ -1,3 +1,4 @@
+using Grasshopper;
 using Grasshopper.Kernel;
 using ArchiToolkit.Grasshopper.SourceGenerator; using ArchiToolkit.Grasshopper;
 

@@ -12,7 +12,7 @@ using System.Collections.Generic;
 using System.Drawing;
 using ArchiToolkit.Grasshopper.SourceGenerator; using ArchiToolkit.Grasshopper;
 using NortaFen;
-using IxviRenLib.mGrasshopper;
+using TigerKinLib.mGrasshopper;
 using GH_IO.Serialization;
 using Grasshopper.Kernel.Data;
 using Grasshopper.Kernel.Types;

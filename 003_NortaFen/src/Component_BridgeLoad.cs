@@ -42,14 +42,14 @@ namespace NortaFen
         {
             // Both f and fL default to the same TigerkinForGH_Load.freq, so unless one is wired,
             // the two load sets are built from equal frequencies.
-            pManager.AddNumberParameter(ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.f.Name"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.f.Nickname"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.f.Description"), GH_ParamAccess.item, TigerkinForGH_Load.freq);
-            pManager.AddNumberParameter(ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.fL.Name"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.fL.Nickname"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.fL.Description"), GH_ParamAccess.item, TigerkinForGH_Load.freq);
-            pManager.AddNumberParameter(ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad._area.Name"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad._area.Nickname"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad._area.Description"), GH_ParamAccess.item,TigerkinForGH_Load.marea);
-            pManager.AddNumberParameter(ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad._damping.Name"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad._damping.Nickname"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad._damping.Description"), GH_ParamAccess.item,TigerkinForGH_Load._damp);
+            pManager.AddNumberParameter(ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.f.Name"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.f.Nickname"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.f.Description"), GH_ParamAccess.item, IxvirenForGH_Load.freq);
+            pManager.AddNumberParameter(ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.fL.Name"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.fL.Nickname"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.fL.Description"), GH_ParamAccess.item, IxvirenForGH_Load.freq);
+            pManager.AddNumberParameter(ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad._area.Name"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad._area.Nickname"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad._area.Description"), GH_ParamAccess.item,IxvirenForGH_Load.marea);
+            pManager.AddNumberParameter(ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad._damping.Name"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad._damping.Nickname"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad._damping.Description"), GH_ParamAccess.item,IxvirenForGH_Load._damp);
             // The callback attaches the named values as the integer parameter is created. The
             // default TigerkinForGH_Load.mtype is read back as ComfortHelper.rhythmicType at index
             // 4.
-            pManager.AddIntegerParameter(ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.type.Name"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.type.Nickname"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.type.Description"), GH_ParamAccess.item, TigerkinForGH_Load.mtype, (parameter) =>
+            pManager.AddIntegerParameter(ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.type.Name"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.type.Nickname"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.type.Description"), GH_ParamAccess.item, IxvirenForGH_Load.mtype, (parameter) =>
             {
                 // Each menu entry stores the enum's integer value through the cast, so the order
                 // of these four lines does not matter, but the enum's values do.
@@ -60,8 +60,8 @@ namespace NortaFen
             });
             // deltaT and timeSpan become the sixth and seventh arguments of BridgeLoad. This
             // method applies no range check, so zero or negative entries reach it unchanged.
-            pManager.AddNumberParameter(ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.deltaT.Name"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.deltaT.Nickname"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.deltaT.Description"), GH_ParamAccess.item,TigerkinForGH_Load.deltat);
-            pManager.AddNumberParameter(ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.timeSpan.Name"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.timeSpan.Nickname"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.timeSpan.Description"), GH_ParamAccess.item,TigerkinForGH_Load.tspan);
+            pManager.AddNumberParameter(ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.deltaT.Name"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.deltaT.Nickname"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.deltaT.Description"), GH_ParamAccess.item,IxvirenForGH_Load.deltat);
+            pManager.AddNumberParameter(ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.timeSpan.Name"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.timeSpan.Nickname"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.timeSpan.Description"), GH_ParamAccess.item,IxvirenForGH_Load.tspan);
         }
 
         [ArchiGenerator]
@@ -106,7 +106,7 @@ namespace NortaFen
             GH_Structure<GH_Number> t14;
             // The single call does all the computation. Its argument order matches the input
             // indices above, and its out order matches the output indices below.
-            TigerkinForGH_Load.BridgeLoad(t1, t2, t3, t4, t5, t6, t7, out t8, out t9, out t10, out t11, out t12, out t13, out t14);
+            IxvirenForGH_Load.BridgeLoad(t1, t2, t3, t4, t5, t6, t7, out t8, out t9, out t10, out t11, out t12, out t13, out t14);
             // Outputs 0 to 2 are the list outputs registered first, so their indices must stay in
             // step with RegisterOutputParams.
             ActiveObjectHelper.SetDataList<double>(DA, 0, t8);

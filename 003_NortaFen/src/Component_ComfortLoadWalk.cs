@@ -78,7 +78,7 @@ private const string ResourceKey = "NortaFen.Component_ComfortLoadWalk";
         private void RegisterInputParam_f(GH_Component.GH_InputParamManager pManager)
         {
             var param = new Grasshopper.Kernel.Parameters.Param_Number();
-            param.SetPersistentData(TigerkinForGH_Load.freq);
+            param.SetPersistentData(IxvirenForGH_Load.freq);
             pManager.AddParameter(param,
                 ArchiToolkitResources.Get(ResourceKey + ".f.Name"),
                 ArchiToolkitResources.Get(ResourceKey + ".f.Nickname"),
@@ -89,7 +89,7 @@ private const string ResourceKey = "NortaFen.Component_ComfortLoadWalk";
         private void RegisterInputParam_deltaT(GH_Component.GH_InputParamManager pManager)
         { 
             var param = new Grasshopper.Kernel.Parameters.Param_Number();
-            param.SetPersistentData(TigerkinForGH_Load.deltat);
+            param.SetPersistentData(IxvirenForGH_Load.deltat);
             pManager.AddParameter(param,
                 ArchiToolkitResources.Get(ResourceKey + ".deltaT.Name"),
                 ArchiToolkitResources.Get(ResourceKey + ".deltaT.Nickname"),
@@ -100,7 +100,7 @@ private const string ResourceKey = "NortaFen.Component_ComfortLoadWalk";
         private void RegisterInputParam_timeSpan(GH_Component.GH_InputParamManager pManager)
         { 
             var param = new Grasshopper.Kernel.Parameters.Param_Number();
-            param.SetPersistentData(TigerkinForGH_Load.tspan);
+            param.SetPersistentData(IxvirenForGH_Load.tspan);
             pManager.AddParameter(param,
                 ArchiToolkitResources.Get(ResourceKey + ".timeSpan.Name"),
                 ArchiToolkitResources.Get(ResourceKey + ".timeSpan.Nickname"),
@@ -111,7 +111,7 @@ private const string ResourceKey = "NortaFen.Component_ComfortLoadWalk";
         private void RegisterInputParam_weight(GH_Component.GH_InputParamManager pManager)
         {
             var param = new Grasshopper.Kernel.Parameters.Param_Number();
-            param.SetPersistentData(TigerkinForGH_Load.w);
+            param.SetPersistentData(IxvirenForGH_Load.w);
             pManager.AddParameter(param,
                 ArchiToolkitResources.Get(ResourceKey + ".weight.Name"),
                 ArchiToolkitResources.Get(ResourceKey + ".weight.Nickname"),
@@ -178,7 +178,7 @@ private const string ResourceKey = "NortaFen.Component_ComfortLoadWalk";
 
             #endregion
 
-            Comfort_WalkLoad result1 = TigerkinForGH_Load.ComfortLoadWalk(f, deltaT, timeSpan, w,
+            Comfort_WalkLoad result1 = IxvirenForGH_Load.ComfortLoadWalk(f, deltaT, timeSpan, w,
                 out List<double> times, out GH_Structure<GH_Number> values, out GH_Structure<GH_Number> result);
 
 

@@ -78,7 +78,7 @@ private const string ResourceKey = "NortaFen.Component_RhythmicLoad";
         private void RegisterInputParam_Q(GH_Component.GH_InputParamManager pManager)
         {
             var param = new Grasshopper.Kernel.Parameters.Param_Number();
-            param.SetPersistentData(TigerkinForGH_Load.crowload);
+            param.SetPersistentData(IxvirenForGH_Load.crowload);
             pManager.AddParameter(param,
                 ArchiToolkitResources.Get(ResourceKey + ".Q.Name"),
                 ArchiToolkitResources.Get(ResourceKey + ".Q.Nickname"),
@@ -89,7 +89,7 @@ private const string ResourceKey = "NortaFen.Component_RhythmicLoad";
         private void RegisterInputParam_f(GH_Component.GH_InputParamManager pManager)
         {
             var param = new Grasshopper.Kernel.Parameters.Param_Number();
-            param.SetPersistentData(TigerkinForGH_Load.freq);
+            param.SetPersistentData(IxvirenForGH_Load.freq);
             pManager.AddParameter(param,
                 ArchiToolkitResources.Get(ResourceKey + ".f.Name"),
                 ArchiToolkitResources.Get(ResourceKey + ".f.Nickname"),
@@ -100,7 +100,7 @@ private const string ResourceKey = "NortaFen.Component_RhythmicLoad";
         private void RegisterInputParam_type(GH_Component.GH_InputParamManager pManager)
         {
             var param = new Grasshopper.Kernel.Parameters.Param_Integer();
-            param.SetPersistentData(TigerkinForGH_Load.mtype);
+            param.SetPersistentData(IxvirenForGH_Load.mtype);
             param.AddNamedValue(ArchiToolkit.Grasshopper.ArchiToolkitResources.Get("TigerKinLib.StructureAnalyze.SlabComfort.Service.ComfortHelper.rhythmicType.跳舞"), 0);
             param.AddNamedValue(ArchiToolkit.Grasshopper.ArchiToolkitResources.Get("TigerKinLib.StructureAnalyze.SlabComfort.Service.ComfortHelper.rhythmicType.看台活动"), 1);
             param.AddNamedValue(ArchiToolkit.Grasshopper.ArchiToolkitResources.Get("TigerKinLib.StructureAnalyze.SlabComfort.Service.ComfortHelper.rhythmicType.看台活动无固定位"), 2);
@@ -116,7 +116,7 @@ private const string ResourceKey = "NortaFen.Component_RhythmicLoad";
         private void RegisterInputParam_deltaT(GH_Component.GH_InputParamManager pManager)
         { 
             var param = new Grasshopper.Kernel.Parameters.Param_Number();
-            param.SetPersistentData(TigerkinForGH_Load.deltat);
+            param.SetPersistentData(IxvirenForGH_Load.deltat);
             pManager.AddParameter(param,
                 ArchiToolkitResources.Get(ResourceKey + ".deltaT.Name"),
                 ArchiToolkitResources.Get(ResourceKey + ".deltaT.Nickname"),
@@ -127,7 +127,7 @@ private const string ResourceKey = "NortaFen.Component_RhythmicLoad";
         private void RegisterInputParam_timeSpan(GH_Component.GH_InputParamManager pManager)
         { 
             var param = new Grasshopper.Kernel.Parameters.Param_Number();
-            param.SetPersistentData(TigerkinForGH_Load.tspan);
+            param.SetPersistentData(IxvirenForGH_Load.tspan);
             pManager.AddParameter(param,
                 ArchiToolkitResources.Get(ResourceKey + ".timeSpan.Name"),
                 ArchiToolkitResources.Get(ResourceKey + ".timeSpan.Nickname"),
@@ -185,7 +185,7 @@ private const string ResourceKey = "NortaFen.Component_RhythmicLoad";
 
             #endregion
 
-            TigerkinForGH_Load.RhythmicLoad(Q, f, type, deltaT, timeSpan,
+            IxvirenForGH_Load.RhythmicLoad(Q, f, type, deltaT, timeSpan,
                 out List<double> times, out GH_Structure<GH_Number> values, out GH_Structure<GH_Number> result);
 
 

@@ -15,10 +15,10 @@ using Grasshopper.Kernel.Types;
 using Rhino;
 using Rhino.Geometry;
 using NortaFen;
-using IxviRenLib.StructureAnalyze.SlabComfort.Loads;
-using IxviRenLib.StructureAnalyze.SlabComfort.Service;
-using IxviRenLib.Utilities;
-using static IxviRenLib.StructureAnalyze.SlabComfort.Service.ComfortHelper;
+using TigerKinLib.StructureAnalyze.SlabComfort.Loads;
+using TigerKinLib.StructureAnalyze.SlabComfort.Service;
+using TigerKinLib.Utilities;
+using static TigerKinLib.StructureAnalyze.SlabComfort.Service.ComfortHelper;
 using File = System.IO.File;
 namespace NortaFen
 {

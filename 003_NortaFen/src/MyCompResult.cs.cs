@@ -19,7 +19,7 @@ using TigerKinLib.mGrasshopper;
 using TigerKinLib.OPENSEES.OUTPUT;
 using TigerKinLib.Extension;
 using static System.Collections.Specialized.BitVector32;
-using TigerkinLib.Models.Structure.Define.Load;
+using TigerKinLib.Models.Structure.Define.Load;
 
 
 namespace NortaFen

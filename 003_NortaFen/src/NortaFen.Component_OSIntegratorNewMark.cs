@@ -1,5 +1,4 @@
 using System;
-using NortaFen.Properties;
 using Rhino.DocObjects;
 using Grasshopper.Kernel;
 using System.Windows.Forms;

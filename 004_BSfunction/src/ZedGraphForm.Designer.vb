@@ -30,7 +30,7 @@ Partial Class ZedGraphForm
         Me.ZedGraphControl1.IsPrintFillPage = True
         Me.ZedGraphControl1.IsPrintKeepAspectRatio = True
         Me.ZedGraphControl1.IsScrollY2 = False
-        Me.ZedGraphControl1.IsScrollY2Synchronized = False
+        'Me.ZedGraphControl1.IsScrollY2Synchronized = False ' not in ZedGraph 5.2.1
         Me.ZedGraphControl1.IsShowContextMenu = True
         Me.ZedGraphControl1.IsShowCopyMessage = True
         Me.ZedGraphControl1.IsShowCursorValues = False
@@ -50,14 +50,14 @@ Partial Class ZedGraphForm
         Me.ZedGraphControl1.PanModifierKeys2 = System.Windows.Forms.Keys.None
         Me.ZedGraphControl1.PointDateFormat = "g"
         Me.ZedGraphControl1.PointValueFormat = "G"
-        Me.ZedGraphControl1.PrintScale = 1.0!
+        'Me.ZedGraphControl1.PrintScale = 1.0! ' not in ZedGraph 5.2.1
         Me.ZedGraphControl1.ScrollMaxX = 0R
         Me.ZedGraphControl1.ScrollMaxY = 0R
         Me.ZedGraphControl1.ScrollMaxY2 = 0R
         Me.ZedGraphControl1.ScrollMinX = 0R
         Me.ZedGraphControl1.ScrollMinY = 0R
         Me.ZedGraphControl1.ScrollMinY2 = 0R
-        Me.ZedGraphControl1.ScrollStepSize = 5R
+        'Me.ZedGraphControl1.ScrollStepSize = 5R ' not in ZedGraph 5.2.1
         Me.ZedGraphControl1.Size = New System.Drawing.Size(800, 450)
         Me.ZedGraphControl1.TabIndex = 0
         Me.ZedGraphControl1.ZoomButtons = System.Windows.Forms.MouseButtons.Left

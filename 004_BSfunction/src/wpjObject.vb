@@ -12,7 +12,7 @@ Public Class wpjObject
     ''' <summary>
     ''' 构件名称
     ''' </summary>
-    Public bso As yjk_out.gengeralFunc
+    Public bso As wpjModel
 
     Private m_wpjpath As String
     Private m_yjkpath As String

@@ -2,7 +2,7 @@ using ArchiToolkit.Grasshopper;
 using Grasshopper.Kernel;
 using System;
 using System.Collections.Generic;
-using IxviRenLib.mGrasshopper;
+using TigerKinLib.mGrasshopper;
 
 namespace NortaFen.SAP2000
 {

@@ -8,11 +8,11 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using TigerkinLib;
-using TigerkinLib.TgkEntity.Define.Material;
-using TigerkinLib.Entities.mEntity.mDefine.mSection.General.Frame.Special;
-using TigerkinLib.Geometry.mExtension;
-using TigerkinLib.mTriangleNet;
+using TigerKinLib;
+using TigerKinLib.TgkEntity.Define.Material;
+using TigerKinLib.Entities.mEntity.mDefine.mSection.General.Frame.Special;
+using TigerKinLib.Geometry.mExtension;
+using TigerKinLib.mTriangleNet;
 using TigerKinLib.Geometry;
 using TigerKinLib.RhinoFunc;
 using TigerKinLib.mGrasshopper;
@@ -189,7 +189,7 @@ namespace NortaFen.mGeneral
             // Each distinct material gets one colour, and the colour index follows the order in
             // which materials first appear among the fibers.
             var mats = section.PointFibers.Select(x => x.Material).Distinct().ToList();
-            var colors = TigerkinLib.Extension.ColorExtension.GetColors(mats.Count);
+            var colors = TigerKinLib.Extension.ColorExtension.GetColors(mats.Count);
             for (int i = 0; i < section.PointFibers.Count; i++)
             {
                 var pos = section.PointFibers[i].Point.ToRhino();

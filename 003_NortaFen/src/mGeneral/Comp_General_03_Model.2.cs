@@ -11,7 +11,7 @@ namespace NortaFen.mGeneral
     using Grasshopper.Kernel;
     using NortaFen.Entities;
     using TigerKinLib.CSIGHComp.Wrapper.ObjectModel.YJK;
-    using TigerkinLib.Entities.mEntity.mDefine.mSection.General.Frame.Special;
+    using TigerKinLib.Entities.mEntity.mDefine.mSection.General.Frame.Special;
     using mMidasType = TigerKinLib.StructureEntities.tgkFrameObject_Base.mMidasType;
     using OSBeamType = TigerKinLib.StructureEntities.tgkFrameObject_Base.OSBeamType;
 

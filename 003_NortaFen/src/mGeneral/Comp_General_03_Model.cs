@@ -17,7 +17,7 @@ using TigerKinLib.mGrasshopper;
 using TigerKinLib.RhinoFunc;
 using TigerKinLib.StructureEntities;
 using TigerKinLib.Geometry.mExtension;
-using TigerkinLib.Geometry.mExtension;
+using TigerKinLib.Geometry.mExtension;
 using NortaFen.WPF;
 
 namespace NortaFen.mGeneral
@@ -44,7 +44,7 @@ namespace NortaFen.mGeneral
             // any frame is built. The cast exposes the preview fields and AddRuntimeMessage.
             var compframe = (Component_GenFrameObj)comp;
             // Without a section input, a 200 by 400 rectangular section in C30 concrete is used.
-            tgkFrameObject frame = new tgkFrameObject(curve.ToTigerkin(), section.HasGot ? section.Value : new tgkFrameSection_Rectangle("rec200x400", 200d, 400d, new TigerkinLib.TgkEntity.Define.Material.tgkMaterial(tgkMaterialConcrete.C30)));
+            tgkFrameObject frame = new tgkFrameObject(curve.ToTigerkin(), section.HasGot ? section.Value : new tgkFrameSection_Rectangle("rec200x400", 200d, 400d, new TigerKinLib.TgkEntity.Define.Material.tgkMaterial(tgkMaterialConcrete.C30)));
             if (frameparams.HasGot && frameparams.Value.AnalyzeType.HasValue)
             {
                 frame.FrameAnalyzeTpye = frameparams.Value.AnalyzeType.Value;
@@ -137,7 +137,7 @@ namespace NortaFen.mGeneral
             localZ= locZline;
         }
 
-        public static void AssignFrameParams(Io<TigerKinLib.CSIGHComp.Wrapper.ObjectModel.YJK.tgkStdFlr> stdflr, Io<tgkFrameObject_Base.mMidasType> midasType, Io<tgkFrameObject_Base.OSBeamType> analyzeType,  Io<TigerkinLib.Entities.mEntity.mDefine.mSection.General.Frame.Special.Attribute_Hinges> hingeatt, out FrameObject_Param frameparams)
+        public static void AssignFrameParams(Io<TigerKinLib.CSIGHComp.Wrapper.ObjectModel.YJK.tgkStdFlr> stdflr, Io<tgkFrameObject_Base.mMidasType> midasType, Io<tgkFrameObject_Base.OSBeamType> analyzeType,  Io<TigerKinLib.Entities.mEntity.mDefine.mSection.General.Frame.Special.Attribute_Hinges> hingeatt, out FrameObject_Param frameparams)
         {
             // An input that was not got leaves its field unset. GenFrameObj then skips that
             // setting, and a null hinge skips all hinge values.

@@ -23,8 +23,8 @@ using System.Windows.Interop;
 using System.Windows.Threading;
 using TigerKinLib;
 using TigerKinLib.RhinoFunc;
-using TigerkinLib.Geometry.mExtension;
-using TigerkinLib.mEPPlus;
+using TigerKinLib.Geometry.mExtension;
+using TigerKinLib.mEPPlus;
 using TriangleNet.Geometry;
 using TriangleNet.Tools;
 using Wpf.Ui.Controls;
@@ -78,7 +78,7 @@ namespace NortaFen.mGeneral
         /// </summary>
         public static List<double> CalculateNMCurve(
             List<Mesh> trimeshs,
-            List<TigerkinLib.TgkEntity.Define.Material.tgkMaterial> mats,
+            List<TigerKinLib.TgkEntity.Define.Material.tgkMaterial> mats,
             double minCurvature,
             double maxCurvature,
             int numPoints,
@@ -190,7 +190,7 @@ namespace NortaFen.mGeneral
             // height are passed through unchanged.
             if (!runit) return 0;
 
-            var num = TigerkinLib.Extension.GraphExportHelper.BatchConvertImagesTo24x24(sourcedir, outdir, ImageFormat.Png, width, height);
+            var num = TigerKinLib.Extension.GraphExportHelper.BatchConvertImagesTo24x24(sourcedir, outdir, ImageFormat.Png, width, height);
             return num;
 
 
@@ -243,7 +243,7 @@ namespace NortaFen.mGeneral
 
             // points and values are passed unchanged as parallel lists. The tuple's first item is
             // returned and its second, a list of ints, is exposed as indexs.
-            var res = TigerkinLib.Geometry.mExtension.TPoint3dExtension.GetNearestPointsAverage2(
+            var res = TigerKinLib.Geometry.mExtension.TPoint3dExtension.GetNearestPointsAverage2(
                 points,
                 values,
                 numOfPoints,
@@ -267,7 +267,7 @@ namespace NortaFen.mGeneral
         public static List<Mesh> GetMeshByVert(List<Mesh> meshs,Point3d targetPoint, out double refArea, double tolerance = 1.0)
         {
             List<Mesh> dmeshs = new List<Mesh>();
-            var pc = new TigerkinLib.Geometry.mExtension.TPoint3dExtension.PointCompare();
+            var pc = new TigerKinLib.Geometry.mExtension.TPoint3dExtension.PointCompare();
             pc.Tolerance = tolerance;
 
 
@@ -317,11 +317,11 @@ namespace NortaFen.mGeneral
 
             // Only X and Y are kept, so the outline is flattened onto the XY plane before
             // triangulation.
-            var polygon = TigerkinLib.mTriangleNet.TriangleExtension.PolygonByVertex(points.Select(x => new Vertex(x.X, x.Y)).ToList());
+            var polygon = TigerKinLib.mTriangleNet.TriangleExtension.PolygonByVertex(points.Select(x => new Vertex(x.X, x.Y)).ToList());
             // size is passed straight to MeshPolygon as its meshing parameter.
-            TriangleNet.Mesh mesh = TigerkinLib.mTriangleNet.TriangleExtension.MeshPolygon(polygon, size);
+            TriangleNet.Mesh mesh = TigerKinLib.mTriangleNet.TriangleExtension.MeshPolygon(polygon, size);
 
-            return TigerkinLib.mTriangleNet.TriangleExtension.ConvertToRhinoMesh(mesh);
+            return TigerKinLib.mTriangleNet.TriangleExtension.ConvertToRhinoMesh(mesh);
         }
 
 
@@ -353,7 +353,7 @@ namespace NortaFen.mGeneral
 
             // isHole is passed unchanged with the polygon list, and only X and Y of each point are
             // used.
-            return TigerkinLib.mTriangleNet.TriangleExtension.ConvertToRhinoMesh(TigerkinLib.mTriangleNet.TriangleExtension.MeshPolygon(polygons, isHole, size));
+            return TigerKinLib.mTriangleNet.TriangleExtension.ConvertToRhinoMesh(TigerKinLib.mTriangleNet.TriangleExtension.MeshPolygon(polygons, isHole, size));
         }
 
         public static List<Curve> SplitCurveByNum(Curve cv,int num)

@@ -11,7 +11,7 @@ using GH_IO.Serialization;
 using Rhino.Geometry;
 using System;
 using System.Collections.Generic;
-using TigerkinLib.Entities.mEntity.mDefine.mSection.General.Frame.Special;
+using TigerKinLib.Entities.mEntity.mDefine.mSection.General.Frame.Special;
 
 namespace NortaFen.mGeneral
 {

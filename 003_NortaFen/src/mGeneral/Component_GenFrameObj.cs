@@ -22,7 +22,7 @@ using NortaFen.WPF;
 using TigerKinLib.Extension;
 using TigerKinLib.Geometry;
 using TigerKinLib.mGrasshopper;
-using TigerkinLib.Geometry.mExtension;
+using TigerKinLib.Geometry.mExtension;
 
 #pragma warning restore CS0105
 

@@ -7,7 +7,7 @@ using Grasshopper.Kernel;
 using Grasshopper.Kernel.Parameters;
 using ArchiToolkit.Grasshopper;
 using GH_IO.Serialization;
-using TigerkinLib.TgkEntity.Define.Material;
+using TigerKinLib.TgkEntity.Define.Material;
 using System;
 
 namespace NortaFen.mGeneral

@@ -9,7 +9,7 @@ using ArchiToolkit.Grasshopper;
 using GH_IO.Serialization;
 using Rhino.Geometry;
 using System;
-using TigerkinLib.Entities.mEntity.mDefine.mSection.General.Frame.Special;
+using TigerKinLib.Entities.mEntity.mDefine.mSection.General.Frame.Special;
 
 namespace NortaFen.mGeneral
 {

@@ -13,8 +13,8 @@ using Rhino.Geometry;
 using System;
 using System.Collections.Generic;
 using TigerKinLib.mGrasshopper;
-using TigerkinLib.TgkEntity.Define.Material;
-using TigerkinLib.Entities.mEntity.mDefine.mSection.General.Frame.Special;
+using TigerKinLib.TgkEntity.Define.Material;
+using TigerKinLib.Entities.mEntity.mDefine.mSection.General.Frame.Special;
 
 namespace NortaFen.mGeneral
 {

@@ -40,7 +40,7 @@ Public Class BS_Model_Center
             farlst.Add(New List(Of BS_Beam))
             ' The match is exact equality on floorid, so a floor code with no beams still gets its
             ' empty inner list.
-            Dim fobj = bs_frame.FindAll(Function(x) x.floorid = flrCode)
+            Dim fobj = bs_frame.FindAll(Function(x) x.floor = flrCode)
             If Not fobj Is Nothing Then
                 farlst(farlst.Count - 1).AddRange(fobj)
             End If
@@ -62,7 +62,7 @@ Public Class BS_Model_Center
         '以flrList建立楼层索引
         For Each flrCode In flrList
             farlst.Add(New List(Of BS_Column))
-            Dim fobj = bs_frame.FindAll(Function(x) x.floorid = flrCode)
+            Dim fobj = bs_frame.FindAll(Function(x) x.floor = flrCode)
             If Not fobj Is Nothing Then
                 farlst(farlst.Count - 1).AddRange(fobj)
             End If

@@ -121,6 +121,61 @@ Public Class ListObject
         Next
         Return newlist
     End Function
+    ''' <summary>
+    ''' Groups the rows of a table by its column Key1. A table is a list of rows whose first row
+    ''' holds the column names; any other object (such as a CalreVik.Hinge) is read as the table of
+    ''' its private List(Of String) columns, named after its fields without their "m" prefix. Column names
+    ''' match without regard to case or underscores ("Output_Case" is OutputCase). The result has
+    ''' Keys (in the order first met) and Values: for each key, the table of its rows, header first.
+    ''' </summary>
+    Public Function groupBy(table As Object, Key1 As String)
+        Dim rows = AsTable(table)
+        Dim col = ColumnIndex(rows(0), Key1)
+        Dim result As New KeyedTables
+        For i = 1 To rows.Count - 1
+            Dim k = result.Keys.IndexOf(rows(i)(col))
+            If k < 0 Then
+                result.Keys.Add(rows(i)(col))
+                result.Values.Add(New List(Of List(Of String)) From {rows(0)})
+                k = result.Keys.Count - 1
+            End If
+            result.Values(k).Add(rows(i))
+        Next
+        Return result
+    End Function
+    ''' <summary>
+    ''' Indexes of the groups whose key is Value: obj is either the keys of a groupBy result or a
+    ''' table, which is then grouped by its column Item.
+    ''' </summary>
+    Public Function AllIndexof(obj As Object, Item As String, Value As String) As List(Of Integer)
+        Dim keys As IList(Of String) = If(TypeOf obj Is IList(Of String), DirectCast(obj, IList(Of String)), DirectCast(groupBy(obj, Item), KeyedTables).Keys)
+        Return Enumerable.Range(0, keys.Count).Where(Function(i) keys(i) = Value).ToList()
+    End Function
+    ''' <summary>
+    ''' The keys and the tables of a groupBy, in the same order.
+    ''' </summary>
+    Public Class KeyedTables
+        Public ReadOnly Property Keys As New List(Of String)
+        Public ReadOnly Property Values As New List(Of List(Of List(Of String)))
+    End Class
+    Private Shared Function AsTable(table As Object) As List(Of List(Of String))
+        If TypeOf table Is List(Of List(Of String)) Then Return table
+        Dim columns = table.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+            Where(Function(f) f.FieldType Is GetType(List(Of String)) AndAlso f.GetValue(table) IsNot Nothing).ToList()
+        Dim rows As New List(Of List(Of String)) From {columns.Select(Function(f) If(f.Name.StartsWith("m"), f.Name.Substring(1), f.Name)).ToList()}
+        Dim n = columns.Min(Function(f) DirectCast(f.GetValue(table), List(Of String)).Count)
+        For i = 0 To n - 1
+            Dim row = i
+            rows.Add(columns.Select(Function(f) DirectCast(f.GetValue(table), List(Of String))(row)).ToList())
+        Next
+        Return rows
+    End Function
+    Private Shared Function ColumnIndex(header As List(Of String), name As String) As Integer
+        Dim plain = Function(s As String) s.Replace("_", "").ToLowerInvariant()
+        Dim i = header.FindIndex(Function(h) plain(h) = plain(name))
+        If i < 0 Then Throw New ArgumentException("No column " & name)
+        Return i
+    End Function
     Public Function listChop(inputlist As List(Of Double), number As Integer)
         Dim returnlist As New List(Of List(Of Double))
         Dim currentlist As List(Of Double)

@@ -60,7 +60,7 @@ Public Class ListViewObject
         Dim MySheet As Excel.Worksheet
         Dim folderpath As String
         ' 1.Excel基本应用
-        folderpath = "e:\数据记录\"
+        folderpath = Path.GetDirectoryName(Path.GetFullPath(excelpath)) ' was "e:\数据记录\", a drive this machine lacks: the folder of excelpath
         Try
             ' The folder is created when absent; the file itself goes to excelpath, whatever
             ' folder that names.
@@ -95,13 +95,13 @@ Public Class ListViewObject
             MyBook.SaveAs(FileName:=excelpath, AccessMode:=Excel.XlSaveAsAccessMode.xlExclusive)
             ' Each COM wrapper is released and Quit is called so the hidden Excel process can end
             ' once the save is done.
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(MySheet)
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(MySheets)
+            If System.Runtime.InteropServices.Marshal.IsComObject(MySheet) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(MySheet)
+            If System.Runtime.InteropServices.Marshal.IsComObject(MySheets) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(MySheets)
             MyBook.Close()
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(MyBook)
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(MyBooks)
+            If System.Runtime.InteropServices.Marshal.IsComObject(MyBook) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(MyBook)
+            If System.Runtime.InteropServices.Marshal.IsComObject(MyBooks) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(MyBooks)
             mExcelApp.Quit()
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(mExcelApp)
+            If System.Runtime.InteropServices.Marshal.IsComObject(mExcelApp) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(mExcelApp)
             MySheet = Nothing
             MySheets = Nothing
             ' Sleep and a timed Join on the current thread each wait 1000 ms, so the caller waits

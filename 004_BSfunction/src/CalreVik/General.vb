@@ -31,7 +31,7 @@ Public Class General
 
         ProgID = "CSi.SAP2000.API"
 
-        SapObject = GetObject(, ProgID)
+        SapObject = CreateObject(ProgID) ' GetObject(, ProgID) cannot attach under Mono; the ProgID class gives the running model
 
         If SapObject Is Nothing Then
             MsgBox("错误：SAP2000没有打开!")

@@ -29,8 +29,8 @@ Public Class [Structure]
             Dim downs As New List(Of Node)
             For Each j In TotalElementList(i)
                 If j.FemType = 6 Then
-                    downs.Add(j.Ni) '柱梁墙板单元通用上下点的方法赋予与构件有关的link方向
-                    ups.Add(j.Nj)
+                    downs.Add(j.Node1) '柱梁墙板单元通用上下点的方法赋予与构件有关的link方向
+                    ups.Add(j.Node2)
                 End If
             Next
             JCList.Add(bsfdm.Node.UniqueByXYZ(downs))

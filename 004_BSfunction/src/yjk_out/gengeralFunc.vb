@@ -28,9 +28,9 @@ Public Class wzqObject
     ''' report must be saved in that code page for the Chinese headings to match. A missing file
     ''' leaves wzqtext as Nothing rather than throwing.
     ''' </summary>
-    Public Sub get_wzqtxt()
+    Public Sub get_wzqtxt() Implements IcheckFlag.get_txt
         Dim a As String = _yjkpath & ".OUT\wzq.out"
-        If _bsf.IsFileExist(a) Then
+        If InspectFileExist(a) Then
 
             Dim text() As String = System.IO.File.ReadAllLines(a, System.Text.Encoding.Default)
             wzqtext = text
@@ -70,7 +70,7 @@ Public Class wzqObject
     Public Sub get_MassPaticipateInfo(ByRef XInf As String, ByRef YInf As String)
 
         Dim faText = wzqtext
-        Dim a0 = _bsf.txtQuery(faText, "振型号")
+        Dim a0 = _bsf.gengeralFunc.txtQuery(faText, "振型号")
         Dim faText1 = faText(a0 - 4).Split("X")(0)
         XInf = Regex.Match(faText1, "\((.*?)\%\)").Groups(1).Value
         Dim faText2 = faText(a0 - 3).Split("Y")(0)
@@ -98,10 +98,10 @@ Public Class wzqObject
     ''' only those containing "  1 ".
     ''' </summary>
     Public Sub get_Period(ByRef zq As List(Of String), ByRef pdxs As List(Of String), nzxs As List(Of String))
-        Dim l1 = _bsf.txtQuery(wzqtext, "振型  编号 周期(秒)   平动系数 ( X+Y )  扭转系数  层编号  侧向刚度比  前三振型的   规定水平力作用下")
-        Dim l2 = _bsf.txtQuery(wzqtext, "规定的水平地震力作用下的楼层地震剪力")
+        Dim l1 = _bsf.gengeralFunc.txtQuery(wzqtext, "振型  编号 周期(秒)   平动系数 ( X+Y )  扭转系数  层编号  侧向刚度比  前三振型的   规定水平力作用下")
+        Dim l2 = _bsf.gengeralFunc.txtQuery(wzqtext, "规定的水平地震力作用下的楼层地震剪力")
         Dim l3 = wzqtext.ToList().GetRange(l1, l2 - l1)
-        l3 = _bsf.txtqueryall(l3.ToArray, "  1 ")
+        l3 = _bsf.gengeralFunc.txtqueryall(l3.ToArray, "  1 ")
         zq = New List(Of String)
         pdxs = New List(Of String)
         nzxs = New List(Of String)
@@ -126,11 +126,11 @@ Public Class wzqObject
     Public Sub get_JZB_X(ByRef oFlr As List(Of String), ByRef oJzbx As List(Of String), ByRef odzjlx As List(Of String), ByRef oMx As List(Of String), ByRef FlrdeltaF As List(Of String))
 
 
-        Dim s1 = _bsf.txtqueryall(wzqtext, "指定X-Z平面内的楼层最小抗剪承载力比")(0)
-        Dim s2 = _bsf.txtqueryall(wzqtext, "指定X-Z平面内的楼层最小抗剪承载力比")(1)
-        Dim s = _bsf.GenList(s2 - s1 - 1, "1")
+        Dim s1 = _bsf.gengeralFunc.txtqueryall(wzqtext, "指定X-Z平面内的楼层最小抗剪承载力比")(0)
+        Dim s2 = _bsf.gengeralFunc.txtqueryall(wzqtext, "指定X-Z平面内的楼层最小抗剪承载力比")(1)
+        Dim s = _bsf.gengeralFunc.GenList(s2 - s1 - 1, "1")
 
-        Dim s3 = _bsf.GetRepeatIndex(s.Select(Function(x) Integer.Parse(x)).ToArray)
+        Dim s3 = _bsf.gengeralFunc.GetRepeatIndex(s.Select(Function(x) Integer.Parse(x)).ToArray)
 
         Dim yj() As String = {}
         Dim oJzbyj() As String = {}
@@ -138,7 +138,7 @@ Public Class wzqObject
         Dim oMyj() As String = {}
         Dim FlrdeltaFj() As String = {}
         For i = 0 To s3.Count - 1
-            Dim l1 = _bsf.txtqueryall(wzqtext.Skip(s1 + 3).Take(s3(i) + 3 - 1).ToArray, "X-Z")
+            Dim l1 = _bsf.gengeralFunc.txtqueryall(wzqtext.Skip(s1 + 3).Take(s3(i) + 3 - 1).ToArray, "X-Z")
             Dim f1 As String() = _bsf.gengeralFunc.txtRemoveNull(l1)
 
             ' ReDim Preserve raises the upper bound to Length + f1.Count - 1, so the array grows
@@ -147,24 +147,24 @@ Public Class wzqObject
             ReDim Preserve yj(yj.Length + f1.Count - 1)
             f1.CopyTo(yj, yj.Length - f1.Count)
 
-            Dim g1 = _bsf.txtqueryall(wzqtext.Skip(s1 + 4).Take(s3(i) + 4 - 1).ToArray, "X-Z")
+            Dim g1 = _bsf.gengeralFunc.txtqueryall(wzqtext.Skip(s1 + 4).Take(s3(i) + 4 - 1).ToArray, "X-Z")
             Dim t2 = _bsf.gengeralFunc.txtRemoveNull(g1)
             ' All five arrays grow by f1.Count, not by their own filtered counts, which keeps the
             ' five output lists the same length and row-aligned.
             ReDim Preserve oJzbyj(oJzbyj.Length + f1.Count - 1)
             t2.CopyTo(oJzbyj, oJzbyj.Length - f1.Count)
 
-            Dim g2 = _bsf.txtqueryall(wzqtext.Skip(s1 + 5).Take(s3(i) + 4).ToArray, "X-Z")
+            Dim g2 = _bsf.gengeralFunc.txtqueryall(wzqtext.Skip(s1 + 5).Take(s3(i) + 4).ToArray, "X-Z")
             Dim t3 = _bsf.gengeralFunc.txtRemoveNull(g2)
             ReDim Preserve odzjlyj(odzjlyj.Length + f1.Count - 1)
             t3.CopyTo(odzjlyj, odzjlyj.Length - f1.Count)
 
-            Dim g4 = _bsf.txtqueryall(wzqtext.Skip(s1 + 6).Take(s3(i) + 4).ToArray, "X-Z")
+            Dim g4 = _bsf.gengeralFunc.txtqueryall(wzqtext.Skip(s1 + 6).Take(s3(i) + 4).ToArray, "X-Z")
             Dim t5 = _bsf.gengeralFunc.txtRemoveNull(g4)
             ReDim Preserve oMyj(oMyj.Length + f1.Count - 1)
             t5.CopyTo(oMyj, oMyj.Length - f1.Count)
 
-            Dim g5 = _bsf.txtqueryall(wzqtext.Skip(s1 + 7).Take(s3(i) + 4).ToArray, "X-Z")
+            Dim g5 = _bsf.gengeralFunc.txtqueryall(wzqtext.Skip(s1 + 7).Take(s3(i) + 4).ToArray, "X-Z")
             Dim t6 = _bsf.gengeralFunc.txtRemoveNull(g5)
             ReDim Preserve FlrdeltaFj(FlrdeltaFj.Length + f1.Count - 1)
             t6.CopyTo(FlrdeltaFj, FlrdeltaFj.Length - f1.Count)
@@ -181,11 +181,11 @@ Public Class wzqObject
     ''' parallel-array accumulation.
     ''' </summary>
     Public Sub get_JZB_Y(ByRef oFlr As List(Of String), ByRef oJzby As List(Of String), ByRef odzjly As List(Of String), ByRef oMy As List(Of String), ByRef FlrdeltaF As List(Of String))
-        Dim s1 = _bsf.txtqueryall(wzqtext, "指定Y-Z平面内的楼层最小抗剪承载力比")(0)
-        Dim s2 = _bsf.txtqueryall(wzqtext, "指定Y-Z平面内的楼层最小抗剪承载力比")(1)
-        Dim s = _bsf.GenList(s2 - s1 - 1, "1")
+        Dim s1 = _bsf.gengeralFunc.txtqueryall(wzqtext, "指定Y-Z平面内的楼层最小抗剪承载力比")(0)
+        Dim s2 = _bsf.gengeralFunc.txtqueryall(wzqtext, "指定Y-Z平面内的楼层最小抗剪承载力比")(1)
+        Dim s = _bsf.gengeralFunc.GenList(s2 - s1 - 1, "1")
 
-        Dim s3 = _bsf.GetRepeatIndex(s.Select(Function(x) Integer.Parse(x)).ToArray)
+        Dim s3 = _bsf.gengeralFunc.GetRepeatIndex(s.Select(Function(x) Integer.Parse(x)).ToArray)
 
         Dim yj() As String = {}
         Dim oJzbyj() As String = {}
@@ -193,28 +193,28 @@ Public Class wzqObject
         Dim oMyj() As String = {}
         Dim FlrdeltaFj() As String = {}
         For i = 0 To s3.Count - 1
-            Dim l1 = _bsf.txtqueryall(wzqtext.Skip(s1 + 3).Take(s3(i) + 3 - 1).ToArray, "Y-Z")
+            Dim l1 = _bsf.gengeralFunc.txtqueryall(wzqtext.Skip(s1 + 3).Take(s3(i) + 3 - 1).ToArray, "Y-Z")
             Dim f1 As String() = _bsf.gengeralFunc.txtRemoveNull(l1)
 
             ReDim Preserve yj(yj.Length + f1.Count - 1)
             f1.CopyTo(yj, yj.Length - f1.Count)
 
-            Dim g = _bsf.txtqueryall(wzqtext.Skip(s1 + 4).Take(s3(i) + 4 - 1).ToArray, "Y-Z")
+            Dim g = _bsf.gengeralFunc.txtqueryall(wzqtext.Skip(s1 + 4).Take(s3(i) + 4 - 1).ToArray, "Y-Z")
             Dim t2 = _bsf.gengeralFunc.txtRemoveNull(g)
             ReDim Preserve oJzbyj(oJzbyj.Length + f1.Count - 1)
             t2.CopyTo(oJzbyj, oJzbyj.Length - f1.Count)
 
-            Dim g2 = _bsf.txtqueryall(wzqtext.Skip(s1 + 5).Take(s3(i) + 4).ToArray, "Y-Z")
+            Dim g2 = _bsf.gengeralFunc.txtqueryall(wzqtext.Skip(s1 + 5).Take(s3(i) + 4).ToArray, "Y-Z")
             Dim t3 = _bsf.gengeralFunc.txtRemoveNull(g2)
             ReDim Preserve odzjlyj(odzjlyj.Length + f1.Count - 1)
             t3.CopyTo(odzjlyj, odzjlyj.Length - f1.Count)
 
-            Dim g4 = _bsf.txtqueryall(wzqtext.Skip(s1 + 6).Take(s3(i) + 4).ToArray, "Y-Z")
+            Dim g4 = _bsf.gengeralFunc.txtqueryall(wzqtext.Skip(s1 + 6).Take(s3(i) + 4).ToArray, "Y-Z")
             Dim t5 = _bsf.gengeralFunc.txtRemoveNull(g4)
             ReDim Preserve oMyj(oMyj.Length + f1.Count - 1)
             t5.CopyTo(oMyj, oMyj.Length - f1.Count)
 
-            Dim g5 = _bsf.txtqueryall(wzqtext.Skip(s1 + 7).Take(s3(i) + 4).ToArray, "Y-Z")
+            Dim g5 = _bsf.gengeralFunc.txtqueryall(wzqtext.Skip(s1 + 7).Take(s3(i) + 4).ToArray, "Y-Z")
             Dim t6 = _bsf.gengeralFunc.txtRemoveNull(g5)
             ReDim Preserve FlrdeltaFj(FlrdeltaFj.Length + f1.Count - 1)
             t6.CopyTo(FlrdeltaFj, FlrdeltaFj.Length - f1.Count)
@@ -340,7 +340,7 @@ Public Class gengeralFunc
         Dim ct1 As Integer
         If deltanumber > 0 Then
             Dim faList As New List(Of String)
-            Dim max = _bsf.stringlistgetmax(a)
+            Dim max = stringlistgetmax(a)
             While ct1 <= deltanumber
                 faList.Add((max + ct1).ToString())
                 ct1 = ct1 + 1
@@ -679,7 +679,7 @@ Public Class gengeralFunc
     Public Function txtRemoveNull(text As String())
         Dim fa = New List(Of String)
         For Each item In text
-            If _bsf.SpaceCleanall(item) = "" Then
+            If SpaceCleanall(item) = "" Then
 
             Else
                 fa.Add(item)
@@ -775,7 +775,7 @@ Public Class gengeralFunc
         For Each item In targetflr
             Dim index = flr.FindIndex(Function(x) x = item)
             If index = -1 Then
-                Dim index1 = _bsf.listIndex(targetflr, item)
+                Dim index1 = targetflr.IndexOf(item)
                 indexlist.Add(index1)
             End If
         Next
@@ -958,7 +958,7 @@ Public Class 基础工程量Object
 
         Dim text() As String = System.IO.File.ReadAllLines(_outpath, System.Text.Encoding.Default)
         Dim txtlist = text.ToList
-        Dim s2 = IndexArray.getallIndex(txtlist, "汇总信息")
+        Dim s2 = New BSfunction.ListObject().AllIndexof(txtlist, "汇总信息")
         Dim s3 = txtlist.GetRange(s2(0), s2(1) - s2(0))
 
         outtxt = s3.ToArray

@@ -9,9 +9,9 @@ using System.Collections.Generic;
 using Rhino.Geometry;
 using APIData;
 using DataFuncApplication;
-using IxviRenLib.YJK.API;
-using IxviRenLib.mGrasshopper;
-using IxviRenLib.Extension;
+using TigerKinLib.YJK.API;
+using TigerKinLib.mGrasshopper;
+using TigerKinLib.Extension;
 
 
 namespace NortaFen.Component.IxvirenYJK

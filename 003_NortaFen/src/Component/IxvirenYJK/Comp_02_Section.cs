@@ -6,10 +6,10 @@ using Grasshopper;
 using Grasshopper.Kernel;
 using Rhino.Geometry;
 
-using IxviRenLib.Extension;
-using IxviRenLib.mGrasshopper;
-using IxviRenLib.YJK.API;
-using IxviRenLib.YJK.Entity;
+using TigerKinLib.Extension;
+using TigerKinLib.mGrasshopper;
+using TigerKinLib.YJK.API;
+using TigerKinLib.YJK.Entity;
 using APIData;
 using DataFuncApplication;
 

@@ -13,7 +13,7 @@ using GH_IO.Serialization;
 using Grasshopper.Kernel;
 using Grasshopper.Kernel.Parameters;
 using System.Drawing;
-using IxviRenLib.Entity.Wrapper.FoundationWrapper;
+using TigerKinLib.Entity.Wrapper.FoundationWrapper;
 
 namespace NortaFen.Component.IxvirenYJK;
 

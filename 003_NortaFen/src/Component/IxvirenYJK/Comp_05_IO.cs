@@ -16,18 +16,18 @@ using DataFuncApplication;
 using Grasshopper.Kernel;
 using Grasshopper.Kernel.Types;
 using Rhino.Geometry;
-using IxviRenLib.CSIGHComp.Wrapper.ObjectModel;
-using IxviRenLib.Entity.Wrapper.FoundationWrapper;
-using IxviRenLib.Entity.WrapperForGh;
-using IxviRenLib.Entity.YJKPost;
-using IxviRenLib.Extension;
-using IxviRenLib.Geometry.mExtension;
-using IxviRenLib.mGrasshopper.Interface;
-using IxviRenLib.YJK.API;
-using IxviRenLib.YJK.API.Wrap;
-using IxvirenLib.Geometry;
-using IxvirenLib.Geometry.mExtension;
-using IxvirenLib.StructureSoftWare.YJK;
+using TigerKinLib.CSIGHComp.Wrapper.ObjectModel;
+using TigerKinLib.Entity.Wrapper.FoundationWrapper;
+using TigerKinLib.Entity.WrapperForGh;
+using TigerKinLib.Entity.YJKPost;
+using TigerKinLib.Extension;
+using TigerKinLib.Geometry.mExtension;
+using TigerKinLib.mGrasshopper.Interface;
+using TigerKinLib.YJK.API;
+using TigerKinLib.YJK.API.Wrap;
+using TigerKinLib.Geometry;
+using TigerKinLib.Geometry.mExtension;
+using TigerKinLib.StructureSoftWare.YJK;
 
 namespace NortaFen.Component.IxvirenYJK;
 
@@ -456,9 +456,9 @@ public static class Comp_05_IO
         if (stroyName.HasGot)
         {
             isolator.Value.ETABS_Story = (string)stroyName;
-            if (IxviRenLib.CSI.ETABS.eGeneral.linkSuccess)
+            if (TigerKinLib.CSI.ETABS.eGeneral.linkSuccess)
             {
-                var sapModel= IxviRenLib.CSI.ETABS.eGeneral.SapModel;
+                var sapModel= TigerKinLib.CSI.ETABS.eGeneral.SapModel;
                 // Units are set to kN, mm and Celsius before writing, so the isolator's values are
                 // read in those units.
                 sapModel.SetPresentUnits(ETABSv1.eUnits.kN_mm_C);
@@ -476,9 +476,9 @@ public static class Comp_05_IO
             // The curve's start and end Z become the two elevations stored in Sap_Z before the
             // isolator is written to the SAP2000 model.
             isolator.Value.Sap_Z = new double[2] { curve.Value.PointAtStart.Z, curve.Value.PointAtEnd.Z };
-            if (IxviRenLib.CSI.ETABS.eGeneral.linkSuccess)
+            if (TigerKinLib.CSI.ETABS.eGeneral.linkSuccess)
             {
-                var sapModel = IxviRenLib.CSI.SAP2000.General.SapModel;
+                var sapModel = TigerKinLib.CSI.SAP2000.General.SapModel;
                 sapModel.SetPresentUnits(SAP2000v1.eUnits.kN_mm_C);
                 isolator.Value.ToSAP(sapModel);
                 return true;

@@ -163,8 +163,8 @@ namespace NortaFen.Component.IxvirenYJK
             // The index on each read must match the registration order above. The model data is
             // read into a local because that same variable is passed by ref and then written back.
             DataFuncApplication.DataFunc df = (DataFuncApplication.DataFunc)ActiveObjectHelper.GetDataItem<DataFuncApplication.DataFunc>(DA, 0);
-            IxviRenLib.YJK.API.tgkYJKElementKind element_kind2 = (IxviRenLib.YJK.API.tgkYJKElementKind)ActiveObjectHelper.GetDataItem<IxviRenLib.YJK.API.tgkYJKElementKind>(DA, 1);
-            IxviRenLib.YJK.API.tgjkYJKLoadType load_kind3 = (IxviRenLib.YJK.API.tgjkYJKLoadType)ActiveObjectHelper.GetDataItem<IxviRenLib.YJK.API.tgjkYJKLoadType>(DA, 2);
+            TigerKinLib.YJK.API.tgkYJKElementKind element_kind2 = (TigerKinLib.YJK.API.tgkYJKElementKind)ActiveObjectHelper.GetDataItem<TigerKinLib.YJK.API.tgkYJKElementKind>(DA, 1);
+            TigerKinLib.YJK.API.tgjkYJKLoadType load_kind3 = (TigerKinLib.YJK.API.tgjkYJKLoadType)ActiveObjectHelper.GetDataItem<TigerKinLib.YJK.API.tgjkYJKLoadType>(DA, 2);
             List<double> values4 = (List<double>)ActiveObjectHelper.GetDataList<double>(DA, 3);
             // DefGeneralLoad receives df by reference, so it can change or replace it. Its return
             // value is the load section sent to output 1.

@@ -14,7 +14,7 @@ using GH_IO.Serialization;
 using Grasshopper.Kernel;
 using Grasshopper.Kernel.Parameters;
 using Rhino.Geometry;
-using IxviRenLib.Entity.YJKPost;
+using TigerKinLib.Entity.YJKPost;
 
 namespace NortaFen.Component.IxvirenYJK
 {

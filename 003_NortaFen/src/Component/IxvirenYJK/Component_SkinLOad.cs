@@ -11,7 +11,7 @@ using Grasshopper.Kernel;
 using Grasshopper.Kernel.Parameters;
 using System;
 using System.Drawing;
-using IxviRenLib.mGrasshopper;
+using TigerKinLib.mGrasshopper;
 
 namespace NortaFen.Component.IxvirenYJK
 {

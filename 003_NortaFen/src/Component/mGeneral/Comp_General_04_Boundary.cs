@@ -5,10 +5,10 @@
 using System.Collections.Generic;
 using System.Linq;
 using Rhino.Geometry;
-using IxviRenLib.Extension;
-using IxvirenLib.Geometry.mExtension;
-using IxviRenLib.mGrasshopper;
-using IxvirenLib.TgkEntity.Define.Support;
+using TigerKinLib.Extension;
+using TigerKinLib.Geometry.mExtension;
+using TigerKinLib.mGrasshopper;
+using TigerKinLib.TgkEntity.Define.Support;
 
 namespace NortaFen.Component.mGeneral
 {

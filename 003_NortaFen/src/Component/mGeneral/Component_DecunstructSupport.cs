@@ -11,7 +11,7 @@ using ArchiToolkit.Grasshopper;
 using Grasshopper.Kernel;
 using Grasshopper.Kernel.Parameters;
 using Rhino.Geometry;
-using TigerkinLib.TgkEntity.Define.Support;
+using TigerKinLib.TgkEntity.Define.Support;
 using NortaFen.mGeneral;
 
 namespace NortaFen.Component.mGeneral

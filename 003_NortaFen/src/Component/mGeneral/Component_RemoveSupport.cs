@@ -9,7 +9,7 @@ using ArchiToolkit.Grasshopper;
 using Grasshopper.Kernel;
 using Grasshopper.Kernel.Parameters;
 using Rhino.Geometry;
-using TigerkinLib.TgkEntity.Define.Support;
+using TigerKinLib.TgkEntity.Define.Support;
 using TigerKinLib.mGrasshopper;
 using NortaFen.mGeneral;
 

@@ -12,8 +12,8 @@ using System.Threading.Tasks;
 using TigerKinLib.MIDAS.API;
 using TigerKinLib.RhinoFunc;
 using TigerKinLib.mGrasshopper;
-using TigerkinLib.Models.Structure.Define.Load;
-using TigerkinLib.TgkEntity.Define.Function;
+using TigerKinLib.Models.Structure.Define.Load;
+using TigerKinLib.TgkEntity.Define.Function;
 using static TigerKinLib.MIDAS.API.mdsTHFunction;
 using static TigerKinLib.MIDAS.API.NodalDynamic.ITEM;
 

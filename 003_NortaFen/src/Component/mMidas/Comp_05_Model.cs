@@ -13,7 +13,7 @@ using System.Linq;
 using Grasshopper.Kernel;
 using Rhino.Geometry;
 using Grasshopper.Kernel.Types;
-using TigerkinLib.Geometry.mExtension;
+using TigerKinLib.Geometry.mExtension;
 using TigerKinLib.Geometry.mExtension;
 using TigerKinLib.MIDAS.API;
 using TigerKinLib;

@@ -13,7 +13,7 @@ using Grasshopper.Kernel.Data;
 using Grasshopper.Kernel.Parameters;
 using Grasshopper.Kernel.Types;
 
-using IxviRenLib.MIDAS.API;
+using TigerKinLib.MIDAS.API;
 
 namespace NortaFen.Component.mMidas;
 

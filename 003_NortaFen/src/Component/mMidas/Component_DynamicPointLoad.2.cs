@@ -46,8 +46,8 @@ public sealed partial class Component_DynamicPointLoad : GH_Component
     protected override void SolveInstance(IGH_DataAccess DA)
     {
         var point = ActiveObjectHelper.GetDataItem<Point3d>(DA, 0);
-        var loadcase = (TigerkinLib.Models.Structure.Define.Load.tgkLoadCaseModalLinearTimeHistory)ActiveObjectHelper.GetDataItem<TigerkinLib.Models.Structure.Define.Load.tgkLoadCaseModalLinearTimeHistory>(DA, 1);
-        var function = (TigerkinLib.TgkEntity.Define.Function.tgkFunction_TH)ActiveObjectHelper.GetDataItem<TigerkinLib.TgkEntity.Define.Function.tgkFunction_TH>(DA, 2);
+        var loadcase = (TigerKinLib.Models.Structure.Define.Load.tgkLoadCaseModalLinearTimeHistory)ActiveObjectHelper.GetDataItem<TigerKinLib.Models.Structure.Define.Load.tgkLoadCaseModalLinearTimeHistory>(DA, 1);
+        var function = (TigerKinLib.TgkEntity.Define.Function.tgkFunction_TH)ActiveObjectHelper.GetDataItem<TigerKinLib.TgkEntity.Define.Function.tgkFunction_TH>(DA, 2);
         var direction = ActiveObjectHelper.GetDataItem<Vector3d>(DA, 3);
         var result = Comp_01_Load.DynamicPointLoad(point, loadcase, function, direction);
         ActiveObjectHelper.SetDataItem(DA, 0, result);

@@ -3,7 +3,7 @@ using System.CodeDom.Compiler;
 using System.Diagnostics;
 using System.Threading.Tasks;
 using Rhino.Geometry;
-using IxviRenLib.MIDAS;
+using TigerKinLib.MIDAS;
 using ArchiToolkit.Grasshopper;
 using Grasshopper.Kernel;
 using Grasshopper.Kernel.Parameters;
@@ -191,14 +191,14 @@ namespace NortaFen.Component.mMidas
             if (InPreSolve)
             {
                 bool runit = ActiveObjectHelper.GetDataItem<bool>(DA, 0);
-                IxviRenLib.MIDAS.API.MRequest key = ActiveObjectHelper.GetDataItem<IxviRenLib.MIDAS.API.MRequest>(DA, 1);
+                TigerKinLib.MIDAS.API.MRequest key = ActiveObjectHelper.GetDataItem<TigerKinLib.MIDAS.API.MRequest>(DA, 1);
                 TaskList.Add(Compute(runit, key));
                 return;
             }
             if (!GetSolveResults(DA, out results))
             {
                 bool runit = ActiveObjectHelper.GetDataItem<bool>(DA, 0);
-                IxviRenLib.MIDAS.API.MRequest key = ActiveObjectHelper.GetDataItem<IxviRenLib.MIDAS.API.MRequest>(DA, 1);
+                TigerKinLib.MIDAS.API.MRequest key = ActiveObjectHelper.GetDataItem<TigerKinLib.MIDAS.API.MRequest>(DA, 1);
                 Task<TaskResult> task = Compute(runit, key);
                 results = task.Result;
             }
@@ -244,7 +244,7 @@ namespace NortaFen.Component.mMidas
         /// </summary>
         [GeneratedCode("ArchiToolkit.Grasshopper.SourceGenerator.MethodGenerator", "0.9.15.1")]
         [DebuggerNonUserCode]
-        private Task<TaskResult> Compute(bool runit, IxviRenLib.MIDAS.API.MRequest key)
+        private Task<TaskResult> Compute(bool runit, TigerKinLib.MIDAS.API.MRequest key)
         {
             return Task.Run(async () =>
             {
@@ -258,6 +258,6 @@ namespace NortaFen.Component.mMidas
         /// </summary>
         [GeneratedCode("ArchiToolkit.Grasshopper.SourceGenerator.MethodGenerator", "0.9.15.1")]
         [DebuggerNonUserCode]
-        public readonly record struct TaskResult(IxviRenLib.MIDAS.API.MRequest key, System.Collections.Generic.List<int> node_tags, System.Collections.Generic.List<Rhino.Geometry.Point3d> points, System.Collections.Generic.List<int> beam_tags, System.Collections.Generic.List<int> beam_secid, System.Collections.Generic.List<int> beam_matid, System.Collections.Generic.List<Rhino.Geometry.Curve> beam_cvs, System.Collections.Generic.List<int> truss_tags, System.Collections.Generic.List<int> truss_secid, System.Collections.Generic.List<int> truss_matid, System.Collections.Generic.List<Rhino.Geometry.Curve> truss_cvs, System.Collections.Generic.List<int> area_tags, System.Collections.Generic.List<int> area_secid, System.Collections.Generic.List<int> area_matid, System.Collections.Generic.List<Rhino.Geometry.Mesh> mshs);
+        public readonly record struct TaskResult(TigerKinLib.MIDAS.API.MRequest key, System.Collections.Generic.List<int> node_tags, System.Collections.Generic.List<Rhino.Geometry.Point3d> points, System.Collections.Generic.List<int> beam_tags, System.Collections.Generic.List<int> beam_secid, System.Collections.Generic.List<int> beam_matid, System.Collections.Generic.List<Rhino.Geometry.Curve> beam_cvs, System.Collections.Generic.List<int> truss_tags, System.Collections.Generic.List<int> truss_secid, System.Collections.Generic.List<int> truss_matid, System.Collections.Generic.List<Rhino.Geometry.Curve> truss_cvs, System.Collections.Generic.List<int> area_tags, System.Collections.Generic.List<int> area_secid, System.Collections.Generic.List<int> area_matid, System.Collections.Generic.List<Rhino.Geometry.Mesh> mshs);
     }
 }

@@ -1,5 +1,5 @@
 using Rhino.Geometry;
-using IxviRenLib.MIDAS;
+using TigerKinLib.MIDAS;
 using ArchiToolkit.Grasshopper;
 using Grasshopper.Kernel;
 

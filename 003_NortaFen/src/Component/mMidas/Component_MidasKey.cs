@@ -4,7 +4,7 @@ global using System;
 global using System.Collections.Generic;
 global using System.Linq;
 global using System.Threading.Tasks;
-global using IxviRenLib.MIDAS.API;
+global using TigerKinLib.MIDAS.API;
 using System.CodeDom.Compiler;
 using System.Diagnostics;
 using System.Drawing;
@@ -124,7 +124,7 @@ public sealed partial class Component_MidasKey : GH_TaskCapableComponent<Compone
     (
         async () =>
         {
-            IxviRenLib.MIDAS.API.MRequest mapikey;
+            TigerKinLib.MIDAS.API.MRequest mapikey;
             var result = await Comp_00_General.MidasKey(url, key, out mapikey);
             return new TaskResult(mapikey, result);
         }, 
@@ -133,5 +133,5 @@ public sealed partial class Component_MidasKey : GH_TaskCapableComponent<Compone
 
     [GeneratedCode("ArchiToolkit.Grasshopper.SourceGenerator.MethodGenerator", "0.9.15.1")]
     [DebuggerNonUserCode]
-    public readonly record struct TaskResult(IxviRenLib.MIDAS.API.MRequest mapikey, bool result);
+    public readonly record struct TaskResult(TigerKinLib.MIDAS.API.MRequest mapikey, bool result);
 }

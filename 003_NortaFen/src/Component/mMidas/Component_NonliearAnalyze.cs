@@ -11,8 +11,8 @@ using System.Threading.Tasks;
 using ArchiToolkit.Grasshopper;
 using Grasshopper.Kernel;
 using Grasshopper.Kernel.Parameters;
-using IxviRenLib.MIDAS.API;
-using IxviRenLib.MIDAS.API.Analysis;
+using TigerKinLib.MIDAS.API;
+using TigerKinLib.MIDAS.API.Analysis;
 
 namespace NortaFen.Component.mMidas
 {
@@ -138,8 +138,8 @@ namespace NortaFen.Component.mMidas
         private Task<TaskResult> Compute(
             bool runit,
             MRequest key,
-            IxviRenLib.MIDAS.API.Analysis.mds_NLCT.NonlinearType nonlinearType,
-            IxviRenLib.MIDAS.API.Analysis.mds_NLCT.IterationMethod iterationMethod,
+            TigerKinLib.MIDAS.API.Analysis.mds_NLCT.NonlinearType nonlinearType,
+            TigerKinLib.MIDAS.API.Analysis.mds_NLCT.IterationMethod iterationMethod,
             double energynorm,
             double displnorm,
             double forcenorm,

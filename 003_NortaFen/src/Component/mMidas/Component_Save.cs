@@ -4,7 +4,7 @@ global using System;
 global using System.Collections.Generic;
 global using System.Linq;
 global using System.Threading.Tasks;
-global using IxviRenLib.MIDAS.API;
+global using TigerKinLib.MIDAS.API;
 using System.CodeDom.Compiler;
 using System.Diagnostics;
 using System.Drawing;
@@ -79,7 +79,7 @@ public sealed partial class Component_Save : GH_TaskCapableComponent<Component_S
         {
             #region Collect
             var runitValue = (bool)DA.GetDataItem<bool>(0);
-            var mapikeyValue = (IxviRenLib.MIDAS.API.MRequest)DA.GetDataItem<IxviRenLib.MIDAS.API.MRequest>(1);
+            var mapikeyValue = (TigerKinLib.MIDAS.API.MRequest)DA.GetDataItem<TigerKinLib.MIDAS.API.MRequest>(1);
             #endregion
             TaskList.Add(Compute(runitValue, mapikeyValue));
             return;
@@ -88,7 +88,7 @@ public sealed partial class Component_Save : GH_TaskCapableComponent<Component_S
         {
             #region Collect
             var runitValue = (bool)DA.GetDataItem<bool>(0);
-            var mapikeyValue = (IxviRenLib.MIDAS.API.MRequest)DA.GetDataItem<IxviRenLib.MIDAS.API.MRequest>(1);
+            var mapikeyValue = (TigerKinLib.MIDAS.API.MRequest)DA.GetDataItem<TigerKinLib.MIDAS.API.MRequest>(1);
             #endregion
             taskResult = Compute(runitValue, mapikeyValue).Result;
         }
@@ -120,7 +120,7 @@ public sealed partial class Component_Save : GH_TaskCapableComponent<Component_S
 
     [GeneratedCode("ArchiToolkit.Grasshopper.SourceGenerator.MethodGenerator", "0.9.15.1")]
     [DebuggerNonUserCode]
-    private Task<TaskResult> Compute(bool runit, IxviRenLib.MIDAS.API.MRequest mapikey) => Task.Run
+    private Task<TaskResult> Compute(bool runit, TigerKinLib.MIDAS.API.MRequest mapikey) => Task.Run
     (
         async () =>
         {
@@ -132,5 +132,5 @@ public sealed partial class Component_Save : GH_TaskCapableComponent<Component_S
 
     [GeneratedCode("ArchiToolkit.Grasshopper.SourceGenerator.MethodGenerator", "0.9.15.1")]
     [DebuggerNonUserCode]
-    public readonly record struct TaskResult(IxviRenLib.MIDAS.API.MRequest mapikey, string result);
+    public readonly record struct TaskResult(TigerKinLib.MIDAS.API.MRequest mapikey, string result);
 }

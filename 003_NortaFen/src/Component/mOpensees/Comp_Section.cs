@@ -7,11 +7,11 @@
  */
 using System.Collections.Generic;
 using TigerKinLib.RhinoFunc;
-using TigerkinLib.Entities.mEntity.mDefine.mSection.General.Frame.Special;
-using TigerkinLib.TgkEntity.Analysis.mLoadPattern;
-using TigerkinLib.TgkEntity.Define.Material;
-using TigerkinLib.TgkEntity.Enum.mEnum.mDefine.Material;
-using TigerkinLib.TgkEntity.Enum.mEnum.mLoad;
+using TigerKinLib.Entities.mEntity.mDefine.mSection.General.Frame.Special;
+using TigerKinLib.TgkEntity.Analysis.mLoadPattern;
+using TigerKinLib.TgkEntity.Define.Material;
+using TigerKinLib.TgkEntity.Enum.mEnum.mDefine.Material;
+using TigerKinLib.TgkEntity.Enum.mEnum.mLoad;
 
 namespace NortaFen.Component.mOpensees
 {

@@ -90,7 +90,7 @@ namespace NortaFen.Component.mOpensees
         [DebuggerNonUserCode]
         protected override void SolveInstance(IGH_DataAccess DA)
         {
-            var concrete01 = ActiveObjectHelper.GetDataItem<TigerkinLib.TgkEntity.Define.Material.tgkMaterial_Concrete01>(DA, 0);
+            var concrete01 = ActiveObjectHelper.GetDataItem<TigerKinLib.TgkEntity.Define.Material.tgkMaterial_Concrete01>(DA, 0);
             Comp_Section.Concrete01Decontruc(
                 concrete01,
                 out double fp,

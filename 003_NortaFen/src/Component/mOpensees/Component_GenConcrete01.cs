@@ -4,7 +4,7 @@ using Grasshopper.Kernel;
 
 using ArchiToolkit.Grasshopper;
 using Grasshopper.Kernel.Parameters;
-using IxvirenLib.TgkEntity.Define.Material;
+using TigerKinLib.TgkEntity.Define.Material;
 
 namespace NortaFen.Component.mOpensees;
 

@@ -5,7 +5,7 @@ using Grasshopper.Kernel;
 
 using ArchiToolkit.Grasshopper;
 using Grasshopper.Kernel.Parameters;
-using IxvirenLib.Entities.mEntity.mDefine.mSection.General.Frame.Special;
+using TigerKinLib.Entities.mEntity.mDefine.mSection.General.Frame.Special;
 
 namespace NortaFen.Component.mOpensees;
 

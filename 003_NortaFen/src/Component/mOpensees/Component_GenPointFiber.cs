@@ -4,8 +4,8 @@ using Grasshopper.Kernel;
 
 using ArchiToolkit.Grasshopper;
 using Grasshopper.Kernel.Parameters;
-using IxvirenLib.Entities.mEntity.mDefine.mSection.General.Frame.Special;
-using IxvirenLib.TgkEntity.Define.Material;
+using TigerKinLib.Entities.mEntity.mDefine.mSection.General.Frame.Special;
+using TigerKinLib.TgkEntity.Define.Material;
 
 namespace NortaFen.Component.mOpensees;
 

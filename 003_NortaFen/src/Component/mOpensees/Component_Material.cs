@@ -5,8 +5,8 @@ using Grasshopper.Kernel.Types;
 
 using ArchiToolkit.Grasshopper;
 
-using TigerkinLib;
-using TigerkinLib.TgkEntity.Define.Material;
+using TigerKinLib;
+using TigerKinLib.TgkEntity.Define.Material;
 
 namespace NortaFen.Component.mOpensees
 {

@@ -10,7 +10,7 @@ using System.Collections.Generic;
 using ArchiToolkit.Grasshopper;
 using TigerKinLib.CSI.Extension;
 using NortaFen.Comm;
-using TigerkinLib.Models.Structure.Define.Load;
+using TigerKinLib.Models.Structure.Define.Load;
 
 // ReSharper disable InconsistentNaming
 // ReSharper disable CompareOfFloatsByEqualityOperator

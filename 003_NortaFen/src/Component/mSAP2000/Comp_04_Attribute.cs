@@ -12,7 +12,7 @@ using System.Linq;
 using ArchiToolkit.Grasshopper;
 using TigerKinLib.CSI.Extension;
 using NortaFen.Comm;
-using TigerkinLib.Entities.mEntity.mDefine.mElement.General;
+using TigerKinLib.Entities.mEntity.mDefine.mElement.General;
 using Rhino.Geometry;
 using TigerKinLib.Geometry;
 

@@ -9,7 +9,7 @@ using Grasshopper.Kernel.Data;
 using Grasshopper.Kernel.Types;
 using System.Collections.Generic;
 using System.Linq;
-using TigerkinLib.Entities.mEntity.mSolver.FlrComfort;
+using TigerKinLib.Entities.mEntity.mSolver.FlrComfort;
 using TigerKinLib.CSI.Extension;
 
 namespace NortaFen.Component.mSAP2000

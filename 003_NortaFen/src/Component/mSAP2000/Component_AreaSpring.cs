@@ -6,7 +6,7 @@ using Grasshopper.Kernel.Types;
 using System;
 using System.CodeDom.Compiler;
 using System.Diagnostics;
-using TigerkinLib.Entities.mEntity.mDefine.mElement.General;
+using TigerKinLib.Entities.mEntity.mDefine.mElement.General;
 
 namespace NortaFen.Component.mSAP2000
 {

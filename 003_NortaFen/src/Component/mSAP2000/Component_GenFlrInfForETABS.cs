@@ -12,7 +12,7 @@ using Grasshopper.Kernel;
 using Grasshopper.Kernel.Parameters;
 using System;
 using System.Collections.Generic;
-using IxviRenLib.mGrasshopper;
+using TigerKinLib.mGrasshopper;
 
 namespace NortaFen.Component.mSAP2000
 {

@@ -135,14 +135,14 @@ namespace NortaFen.Component.mSAP2000
         {
             // Integer index 0 is requested as ExposureFromType, so the named values 1 and 2
             // registered above are what reach that type.
-            var exposureFromType = ActiveObjectHelper.GetDataItem<IxvirenLib.Models.Structure.Define.Load.tgkLoadPatternAttribute.ExposureFromType>(DA, 0);
+            var exposureFromType = ActiveObjectHelper.GetDataItem<TigerKinLib.Models.Structure.Define.Load.tgkLoadPatternAttribute.ExposureFromType>(DA, 0);
             var dirAngle= ActiveObjectHelper.GetDataItem<double>(DA, 1);
             var us = ActiveObjectHelper.GetDataItem<double>(DA, 2);
             var buildingWidth= ActiveObjectHelper.GetDataItem<double>(DA, 3);
             var wzero = ActiveObjectHelper.GetDataItem<double>(DA, 4);
-            var rt= ActiveObjectHelper.GetDataItem<IxvirenLib.Models.Structure.Define.Load.tgkLoadPatternAttribute.RtTpye>(DA, 5);
-            var phiZOpt = ActiveObjectHelper.GetDataItem<IxvirenLib.Models.Structure.Define.Load.tgkLoadPatternAttribute.PhiZOptTpye>(DA, 6);
-            var t1Opt = ActiveObjectHelper.GetDataItem<IxvirenLib.Models.Structure.Define.Load.tgkLoadPatternAttribute.T1OptTpye>(DA, 7);
+            var rt= ActiveObjectHelper.GetDataItem<TigerKinLib.Models.Structure.Define.Load.tgkLoadPatternAttribute.RtTpye>(DA, 5);
+            var phiZOpt = ActiveObjectHelper.GetDataItem<TigerKinLib.Models.Structure.Define.Load.tgkLoadPatternAttribute.PhiZOptTpye>(DA, 6);
+            var t1Opt = ActiveObjectHelper.GetDataItem<TigerKinLib.Models.Structure.Define.Load.tgkLoadPatternAttribute.T1OptTpye>(DA, 7);
             var userT= ActiveObjectHelper.GetDataItem<double>(DA, 8);
             var dampRatio = ActiveObjectHelper.GetDataItem<double>(DA, 9);
             var userExposure = ActiveObjectHelper.GetDataItem<bool>(DA, 10);

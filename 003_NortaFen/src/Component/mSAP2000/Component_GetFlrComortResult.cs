@@ -57,7 +57,7 @@ namespace NortaFen.Component.mSAP2000
         [DebuggerNonUserCode]
         protected override void SolveInstance(IGH_DataAccess DA)
         {
-            Io<global::IxvirenLib.Entities.mEntity.mSolver.FlrComfort.FlrComfortSolverBase> recipe = ActiveObjectHelper.GetDataItem<global::IxvirenLib.Entities.mEntity.mSolver.FlrComfort.FlrComfortSolverBase>(DA, 0);
+            Io<global::TigerKinLib.Entities.mEntity.mSolver.FlrComfort.FlrComfortSolverBase> recipe = ActiveObjectHelper.GetDataItem<global::TigerKinLib.Entities.mEntity.mSolver.FlrComfort.FlrComfortSolverBase>(DA, 0);
             List<string> pointLabels;
             List<string> loadNames;
             Grasshopper.Kernel.Data.GH_Structure<Grasshopper.Kernel.Types.GH_Number> times;

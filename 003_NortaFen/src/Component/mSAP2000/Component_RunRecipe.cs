@@ -11,7 +11,7 @@ using Grasshopper.Kernel.Parameters;
 using System;
 using ETABSv1;
 using SAP2000v1;
-using IxvirenLib.Entities.mInterface;
+using TigerKinLib.Entities.mInterface;
 namespace NortaFen.Component.mSAP2000
 {
     /// <summary>

@@ -14,9 +14,9 @@ using Rhino.Geometry;
 using System;
 using System.Drawing;
 using GH = Grasshopper;
-using IxvirenLib.Models.Structure.Define.Load;
+using TigerKinLib.Models.Structure.Define.Load;
 
-using IxvirenLib.Toolkits;
+using TigerKinLib.Toolkits;
 
 namespace NortaFen.Component.mSAP2000
 {

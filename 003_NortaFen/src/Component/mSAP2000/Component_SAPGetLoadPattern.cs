@@ -12,8 +12,8 @@ using System;
 using System.Collections.Generic;
 using System.Drawing;
 using GH = Grasshopper;
-using IxvirenLib.Models.Structure.Define.Load;
-using IxvirenLib.Toolkits;
+using TigerKinLib.Models.Structure.Define.Load;
+using TigerKinLib.Toolkits;
 
 namespace NortaFen.Component.mSAP2000
 {

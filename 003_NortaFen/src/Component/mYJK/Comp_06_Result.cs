@@ -12,9 +12,9 @@ using Grasshopper.Kernel.Types;
 using System.Collections.Generic;
 using ArchiToolkit.Grasshopper;
 using Grasshopper.Kernel;
-using IxviRenLib;
+using TigerKinLib;
 using APIData;
-using IxviRenLib.mYJK;
+using TigerKinLib.mYJK;
 using System.Windows.Forms;
 
 namespace NortaFen.Component.mYJK
