@@ -8,7 +8,7 @@ using Grasshopper.Kernel.Types;
 
 namespace Grasshopper.Kernel.Data
 {
-    public class GH_Path : IComparable<GH_Path>
+    public partial class GH_Path : IComparable<GH_Path>
     {
         public int[] Indices { get; }
 
@@ -43,7 +43,7 @@ namespace Grasshopper.Kernel.Data
         void EnsurePath(GH_Path path);
     }
 
-    public class GH_Structure<T> : IGH_Structure, IEnumerable<T> where T : IGH_Goo
+    public partial class GH_Structure<T> : IGH_Structure, IEnumerable<T> where T : IGH_Goo
     {
         readonly List<GH_Path> paths = new List<GH_Path>();
         readonly Dictionary<GH_Path, List<T>> branches = new Dictionary<GH_Path, List<T>>();

@@ -80,7 +80,7 @@ namespace Grasshopper.Kernel
         void CollectAndSolve();
     }
 
-    public abstract class GH_DocumentObject : IGH_DocumentObject
+    public abstract partial class GH_DocumentObject : IGH_DocumentObject
     {
         public string Name { get; set; }
         public string NickName { get; set; }
@@ -95,7 +95,7 @@ namespace Grasshopper.Kernel
         public virtual bool Write(GH_IWriter writer) => true;
     }
 
-    public abstract class GH_ActiveObject : GH_DocumentObject, IGH_ActiveObject
+    public abstract partial class GH_ActiveObject : GH_DocumentObject, IGH_ActiveObject
     {
         readonly List<KeyValuePair<GH_RuntimeMessageLevel, string>> messages = new List<KeyValuePair<GH_RuntimeMessageLevel, string>>();
 
@@ -114,7 +114,7 @@ namespace Grasshopper.Kernel
         public List<IGH_Param> Output { get; } = new List<IGH_Param>();
     }
 
-    public abstract class GH_Component : GH_ActiveObject, IGH_Component
+    public abstract partial class GH_Component : GH_ActiveObject, IGH_Component
     {
         protected GH_Component(string name, string nickname, string description, string category, string subCategory)
         {
@@ -186,7 +186,7 @@ namespace Grasshopper.Kernel
             return list.Count - 1;
         }
 
-        public class GH_InputParamManager
+        public partial class GH_InputParamManager
         {
             readonly GH_Component owner;
             internal GH_InputParamManager(GH_Component owner) => this.owner = owner;
@@ -215,7 +215,7 @@ namespace Grasshopper.Kernel
             public int AddBrepParameter(string name, string nickname, string description, GH_ParamAccess access) => AddParameter(new Param_Brep(), name, nickname, description, access);
         }
 
-        public class GH_OutputParamManager
+        public partial class GH_OutputParamManager
         {
             readonly GH_Component owner;
             internal GH_OutputParamManager(GH_Component owner) => this.owner = owner;

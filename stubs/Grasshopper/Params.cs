@@ -29,7 +29,7 @@ namespace Grasshopper.Kernel
 
 namespace Grasshopper.Kernel.Parameters
 {
-    public abstract class GH_Param<T> : GH_ActiveObject, IGH_Param where T : class, IGH_Goo
+    public abstract partial class GH_Param<T> : GH_ActiveObject, IGH_Param where T : class, IGH_Goo
     {
         readonly GH_Structure<T> volatileData = new GH_Structure<T>();
 

@@ -3,7 +3,7 @@ using Rhino.Geometry;
 namespace TigerKinLib.Geometry
 {
     /// <summary>The library's own point, so that its models do not depend on Rhino.</summary>
-    public class TPoint3d
+    public partial class TPoint3d
     {
         public TPoint3d(double x, double y, double z)
         {
@@ -25,7 +25,7 @@ namespace TigerKinLib.RhinoFunc
     using TigerKinLib.Geometry;
 
     /// <summary>Conversions between Rhino geometry and the library's own.</summary>
-    public static class RhinoConvert
+    public static partial class RhinoConvert
     {
         public static TPoint3d ToTigerkin(this Point3d point) => new TPoint3d(point.X, point.Y, point.Z);
     }

@@ -111,7 +111,7 @@ namespace TigerKinLib.mGrasshopper
     }
 
     /// <summary>The structural model that the analysis components work on.</summary>
-    public class tgkModelAssembly
+    public partial class tgkModelAssembly
     {
     }
 }
