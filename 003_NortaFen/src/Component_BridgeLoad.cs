@@ -46,10 +46,10 @@ namespace NortaFen
             pManager.AddNumberParameter(ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.fL.Name"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.fL.Nickname"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.fL.Description"), GH_ParamAccess.item, IxvirenForGH_Load.freq);
             pManager.AddNumberParameter(ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad._area.Name"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad._area.Nickname"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad._area.Description"), GH_ParamAccess.item,IxvirenForGH_Load.marea);
             pManager.AddNumberParameter(ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad._damping.Name"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad._damping.Nickname"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad._damping.Description"), GH_ParamAccess.item,IxvirenForGH_Load._damp);
-            // The callback attaches the named values as the integer parameter is created. The
+            // The named values are attached to the integer parameter just created. The
             // default TigerkinForGH_Load.mtype is read back as ComfortHelper.rhythmicType at index
             // 4.
-            pManager.AddIntegerParameter(ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.type.Name"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.type.Nickname"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.type.Description"), GH_ParamAccess.item, IxvirenForGH_Load.mtype, (parameter) =>
+            var parameter = (Param_Integer)pManager[pManager.AddIntegerParameter(ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.type.Name"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.type.Nickname"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.type.Description"), GH_ParamAccess.item, (int)IxvirenForGH_Load.mtype)];
             {
                 // Each menu entry stores the enum's integer value through the cast, so the order
                 // of these four lines does not matter, but the enum's values do.
@@ -57,7 +57,7 @@ namespace NortaFen
                 parameter.AddNamedValue(ArchiToolkitResources.Get("TigerKinLib.StructureAnalyze.SlabComfort.Service.ComfortHelper.rhythmicType.看台活动"), (int)ComfortHelper.rhythmicType.看台活动);
                 parameter.AddNamedValue(ArchiToolkitResources.Get("TigerKinLib.StructureAnalyze.SlabComfort.Service.ComfortHelper.rhythmicType.看台活动无固定位"), (int)ComfortHelper.rhythmicType.看台活动无固定位);
                 parameter.AddNamedValue(ArchiToolkitResources.Get("TigerKinLib.StructureAnalyze.SlabComfort.Service.ComfortHelper.rhythmicType.健身操"), (int)ComfortHelper.rhythmicType.健身操);
-            });
+            }
             // deltaT and timeSpan become the sixth and seventh arguments of BridgeLoad. This
             // method applies no range check, so zero or negative entries reach it unchanged.
             pManager.AddNumberParameter(ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.deltaT.Name"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.deltaT.Nickname"), ArchiToolkitResources.Get("NortaFen.Component_BridgeLoad.deltaT.Description"), GH_ParamAccess.item,IxvirenForGH_Load.deltat);

@@ -43,13 +43,13 @@ namespace NortaFen
             // itself, and File.Exists returns false for a folder, so the method returns null.
             switch (type)
             {
-                case tgk_OSOut_Node.nodeResultType.DISP:
+                case tgk_OSOut_Node.nodeResultType.disp:
                     name_nresultfile = tgkOSRecorder.filename_NodeDisp_xml;
                     break;
-                case tgk_OSOut_Node.nodeResultType.VELOCITY:
+                case tgk_OSOut_Node.nodeResultType.vel:
                     name_nresultfile = tgkOSRecorder.filename_NodeVel_xml;
                     break;
-                case tgk_OSOut_Node.nodeResultType.ACCEL:
+                case tgk_OSOut_Node.nodeResultType.accel:
                     name_nresultfile = tgkOSRecorder.filename_NodeAccel_xml;
                     break;
             }

@@ -1,6 +1,5 @@
 using System;
 using System.Collections.Generic;
-using NortaFen.Properties;
 using Rhino.DocObjects;
 using Grasshopper.Kernel;
 using System.Windows.Forms;

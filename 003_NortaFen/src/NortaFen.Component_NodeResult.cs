@@ -1,6 +1,5 @@
 using System;
 using System.Collections.Generic;
-using NortaFen.Properties;
 using Rhino.DocObjects;
 using Grasshopper.Kernel;
 using System.Windows.Forms;
@@ -11,8 +10,6 @@ using System.CodeDom.Compiler;
 using System.Diagnostics;
 using System.Drawing;
 using TigerKinLib.mGrasshopper;
-using TigerKinLib.mGeneral;
-using TigerKinLib.mOpenSees;
 using TigerKinLib.OPENSEES.OUTPUT;
 
 namespace NortaFen

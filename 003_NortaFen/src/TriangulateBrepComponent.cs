@@ -11,7 +11,6 @@ using System.Collections.Generic;
 using System.Linq;
 using Grasshopper.Kernel;
 using Rhino.Geometry;
-using TriangleNet;
  
 namespace NortaFen
 {
@@ -65,16 +64,18 @@ namespace NortaFen
         public TriangleNet.Geometry.Polygon ConvertBrepToPolygon(Brep brep)
         {
             var polygon = new TriangleNet.Geometry.Polygon();
+            brep.Faces[0].TryGetPlane(out Plane plane);
 
             // Every loop of the Brep becomes its own contour, added to the polygon one after
-            // another in loop order.
+            // another in loop order; an inner loop is a hole.
             foreach (BrepLoop loop in brep.Loops)
             {
                 var contour = new List<TriangleNet.Geometry.Vertex>();
 
                 // Only each trim's start point is kept, so the contour is the polygon through
-                // those points: a curved trim becomes a straight chord to the next trim's start,
-                // and Z is dropped.
+                // those points: a curved trim becomes a straight chord to the next trim's start.
+                // A trim lives in the face's (u, v) parameter space: its point on the face is
+                // taken in the coordinates of the face's plane.
                 foreach (BrepTrim trim in loop.Trims)
                 {
                     // Use Curve methods to get points from the BrepTrim
@@ -82,10 +83,11 @@ namespace NortaFen
                     var endPoint = trim.PointAtEnd;
 
                     // Add start point to contour
-                    contour.Add(new TriangleNet.Geometry.Vertex(startPoint.X, startPoint.Y));
+                    plane.ClosestParameter(loop.Face.PointAt(startPoint.X, startPoint.Y), out double x, out double y);
+                    contour.Add(new TriangleNet.Geometry.Vertex(x, y));
                 }
 
-                polygon.Add(new TriangleNet.Geometry.Contour(contour));
+                polygon.Add(new TriangleNet.Geometry.Contour(contour), loop.LoopType == BrepLoopType.Inner);
             }
 
             return polygon;

@@ -10,7 +10,8 @@ Public Class BS_SeisIsolator
 
     Public Sub New(p1 As ptBase, p2 As ptBase)
         MyBase.New
-
+        PointU = p1
+        PointD = p2
     End Sub
 
     ''' <summary>

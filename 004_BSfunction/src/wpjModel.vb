@@ -26,11 +26,13 @@ Public Class wpjColumn
 End Class
 
 ''' <summary>
-''' A wall: its number and the storey key (kernal_d_max) it is matched to story_list by.
+''' A wall: its number, the storey key (kernal_d_max) it is matched to story_list by, and its
+''' start and end joints jt_i, jt_j.
 ''' </summary>
 Public Class wpjWall
     Public Wall_id As String
     Public kernal_d_max As Double
+    Public jt_i, jt_j As Integer
 End Class
 
 ''' <summary>
@@ -66,8 +68,8 @@ End Class
 
 ''' <summary>
 ''' Column design values: longitudinal rebar zxpj, stirrups gj (X) and gjb (Y) at spacing gjj,
-''' section width and height, concrete grade, shear capacities rv_nz_x/rv_nz_y and design shears
-''' shearX/shearY.
+''' section width and height, concrete grade, shear capacities rv_nz_x/rv_nz_y, design shears
+''' shearX/shearY and the largest and smallest end moments m_max/m_min (kN.m).
 ''' </summary>
 Public Class wpjColumnKz
     Public zxpj, gj, gjb, gjj As Double
@@ -75,6 +77,7 @@ Public Class wpjColumnKz
     Public concrete_level As Double
     Public rv_nz_x, rv_nz_y As Double
     Public shearX, shearY As Double
+    Public m_max, m_min As Double
 End Class
 
 ''' <summary>
@@ -88,13 +91,14 @@ End Class
 
 ''' <summary>
 ''' Wall design values: web reinforcement wryxcpj, wryxcgj and wryxcgjb, thickness, shear
-''' capacities rv_nz_x/rv_nz_y and concrete grade.
+''' capacities rv_nz_x/rv_nz_y, concrete grade and the largest and smallest moments m_max/m_min.
 ''' </summary>
 Public Class wpjWallKz
     Public wryxcpj, wryxcgj, wryxcgjb As Double
     Public thick As Double
     Public rv_nz_x, rv_nz_y As Double
     Public concrete_level As Double
+    Public m_max, m_min As Double
 End Class
 
 ''' <summary>

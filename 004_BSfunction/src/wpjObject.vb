@@ -60,7 +60,48 @@ Public Class wpjObject
     Public Sub New()
     End Sub
 
+    ''' <summary>
+    ''' Reads the wpj report at wpjpath (GBK) into wpjlines and parses it into bso. Each member is
+    ''' one line of key=value fields, led by its kind and number; a storey line "第 n 层 层高=h"
+    ''' starts the members of storey n:
+    '''   N-C=1 B*H=500*600 Lc=3600 Rcc=40 Rs=1.2 Asvx=1.0 Asvy=0.8 Sv=100 CB_XF=900 CB_YF=880 Vx=120 Vy=110 Mmax=250 Mmin=-230
+    '''   N-WC=3 T*L=200*4.5 H=3600 I=11 J=12 Rcc=35 Pj=0.25 Gj=0.25 Gjb=0 CB_XF=1500 CB_YF=0 Mmax=800 Mmin=-760
+    '''   N-B=5 B*H=250*500 Gj=d8@100 Asv=1.0
+    ''' Lengths are mm except the wall length L (m); a field that is left out reads as 0.
+    ''' </summary>
     Public Sub get_wpjtxt()
+        wpjlines = IO.File.ReadAllLines(wpjpath, System.Text.Encoding.GetEncoding(936))
+        bso = New wpjModel
+        Dim storey As Double
+        For Each line In wpjlines
+            Dim flr = System.Text.RegularExpressions.Regex.Match(line, "第\s*(\d+)\s*层")
+            Dim f = System.Text.RegularExpressions.Regex.Matches(line, "(\S+?)=(\S+)").Cast(Of System.Text.RegularExpressions.Match).ToDictionary(Function(m) m.Groups(1).Value, Function(m) m.Groups(2).Value)
+            Dim num = Function(key As String) If(f.ContainsKey(key), Val(f(key)), 0)
+            Dim pair = Function(key As String, part As Integer) If(f.ContainsKey(key), Val(f(key).Split("*"c)(part)), 0)
+            If flr.Success And f.ContainsKey("层高") Then
+                storey = CDbl(flr.Groups(1).Value)
+                bso.story_list.Add(New wpjStory With {.kernal_d_max = storey, .h = num("层高")})
+            ElseIf f.ContainsKey("N-C") Then
+                bso.col_list.Add(New wpjColumn With {.col_id = f("N-C"), .height = num("Lc")})
+                bso.mesh_col.Add(New wpjMesh With {.dxzc = 2 * (pair("B*H", 0) + pair("B*H", 1))})
+                bso.Part_list_Col.Add(New wpjColumnPart With {.Column_part_kz = New wpjColumnKz With {
+                    .zxpj = num("Rs"), .gj = num("Asvx"), .gjb = num("Asvy"), .gjj = num("Sv"),
+                    .width = pair("B*H", 0), .height = pair("B*H", 1), .concrete_level = num("Rcc"),
+                    .rv_nz_x = num("CB_XF"), .rv_nz_y = num("CB_YF"), .shearX = num("Vx"), .shearY = num("Vy"),
+                    .m_max = num("Mmax"), .m_min = num("Mmin")}})
+            ElseIf f.ContainsKey("N-WC") Then
+                bso.Wall_list.Add(New wpjWall With {.Wall_id = f("N-WC"), .kernal_d_max = storey, .jt_i = num("I"), .jt_j = num("J")})
+                bso.mesh_Wall.Add(New wpjMesh With {.dxzc = 2 * (pair("T*L", 0) + pair("T*L", 1) * 1000), .high = num("H"), .len = pair("T*L", 1)})
+                bso.Wall_part_list.Add(New wpjWallPart With {.Wall_kz = New wpjWallKz With {
+                    .wryxcpj = num("Pj"), .wryxcgj = num("Gj"), .wryxcgjb = num("Gjb"), .thick = pair("T*L", 0),
+                    .rv_nz_x = num("CB_XF"), .rv_nz_y = num("CB_YF"), .m_max = num("Mmax"), .m_min = num("Mmin")}})
+                bso.part_list_Wa.Add(New wpjWallPart With {.Wall_part_kz = New wpjWallKz With {.concrete_level = num("Rcc"), .thick = pair("T*L", 0)}})
+            ElseIf f.ContainsKey("N-B") Then
+                bso.bm_list.Add(New wpjBeam With {.bm_id = f("N-B")})
+                bso.Part_list_Beam.Add(New wpjBeamPart With {.beam_part_kz = New wpjBeamKz With {
+                    .zbhgj1 = If(f.ContainsKey("Gj"), f("Gj"), ""), .gj = num("Asv"), .width = pair("B*H", 0)}})
+            End If
+        Next
     End Sub
 
     ''' <summary>
@@ -294,11 +335,11 @@ Public Class wpjObject
         Dim v1 As Double
         For id = 0 To bso.col_list.Count - 1
 
-            maxm = 0
-            minm = 0
-            v1 = 0
+            maxm = bso.Part_list_Col(id).Column_part_kz.m_max
+            minm = bso.Part_list_Col(id).Column_part_kz.m_min
+            v1 = bso.Part_list_Col(id).Column_part_kz.shearX
 
-            If maxm = 0 Or minm = 0 Then Exit Sub
+            If maxm = 0 Or minm = 0 Then Continue For
 
             '剪跨比四舍五入后保留一位小数
             ColID.Add(bso.col_list(id).col_id)
@@ -317,11 +358,10 @@ Public Class wpjObject
         Dim v1 As Double
         For id = 0 To Me.bso.Wall_list.Count - 1
 
-            maxm = 0
-            minm = 0
-            v1 = 0
+            maxm = bso.Wall_part_list(id).Wall_kz.m_max
+            minm = bso.Wall_part_list(id).Wall_kz.m_min
 
-            If maxm = 0 Or minm = 0 Then Exit Sub
+            If maxm = 0 Or minm = 0 Then Continue For
 
             '剪跨比四舍五入后保留一位小数
             WID.Add(bso.Wall_list(id).Wall_id)
@@ -384,7 +424,10 @@ Public Class wpjObject
     ''' <param name="Jid">截止点号</param>
     ''' <returns></returns>
     Public Function GetWallJTID(ByRef Iid As List(Of Integer), ByRef Jid As List(Of Integer)) As Boolean
-
+        For Each w In bso.Wall_list
+            Iid.Add(w.jt_i)
+            Jid.Add(w.jt_j)
+        Next
         Return True
     End Function
 

@@ -6,8 +6,11 @@
  * Definition lines (# starts a comment):
  *   id = Component            a component, by class name or by its Name
  *   id.input = value          a literal: number, true/false, text ("quoted" or bare), point x,y,z,
- *                             a list [a, b, ...], or new Full.Type.Name (an object made by its
- *                             parameterless constructor, as a script component would)
+ *                             a list [a, b, ...], a tree {[a, b], [c]} (branches {0}, {1}),
+ *                             new Full.Type.Name (an object made by its parameterless
+ *                             constructor, as a script component would), json Full.Type.Name
+ *                             {...} (an object read from JSON), or geometry:
+ *                             polyline x,y,z; x,y,z; ... or planar <outline> | <hole> ...
  *   id.input = other.output   a wire from an earlier component's output
  * Inputs and outputs are named by Name, NickName or index.
  */
@@ -23,6 +26,7 @@ using Grasshopper;
 using Grasshopper.Kernel;
 using Grasshopper.Kernel.Data;
 using Grasshopper.Kernel.Types;
+using Rhino.Geometry;
 
 public static class GhHost
 {
@@ -74,6 +78,7 @@ public static class GhHost
     public static List<KeyValuePair<string, GH_Component>> Solve(string definition)
     {
         var placed = new List<KeyValuePair<string, GH_Component>>();
+        var document = new GH_Document();
         GH_Component Find(string id) => placed.FirstOrDefault(p => p.Key == id).Value;
         foreach (var raw in definition.Split('\n'))
         {
@@ -86,6 +91,7 @@ public static class GhHost
             {
                 if (!components.TryGetValue(value, out var type)) throw new ArgumentException("no component " + value);
                 placed.Add(new KeyValuePair<string, GH_Component>(id, (GH_Component)Activator.CreateInstance(type)));
+                document.AddObject(placed[placed.Count - 1].Value);
                 continue;
             }
             var component = Find(id) ?? throw new ArgumentException("no component " + id);
@@ -93,6 +99,15 @@ public static class GhHost
             var wire = Regex.Match(value, @"^(\w+)\.(\w+)$");
             if (wire.Success && Find(wire.Groups[1].Value) is GH_Component source)
                 param.AddSource(Param(source.Params.Output, wire.Groups[2].Value));
+            else if (value.StartsWith("{") && value.EndsWith("}"))
+            {
+                // A tree: one branch per list, on paths {0}, {1}, ...
+                param.GetType().GetMethod("SetPersistentData").Invoke(param, new object[] { new object[0] });
+                var data = (IGH_Structure)param.GetType().GetProperty("PersistentData").GetValue(param);
+                var lists = Regex.Matches(value, @"\[[^\]]*\]").Cast<Match>().ToList();
+                for (int i = 0; i < lists.Count; i++)
+                    foreach (var item in Values(lists[i].Value)) data.AppendGoo(param.CastGoo(item), new GH_Path(i));
+            }
             else
                 param.GetType().GetMethod("SetPersistentData").Invoke(param, new object[] { Values(value).ToArray() });
         }
@@ -117,17 +132,36 @@ public static class GhHost
         if (text.StartsWith("\"") && text.EndsWith("\"") && text.Length > 1) return text.Substring(1, text.Length - 2);
         if (bool.TryParse(text, out var b)) return b;
         if (double.TryParse(text, NumberStyles.Float, CultureInfo.InvariantCulture, out var d)) return d;
-        if (text.StartsWith("new "))
+        if (text.StartsWith("new ") || text.StartsWith("json "))
         {
-            var name = text.Substring(4).Trim();
+            var words = text.Split(new[] { ' ' }, 3);
+            var name = words[1].Trim();
             var type = plugins.Concat(plugins.SelectMany(p => p.GetReferencedAssemblies()).Select(Assembly.Load))
                 .Select(a => a.GetType(name)).FirstOrDefault(t => t != null)
                 ?? throw new ArgumentException("no type " + name);
+            // "json Full.Type.Name {...}": an object read by Newtonsoft.Json (which the plug-in ships),
+            // for objects that no component makes and a parameterless constructor leaves empty.
+            if (words[0] == "json")
+                return Type.GetType("Newtonsoft.Json.JsonConvert, Newtonsoft.Json", true).GetMethod("DeserializeObject", new[] { typeof(string), typeof(Type) })
+                    .Invoke(null, new object[] { words[2], type });
             return Activator.CreateInstance(type);
+        }
+        // Geometry, as Grasshopper's own components make it: "polyline x,y,z; x,y,z; ..." a polyline
+        // curve, "planar x,y,z; ... | x,y,z; ..." a planar Brep of the first outline, the others holes.
+        if (text.StartsWith("polyline ")) return new PolylineCurve(Points(text.Substring(9)));
+        if (text.StartsWith("planar "))
+        {
+            var loops = text.Substring(7).Split('|').Select(l => Points(l + ";" + l.Split(';')[0])).ToList();
+            var brep = Brep.CreateTrimmedPlane(new Plane(loops[0][0], loops[0][1], loops[0][2]), new PolylineCurve(loops[0]));
+            foreach (var hole in loops.Skip(1)) brep.Loops.AddPlanarFaceLoop(0, BrepLoopType.Inner, new[] { new PolylineCurve(hole) });
+            return brep;
         }
         var point = new GH_Point();
         return Regex.IsMatch(text, @"^-?[\d.]+\s*,\s*-?[\d.]+\s*,\s*-?[\d.]+$") && point.CastFrom(text) ? (object)point : text;
     }
+
+    static List<Point3d> Points(string text) =>
+        text.Split(';').Select(p => p.Split(',').Select(x => double.Parse(x, CultureInfo.InvariantCulture)).ToArray()).Select(x => new Point3d(x[0], x[1], x[2])).ToList();
 
     /// <summary>Every output (by path) and every runtime message of the solved components.</summary>
     public static IEnumerable<string> Report(List<KeyValuePair<string, GH_Component>> solved)
@@ -150,6 +184,7 @@ public static class GhHost
         if (value is IGH_Goo goo) value = goo.ScriptVariable();
         if (value == null) return "<null>";
         if (value is string s) return s;
+        if (value is bool b) return b.ToString();
         if (value is IFormattable f && !(value is Enum)) return f.ToString(null, CultureInfo.InvariantCulture);
         var type = value.GetType();
         if (value is Enum || type.Namespace?.StartsWith("Rhino") == true) return value.ToString();

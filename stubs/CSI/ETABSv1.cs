@@ -1,8 +1,9 @@
 /*
  * Stand-in for the ETABS .NET API (namespace ETABSv1): the members that the Visual Basic library
  * calls, in the forms it calls them, over the in-memory model of Model.cs (the same tables as the
- * SAP2000 stand-in, plus Case Loads, Function Points and the display tables, which are tables of
- * the model under their own keys). CreateObject("CSI.ETABS.API.ETABSObject") gives the running
+ * SAP2000 stand-in, plus Case Loads, Function Points, Tendon Objects, Results StoryDrifts and the
+ * display tables, which are tables of the model under their own keys; the object, load-case and material members shared with SAP2000
+ * are in Objects.cs). CreateObject("CSI.ETABS.API.ETABSObject") gives the running
  * program (cOAPI), whose SapModel is the one ETABS model of this process.
  * Every method returns 0 on success and 1 when the named item or table is missing.
  */
@@ -13,7 +14,14 @@ using CSI;
 
 namespace ETABSv1
 {
-    public enum eUnits { kgf_cm_C = 14 }
+    /// <summary>Force, length and temperature units, as the unit inputs number them.</summary>
+    public enum eUnits
+    {
+        lb_in_F = 1, lb_ft_F = 2, kip_in_F = 3, kip_ft_F = 4, kN_mm_C = 5, kN_m_C = 6, kgf_mm_C = 7, kgf_m_C = 8,
+        N_mm_C = 9, N_m_C = 10, Ton_mm_C = 11, Ton_m_C = 12, kN_cm_C = 13, kgf_cm_C = 14, N_cm_C = 15, Ton_cm_C = 16
+    }
+    /// <summary>File kinds for import and export, as the kind inputs number them.</summary>
+    public enum eFileTypeIO { TextFile = 1, DBTablesExcel = 2, DBTablesAccess = 3, DBTablesText = 4, DBTablesXML = 5 }
     /// <summary>LinearStatic is 1 (the callers compare the type with 1); the stand-in numbers the rest.</summary>
     public enum eLoadCaseType { LinearStatic = 1, NonlinearStatic, LinearHistory, NonlinearHistory }
     public enum eLoadPatternType { }
@@ -35,7 +43,9 @@ namespace ETABSv1
             File = new cFile(model); Story = new cStory(model); LoadCases = new cLoadCases(model); Analyze = new cAnalyze(model);
             Func = new cFunction(model); DatabaseTables = new cDatabaseTables(model); Results = new cAnalysisResults(model);
             PropMaterial = new cPropMaterial(model); PropFrame = new cPropFrame(model); PropLink = new cPropLink(model);
-            LinkObj = new cLinkObj(model);
+            LinkObj = new cLinkObj(model); SelectObj = new cSelect(model); PointObj = new cPointObj(model);
+            FrameObj = new cFrameObj(model); AreaObj = new cAreaObj(model); PropArea = new cPropArea(model);
+            RespCombo = new cCombo(model); TendonObj = new cTendonObj(model);
         }
         readonly Model M;
         public cFile File { get; }
@@ -49,6 +59,13 @@ namespace ETABSv1
         public cPropFrame PropFrame { get; }
         public cPropLink PropLink { get; }
         public cLinkObj LinkObj { get; }
+        public cSelect SelectObj { get; }
+        public cPointObj PointObj { get; }
+        public cFrameObj FrameObj { get; }
+        public cAreaObj AreaObj { get; }
+        public cPropArea PropArea { get; }
+        public cCombo RespCombo { get; }
+        public cTendonObj TendonObj { get; }
 
         /// <summary>Records the units; results are handed back in the units the model file holds.</summary>
         public int SetPresentUnits(eUnits Units) { M.Units = (int)Units; return 0; }
@@ -60,6 +77,21 @@ namespace ETABSv1
         string path;
         public int OpenFile(string FileName) { path = FileName; return M.Open(FileName); }
         public int Save(string FileName = "") => M.Save(string.IsNullOrEmpty(FileName) ? path : FileName);
+
+        /// <summary>Reads a model from a text file or database tables as text (the stand-in's model
+        /// file, which is both); the stand-in reads no Excel, Access or XML tables (1). Type is not read.</summary>
+        public int ImportFile(string FileName, eFileTypeIO FileType, int Type = 1) =>
+            FileType == eFileTypeIO.TextFile || FileType == eFileTypeIO.DBTablesText ? M.Open(FileName) : 1;
+
+        /// <summary>Writes the model as a text file or database tables as text, leaving the model's own
+        /// path as it is; no Excel, Access or XML tables (1).</summary>
+        public int ExportFile(string FileName, eFileTypeIO FileType) =>
+            FileType == eFileTypeIO.TextFile || FileType == eFileTypeIO.DBTablesText ? M.Save(FileName) : 1;
+    }
+
+    public class cCombo : ComboList
+    {
+        internal cCombo(Model m) : base(m) { }
     }
 
     public class cStory : Part
@@ -83,7 +115,7 @@ namespace ETABSv1
         }
     }
 
-    public class cLoadCases : Part
+    public class cLoadCases : LoadCaseList<eLoadCaseType, eLoadPatternType>
     {
         internal cLoadCases(Model m) : base(m)
         {
@@ -94,57 +126,12 @@ namespace ETABSv1
         public cCaseModalHistoryNonlinear ModHistNonlinear { get; }
         public cCaseStaticNonlinear StaticNonlinear { get; }
         public cCaseDirectHistoryNonlinear DirectHistory { get; }
-
-        public int GetNameList(ref int NumberNames, ref string[] MyName) => Names(M["Load Cases"], ref NumberNames, ref MyName);
-
-        /// <summary>The Type field holds a case type by name or number.</summary>
-        public int GetTypeOAPI_1(string Name, ref eLoadCaseType CaseType, ref int SubType, ref eLoadPatternType DesignType,
-                                 ref int DesignTypeOption, ref int Auto)
-        {
-            var t = M["Load Cases"];
-            var r = t.Find("Name", Name);
-            if (r == null) return 1;
-            if (!System.Enum.TryParse(t.Get(r, "Type"), true, out CaseType)) CaseType = 0;
-            SubType = (int)t.Num(r, "SubType");
-            DesignType = (eLoadPatternType)(int)t.Num(r, "DesignType");
-            DesignTypeOption = (int)t.Num(r, "DesignTypeOption");
-            Auto = (int)t.Num(r, "Auto");
-            return 0;
-        }
     }
 
-    /// <summary>What the three kinds of case definition share: a case row and its loads.</summary>
-    public abstract class cCase : Part
+    /// <summary>What the three kinds of case definition share (CSI.CaseDefinition).</summary>
+    public abstract class cCase : CaseDefinition
     {
-        internal cCase(Model m, eLoadCaseType type, int subType) : base(m) { this.type = type; this.subType = subType; }
-        readonly eLoadCaseType type;
-        readonly int subType;
-
-        /// <summary>Adds the case, or makes an existing one of this kind afresh, without loads.</summary>
-        public int SetCase(string Name)
-        {
-            M["Case Loads"].Rows.RemoveAll(r => M["Case Loads"].Get(r, "Case") == Name);
-            M["Load Cases"].Rows.Remove(M["Load Cases"].Find("Name", Name));
-            return Fields("Load Cases", Name, ("Type", type), ("SubType", subType));
-        }
-
-        internal int Loads(string name, int n, string[] loadType, string[] loadName, string[] func, double[] sf, double[] tf, double[] at)
-        {
-            if (!M.CaseExists(name)) return 1;
-            var t = M["Case Loads"];
-            t.Rows.RemoveAll(r => t.Get(r, "Case") == name);
-            for (int i = 0; i < n; i++)
-            {
-                var row = new List<string>();
-                t.Rows.Add(row);
-                t.Set(row, "Case", name); t.Set(row, "LoadType", loadType[i]); t.Set(row, "LoadName", loadName[i]);
-                t.Set(row, "Function", func?[i] ?? ""); t.Set(row, "SF", sf[i]);
-                t.Set(row, "TF", tf?[i] ?? 1.0); t.Set(row, "AT", at?[i] ?? 0.0);
-            }
-            return 0;
-        }
-
-        internal int Case(string name, params (string, object)[] values) => M.CaseExists(name) ? Fields("Load Cases", name, values) : 1;
+        internal cCase(Model m, eLoadCaseType type, int subType) : base(m, type, subType) { }
     }
 
     public class cCaseModalHistoryNonlinear : cCase
@@ -174,16 +161,9 @@ namespace ETABSv1
             Case(Name, ("T1", T1), ("T2", T2), ("Alpha", Alpha));
     }
 
-    public class cAnalyze : Part
+    public class cAnalyze : CaseStatusList
     {
         internal cAnalyze(Model m) : base(m) { }
-        /// <summary>The Status field of each load case (4: run and finished).</summary>
-        public int GetCaseStatus(ref int NumberItems, ref string[] CaseName, ref int[] Status)
-        {
-            var t = M["Load Cases"];
-            CaseName = t.Texts(t.Rows, "Name"); Status = t.Ints(t.Rows, "Status"); NumberItems = CaseName.Length;
-            return 0;
-        }
     }
 
     public class cFunction : Part
@@ -192,23 +172,9 @@ namespace ETABSv1
         public cFunctionTH FuncTH { get; }
     }
 
-    public class cFunctionTH : Part
+    public class cFunctionTH : TimeHistoryFunctions
     {
         internal cFunctionTH(Model m) : base(m) { }
-        /// <summary>Defines (or replaces) a user time-history function from time and value pairs.</summary>
-        public int SetUser(string Name, int NumberItems, ref double[] MyTime, ref double[] Value)
-        {
-            Fields("Functions", Name, ("Type", "TimeHistoryUser"));
-            var t = M["Function Points"];
-            t.Rows.RemoveAll(r => t.Get(r, "Name") == Name);
-            for (int i = 0; i < NumberItems; i++)
-            {
-                var row = new List<string>();
-                t.Rows.Add(row);
-                t.Set(row, "Name", Name); t.Set(row, "Time", MyTime[i]); t.Set(row, "Value", Value[i]);
-            }
-            return 0;
-        }
     }
 
     public class cDatabaseTables : Part
@@ -235,6 +201,9 @@ namespace ETABSv1
         internal cAnalysisResultsSetup(Model m) : base(m) { }
         public int DeselectAllCasesAndCombosForOutput() => Select.DeselectAll(M);
         public int SetCaseSelectedForOutput(string Name, bool Selected = true) => Select.Case(M, Name, Selected);
+        public int SetComboSelectedForOutput(string Name, bool Selected = true) => Select.Combo(M, Name, Selected);
+        /// <summary>0 when the case is selected for output, 1 when it is not or does not exist.</summary>
+        public int GetCaseSelectedForOutput(string Name) => M.SelectedCases.Contains(Name ?? "") ? 0 : 1;
     }
 
     public class cAnalysisResults : Part
@@ -306,6 +275,18 @@ namespace ETABSv1
             return 0;
         }
 
+        /// <summary>Story drifts (table Results StoryDrifts) for the cases and combinations selected for output.</summary>
+        public int StoryDrifts(ref int NumberResults, ref string[] Story, ref string[] LoadCase, ref string[] StepType, ref double[] StepNum,
+                               ref string[] Direction, ref double[] Drift, ref string[] Label, ref double[] X, ref double[] Y, ref double[] Z)
+        {
+            var t = M["Results StoryDrifts"];
+            var rows = M.Results("Results StoryDrifts", null, null);
+            NumberResults = rows.Count; Story = t.Texts(rows, "Story"); LoadCase = t.Texts(rows, "LoadCase");
+            StepType = t.Texts(rows, "StepType"); StepNum = t.Nums(rows, "StepNum"); Direction = t.Texts(rows, "Direction");
+            Drift = t.Nums(rows, "Drift"); Label = t.Texts(rows, "Label"); X = t.Nums(rows, "X"); Y = t.Nums(rows, "Y"); Z = t.Nums(rows, "Z");
+            return 0;
+        }
+
         public int SectionCutAnalysis(ref int NumberResults, ref string[] SCut, ref string[] LoadCase, ref string[] StepType,
                                       ref double[] StepNum, ref double[] F1, ref double[] F2, ref double[] F3, ref double[] M1,
                                       ref double[] M2, ref double[] M3)
@@ -320,22 +301,13 @@ namespace ETABSv1
         }
     }
 
-    public class cPropMaterial : Part
+    public class cPropMaterial : MaterialList<eMatType>
     {
         internal cPropMaterial(Model m) : base(m) { }
         const string T = "Materials";
         public int SetMaterial(string Name, eMatType MatType) => Fields(T, Name, ("Type", (int)MatType));
         public int ChangeName(string Name, string NewName) => M.Rename(T, Name, NewName, "Frame Sections", "Material");
         public int SetColor(string Name, int Color) => Set(M[T], Name, "Color", Color);
-
-        /// <summary>All materials, or those of one type.</summary>
-        public int GetNameList(ref int NumberNames, ref string[] MyName, eMatType MatType = 0)
-        {
-            var t = M[T];
-            MyName = t.Texts(t.Rows.Where(r => MatType == 0 || (int)t.Num(r, "Type") == (int)MatType), "Name");
-            NumberNames = MyName.Length;
-            return 0;
-        }
     }
 
     public class cPropFrame : Part
@@ -387,9 +359,46 @@ namespace ETABSv1
         public int Duplicate(string Name, string NewName, object[] OtherData) => M.Duplicate(T, Name, NewName);
     }
 
-    public class cLinkObj : Part
+    public class cSelect : SelectionList
     {
-        internal cLinkObj(Model m) : base(m) { }
-        public int GetProperty(string Name, ref string PropName) => Get(M["Link Objects"], Name, "Property", ref PropName);
+        internal cSelect(Model m) : base(m) { }
+    }
+
+    public class cPointObj : PointObjects
+    {
+        internal cPointObj(Model m) : base(m) { }
+    }
+
+    public class cFrameObj : LineObjects
+    {
+        internal cFrameObj(Model m) : base(m, "Frame Objects", "Section") { }
+        public int AddByPoint(string Point1, string Point2, ref string Name, string PropName = "Default", string UserName = "") =>
+            Add(Point1, Point2, ref Name, PropName, UserName);
+    }
+
+    public class cAreaObj : AreaObjects
+    {
+        internal cAreaObj(Model m) : base(m) { }
+    }
+
+    public class cTendonObj : LineObjects
+    {
+        internal cTendonObj(Model m) : base(m, "Tendon Objects", "Property") { }
+    }
+
+    public class cPropArea : AreaSections
+    {
+        internal cPropArea(Model m) : base(m) { }
+    }
+
+    public class cLinkObj : LineObjects
+    {
+        internal cLinkObj(Model m) : base(m, "Link Objects", "Property") { }
+        public int GetProperty(string Name, ref string PropName) => Get(M[T], Name, P, ref PropName);
+        /// <summary>A link between two points (a single-joint link has Point1 only).</summary>
+        public int AddByPoint(string Point1, string Point2, ref string Name, bool IsSingleJoint = false, string PropName = "Default",
+                              string UserName = "") => Add(Point1, IsSingleJoint ? Point1 : Point2, ref Name, PropName, UserName);
+        /// <summary>The angle of the link's local 2 and 3 axes about its local 1 axis, in degrees.</summary>
+        public int SetLocalAxes(string Name, double Ang) => Set(M[T], Name, "Angle", Ang);
     }
 }

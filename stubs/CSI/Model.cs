@@ -207,6 +207,14 @@ namespace CSI
 
         internal bool Exists(string table, string name) => M[table].Find("Name", name) != null;
 
+        /// <summary>The first free number from the table's row count on, as the program names new objects.</summary>
+        internal static string NewName(Table t)
+        {
+            int i = t.Rows.Count + 1;
+            while (t.Find("Name", i.ToString()) != null) i++;
+            return i.ToString();
+        }
+
         /// <summary>Sets fields of the named row, adding the row when it is new.</summary>
         internal int Fields(string table, string name, params (string field, object value)[] values)
         {
@@ -221,6 +229,14 @@ namespace CSI
     internal static class Select
     {
         internal static int DeselectAll(Model m) { m.SelectedCases.Clear(); return 0; }
+
+        /// <summary>Selects a combination (table Combinations) for output.</summary>
+        internal static int Combo(Model m, string name, bool selected)
+        {
+            if (m["Combinations"].Find("Name", name) == null) return 1;
+            if (selected) m.SelectedCases.Add(name); else m.SelectedCases.Remove(name);
+            return 0;
+        }
 
         internal static int Case(Model m, string name, bool selected)
         {

@@ -55,6 +55,7 @@ namespace Grasshopper.Kernel
         string Description { get; set; }
         Guid ComponentGuid { get; }
         Guid InstanceGuid { get; }
+        GH_Document OnPingDocument();
     }
 
     public interface IGH_ActiveObject : IGH_DocumentObject
@@ -69,6 +70,8 @@ namespace Grasshopper.Kernel
     public interface IGH_PreviewObject
     {
         bool Hidden { get; set; }
+        bool IsPreviewCapable { get; }
+        BoundingBox ClippingBox { get; }
     }
 
     public interface IGH_Component : IGH_ActiveObject, IGH_PreviewObject
@@ -108,10 +111,14 @@ namespace Grasshopper.Kernel
         public void ClearRuntimeMessages() => messages.Clear();
     }
 
-    public class GH_ComponentParamServer
+    public class GH_ComponentParamServer : IEnumerable<IGH_Param>
     {
         public List<IGH_Param> Input { get; } = new List<IGH_Param>();
         public List<IGH_Param> Output { get; } = new List<IGH_Param>();
+
+        /// <summary>The inputs, then the outputs.</summary>
+        public IEnumerator<IGH_Param> GetEnumerator() => Input.Concat(Output).GetEnumerator();
+        IEnumerator IEnumerable.GetEnumerator() => GetEnumerator();
     }
 
     public abstract partial class GH_Component : GH_ActiveObject, IGH_Component
@@ -194,8 +201,8 @@ namespace Grasshopper.Kernel
             public int ParamCount => owner.Params.Input.Count;
             public IGH_Param this[int index] => owner.Params.Input[index];
 
-            public int AddParameter(IGH_Param parameter, string name, string nickname, string description, GH_ParamAccess access) =>
-                Register(owner, owner.Params.Input, parameter, name, nickname, description, access);
+            public int AddParameter(IGH_Param param, string name, string nickname, string description, GH_ParamAccess access) =>
+                Register(owner, owner.Params.Input, param, name, nickname, description, access);
 
             int AddWithDefault<G>(GH_Param<G> parameter, object value, string name, string nickname, string description, GH_ParamAccess access) where G : class, IGH_Goo
             {
@@ -223,8 +230,8 @@ namespace Grasshopper.Kernel
             public int ParamCount => owner.Params.Output.Count;
             public IGH_Param this[int index] => owner.Params.Output[index];
 
-            public int AddParameter(IGH_Param parameter, string name, string nickname, string description, GH_ParamAccess access) =>
-                Register(owner, owner.Params.Output, parameter, name, nickname, description, access);
+            public int AddParameter(IGH_Param param, string name, string nickname, string description, GH_ParamAccess access) =>
+                Register(owner, owner.Params.Output, param, name, nickname, description, access);
 
             public int AddNumberParameter(string name, string nickname, string description, GH_ParamAccess access) => AddParameter(new Param_Number(), name, nickname, description, access);
             public int AddGenericParameter(string name, string nickname, string description, GH_ParamAccess access) => AddParameter(new Param_GenericObject(), name, nickname, description, access);

@@ -29,3 +29,13 @@ namespace Grasshopper.GUI.Gradient
 {
     internal static class NamespaceMarker { }
 }
+
+namespace Grasshopper.GUI.Base
+{
+    internal static class NamespaceMarker { }
+}
+
+namespace Grasshopper.Kernel.Parameters.Hints
+{
+    internal static class NamespaceMarker { }
+}

@@ -89,7 +89,7 @@ namespace Grasshopper.Kernel.Parameters
         }
     }
 
-    public class Param_Number : GH_Param<GH_Number> { }
+    public class Param_Number : GH_PersistentParam<GH_Number> { }
 
     public class Param_Integer : GH_Param<GH_Integer>
     {

@@ -201,6 +201,12 @@ namespace Grasshopper.Kernel.Types
         public GH_Plane() { }
         public GH_Plane(Plane value) : base(value) { }
         public override string TypeName => "Plane";
+        /// <summary>A point becomes the plane parallel to world XY through it.</summary>
+        public override bool CastFrom(object source)
+        {
+            source = Unwrap(source);
+            return base.CastFrom(source is Point3d p ? new Plane(p, Vector3d.XAxis, Vector3d.YAxis) : source);
+        }
     }
 
     public class GH_Transform : GH_Goo<Transform>

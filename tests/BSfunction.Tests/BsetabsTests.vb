@@ -88,4 +88,58 @@ Public Class BsetabsTests
             Assert.Equal({"DEAD", "TH2"}, cb.Items.Cast(Of String))
         End Using
     End Sub
+
+    Private Const Frames As String = "
+        [Point Objects]
+        Name X Y Z
+        1 0 0 0
+        2 0 0 3
+        3 4 0 3
+        4 4 0 0
+        5 2 0 1.5
+
+        [Frame Objects]
+        Name Point1 Point2
+        C1 1 2
+        B1 2 3
+
+        [Area Objects]
+        Name Points Property
+        W1 1;4;3;2 WALL200
+
+        [Area Sections]
+        Name Material Thickness
+        WALL200 C30 0.2"
+
+    <Fact>
+    Public Sub SubstructureQueriesReadTheAttachedModel()
+        Dim etabs As ETABSv1.cSapModel = New General().linkETABS()
+        Assert.Equal(0, etabs.File.OpenFile(ModelFile(Frames)))
+        Dim frame As New Frame(etabs)
+        Assert.Equal({"C1", "B1"}, frame.get_AllFrame())
+        Assert.Equal({4.0, 0.0}, {frame.get_FrameLength("B1"), frame.getBeamDirection("B1")})
+        Assert.Equal("Y2", frame.Map_Coord_between_YJK_and_ETABS("B1", {"Y1", "Y2"}.ToList, {"0,100,3", "4,0,3"}.ToList, {"4,100,3", "0,0,3"}.ToList))
+        Dim width, height, thick As Double, mat As String = ""
+        Dim area As New Area(etabs)
+        area.get_Area_LandW("W1", width, height)
+        area.get_AreaThick("W1", thick, mat)
+        Assert.Equal({4.0, 3.0, 0.2}, {width, height, thick})
+        Dim point As New Point(etabs)
+        Assert.Equal({True, False}, {point.Point_is_on_Area("W1", "5"), point.Point_is_on_Line2("0", "0", "0", "0", "0", "3", "5", 0.001)})
+    End Sub
+
+    <Fact>
+    Public Sub SubstructureWallsAreBuiltUpToTheFrameAbove()
+        Dim etabs = Opened(Frames)
+        Dim link As New Link(etabs)
+        link.GenWallLinkByPointFrame("B1", "1", "4", 2, 0.5, 1, "WALL200", "D1", setAngle:=True)
+        Dim areas As List(Of String) = New Area(etabs).GetAllArea()
+        Dim width, height As Double
+        Call New Area(etabs).get_Area_LandW(areas(1), width, height)
+        Assert.Equal({2.0, 2.5}, {width, height})
+        Dim n As Integer, links() As String = Nothing
+        etabs.LinkObj.GetNameList(n, links)
+        Assert.Equal({2.0, 0.0, 2.75}, link.CenterPoint(links(0)))
+        Assert.True(link.Link_is_linkto_Area(links(0), areas(1)))
+    End Sub
 End Class

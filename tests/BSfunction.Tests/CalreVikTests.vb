@@ -1,4 +1,5 @@
 Imports CalreVik
+Imports Sunny.UI
 Imports Xunit
 
 ''' <summary>
@@ -12,11 +13,24 @@ Public Class CalreVikTests
         1 0 0 0
         2 0 0 3
         3 4 0 3
+        4 4 0 0
+        5 2 0 1.5
+        6 0 4 3
 
         [Frame Objects]
         Name Point1 Point2 Section
         C1 1 2 COL
         B1 2 3 BEAM
+        B0 1 4 BEAM
+        B2 6 2 BEAM
+
+        [Area Objects]
+        Name Points Property
+        W1 1;4;3;2 WALL200
+
+        [Area Sections]
+        Name ShellType Material Thickness
+        WALL200 1 C30 0.2
 
         [Link Objects]
         Name Point1 Point2 Property
@@ -27,8 +41,14 @@ Public Class CalreVikTests
         D1 1 2 300 0.6 50000
 
         [Load Cases]
-        Name Type
-        THX1 LinearHistory
+        Name Type Status
+        THX1 LinearHistory 4
+        DEAD LinearStatic 1
+
+        [Functions]
+        Name
+        THX1
+        THX001
 
         [Results LinkDeformation]
         Obj Elm LoadCase StepType StepNum U1 U2 U3
@@ -98,5 +118,116 @@ Public Class CalreVikTests
         Assert.Equal({"3", "4"}, hinge.hingeStateList)
         Assert.Equal({"b", "d"}, hinge.hingeStatusList)
         Assert.Equal({"F1"}, frames)
+    End Sub
+
+    <Fact>
+    Public Sub FrameAndAreaGeometryComesFromTheirPoints()
+        Dim sap = Linked()
+        Dim frame As New Frame(sap)
+        Assert.Equal(90.0, frame.getBeamDirection("B2"))
+        Assert.Equal({True, False}, {frame.isParallel("B1", "B0"), frame.isParallel("B1", "C1")})
+        Dim area As New Area(sap)
+        Dim width, height, thick As Double, mat As String = ""
+        area.get_Area_LandW("W1", width, height)
+        area.get_AreaThick("W1", thick, mat)
+        Assert.Equal({4.0, 3.0, 0.2}, {width, height, thick})
+        Assert.Equal("C30", mat)
+        Assert.Equal({"2", "1"}, area.get_Edges("W1")(3))
+        Assert.Equal({"1", "4", "3", "2"}, area.map_Area_with_YJK("W1", "0,0,0", "4,0,0", "4,0,3", "0,0,3"))
+    End Sub
+
+    <Fact>
+    Public Sub PointsAreFoundOnLinesAreasAndFloors()
+        Dim point As New Point(Linked())
+        Assert.True(point.Point_is_on_Line2("0", "0", "0", "4", "0", "3", "5", 0.001))
+        Assert.False(point.Point_is_on_Line2("0", "0", "0", "4", "0", "0", "5", 0.001))
+        Assert.Equal({True, True, False}, {point.Point_is_on_Area("W1", "5"), point.Point_is_on_Area("W1", "3"), point.Point_is_on_Area("W1", "6", 0.001)})
+        Dim floors As List(Of List(Of String)) = point.PointGroupByZ({"1", "2", "3", "4"}.ToList, {0.0, 3.0}.ToList)
+        Assert.Equal({"1", "4"}, floors(0))
+        Assert.Equal({"2", "3"}, floors(1))
+    End Sub
+
+    <Fact>
+    Public Sub WallsAndBracesAreBuiltWithTheirLinks()
+        Dim sap = Linked()
+        Dim link As New Link(sap)
+        link.GenWallLinkByFrame("B0", "B1", 2, 0.5, 1, "WALL200", "D1")
+        Dim areas As List(Of String) = New Area(sap).get_AllArea()
+        Dim width, height As Double
+        Call New Area(sap).get_Area_LandW(areas(1), width, height)
+        Assert.Equal({2.0, 2.5}, {width, height})
+        Dim n As Integer, links() As String = Nothing
+        sap.LinkObj.GetNameList(n, links)
+        Assert.Equal({2.0, 0.0, 2.75}, link.CenterPoint(links(1)))
+        Assert.Equal(1, link.Position(links(1), {0.0, 3.0}.ToList))
+        Assert.True(link.Link_is_linkto_Area(links(1), areas(1)))
+        link.GenBraceLink_ByFloorHeightAnd2Point2(New tg_Point(0, 0, 0), New tg_Point(4, 0, 0), 3, 0.5, 4, 0, "BR", "D1")
+        sap.LinkObj.GetNameList(n, links)
+        Assert.Equal({3.8, 0.0, 2.85}, link.CenterPoint(links(2)).Select(Function(v) Math.Round(v, 9)))
+        link.GenKBraceLink_ByFloorHeightAnd2Point(New tg_Point(0, 0, 0), New tg_Point(4, 0, 0), 3, 4, 0, "BR", "D1")
+        sap.LinkObj.GetNameList(n, links)
+        Assert.Equal({2.0, 0.0, 2.25}, link.CenterPoint(links(3)))
+        Assert.Equal(7, sap.FrameObj.Count)
+    End Sub
+
+    <Fact>
+    Public Sub ComboBoxesListTheSapCasesAndMaterials()
+        Dim sap = Linked()
+        Call New MatObj(sap).SetMatConcrete("C30")
+        Call New MatObj(sap).SetMatRebar()
+        Using cb As New UIComboBox
+            Dim fill As New PackFunc(sap)
+            fill.AllFinishedCase_Combobox(cb)
+            Assert.Equal({"THX1"}, cb.Items.Cast(Of String))
+            fill.HistoryCase_Combobox(cb)
+            Assert.Equal({"THX1"}, cb.Items.Cast(Of String))
+            fill.AllMat_Combobox(cb, TYPE:=2)
+            Assert.Equal({"C30", "HRB400", "HRB500", "HRB335", "Q345", "Q390", "Q420"}, cb.Items.Cast(Of String))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HingeStatesOfACaseAreSortedFrameByFrame()
+        Dim rows = {"B1 H1 THX1 1 梁", "B1 H1 THX1 3 梁", "C1 H3 THX1 2 柱", "B2 H2 THX1 0 梁", "B2 H2 THX1 2 梁", "C1 H3 THX1 4 柱", "B1 H1 DEAD 6 梁"}.Select(Function(r) r.Split(" "c)).ToList
+        Dim columns = Enumerable.Range(0, 24).Select(Function(i) New List(Of String)).ToList
+        For Each r In rows
+            For c = 0 To 23
+                columns(c).Add("")
+            Next
+            columns(5)(columns(5).Count - 1) = r(0)
+            columns(1)(columns(1).Count - 1) = r(1)
+            columns(18)(columns(18).Count - 1) = r(2)
+            columns(17)(columns(17).Count - 1) = r(3)
+            columns(19)(columns(19).Count - 1) = "s" & r(3)
+            columns(23)(columns(23).Count - 1) = r(4)
+        Next
+        Dim hinge As New Hinge(columns)
+        Dim frameB, frameC, genB, genC, stateB, stateC, statusB, statusC As List(Of List(Of String))
+        hinge.SortByType("THX1", frameB, frameC, genB, genC, stateB, stateC, statusB, statusC)
+        Assert.Equal({"B1", "B2"}, frameB.Select(Function(f) f(0)))
+        Assert.Equal({"1,3", "0,2"}, stateB.Select(Function(x) String.Join(",", x)))
+        Assert.Equal({"H3,H3"}, genC.Select(Function(x) String.Join(",", x)))
+        Assert.Equal({"s2,s4"}, statusC.Select(Function(x) String.Join(",", x)))
+        Dim states, statuses As List(Of List(Of List(Of String)))
+        Dim hinges As List(Of List(Of String))
+        Dim frames As New List(Of String)
+        hinge.DealMaxMinData(frameB, genB, stateB, statusB, states, statuses, hinges, frames)
+        Assert.Equal({"2"}, hinge.hingeStateList)
+        Assert.Equal({"B1", "B2"}, frames)
+    End Sub
+
+    <Fact>
+    Public Sub AnUnactiveFirstHingeGetsAnEmptyEntry()
+        Dim hinge As New Hinge(Enumerable.Range(0, 24).Select(Function(i) New List(Of String)).ToList())
+        Dim states As List(Of List(Of List(Of String))) = Nothing, statuses As List(Of List(Of List(Of String))) = Nothing
+        Dim hinges As List(Of List(Of String)) = Nothing
+        Dim frames As New List(Of String)
+        hinge.DealMaxMinData(New List(Of List(Of String)) From {New List(Of String) From {"F1"}},
+                             New List(Of List(Of String)) From {New List(Of String) From {"Unactive", "H1"}},
+                             New List(Of List(Of String)) From {New List(Of String) From {"1", "3"}},
+                             New List(Of List(Of String)) From {New List(Of String) From {"a", "b"}},
+                             states, statuses, hinges, frames)
+        Assert.Equal({"Unactive", "H1"}, hinges.Select(Function(h) h(0)))
+        Assert.Equal({"3"}, hinge.hingeStateList)
     End Sub
 End Class

@@ -89,14 +89,16 @@ End Class
 
 Public Class YjkReportFileTests
     <Fact>
-    Public Sub WzqGivesMassParticipation()
+    Public Sub WzqGivesMassParticipationAndIsPassWithItsReport()
         Using f As New ReportFolder
-            f.Write("model.OUT/wzq.out", Encoding.Default, "  有效质量系数 (98.52%) X 方向", "  有效质量系数 (97.10%) Y 方向", "  -", "  -", "  振型号  周期")
+            f.Write("model.OUT/wzq.out", Encoding.GetEncoding(936), "  有效质量系数 (98.52%) X 方向", "  有效质量系数 (97.10%) Y 方向", "  -", "  -", "  振型号  周期")
             Dim wzq As New wzqObject(Path.Combine(f.Path, "model"))
             wzq.get_wzqtxt()
             Dim x As String = "", y As String = ""
             wzq.get_MassPaticipateInfo(x, y)
             Assert.Equal({"98.52", "97.10"}, {x, y})
+            Assert.True(wzq.IsPass(Path.Combine(f.Path, "model")))
+            Assert.False(wzq.IsPass(Path.Combine(f.Path, "other")))
         End Using
     End Sub
 
@@ -134,7 +136,7 @@ Public Class YjkReportFileTests
     <Fact>
     Public Sub FoundationQuantitiesGoToTheDatabase()
         Using f As New ReportFolder
-            f.Write("model.OUT/基础工程量.TXT", Encoding.Default, "汇总信息", "全部底板(不含局部放大) 包含的承台混凝土体积为 :", "  356.8",
+            f.Write("model.OUT/基础工程量.TXT", Encoding.GetEncoding(936), "汇总信息", "全部底板(不含局部放大) 包含的承台混凝土体积为 :", "  356.8",
                     "全部承台钢筋重量 =", "12.5", "全部承台钢筋重量 =", "3.25", "汇总信息", "全部承台钢筋重量 =", "100")
             sqlite_helper.dbpath = Path.Combine(f.Path, "figures.db3")
             Dim q As New 基础工程量Object(Path.Combine(f.Path, "model"))

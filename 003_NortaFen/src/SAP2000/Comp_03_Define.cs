@@ -28,12 +28,11 @@ public static class Comp_03_Define
         if (_sapmodel == null)
         {
             try { _sapmodel = TigerKinLib.CSI.SAP2000.General.SapModel; }
-            catch (System.Exception) { comp.AddRuntimeMessage(GH_RuntimeMessageLevel.Error, "未连接到SAP2000"); }
-            comp.AddRuntimeMessage(GH_RuntimeMessageLevel.Error, "未连接到SAP2000");
+            catch (System.Exception) { }
             secName = string.Empty;
-            // If fetching the model again still gives null, the method ends here with an empty
-            // name.
-            if (_sapmodel == null) return;
+            // If fetching the model again still gives null, the method ends here with an error and
+            // an empty name.
+            if (_sapmodel == null) { comp.AddRuntimeMessage(GH_RuntimeMessageLevel.Error, "未连接到SAP2000"); return; }
         }
 
         string name = string.Empty;
@@ -80,8 +79,9 @@ public static class Comp_03_Define
 
     public static List<tgkFrameSectionBase> ParseDBSection(Io<object> sapmodel, bool runIt = false)
     {
-        // Returns null rather than an empty list when the handle does not give a valid model, so
-        // callers must check for null.
+        // Returns null rather than an empty list when runIt is off or the handle does not give a
+        // valid model, so callers must check for null.
+        if (!runIt) return null;
         var realsew = mApplication.CastToSAPModel(sapmodel);
         if (realsew.IsValid())
         {

@@ -22,7 +22,7 @@ using NortaFen.WPF;
 
 namespace NortaFen.mGeneral
 {
-    public class Comp_General_03_Model
+    public static partial class Comp_General_03_Model
     {
 
         internal static bool _defbool = false;
@@ -123,7 +123,9 @@ namespace NortaFen.mGeneral
             }
         }
 
-
+        // ShowFrameLocalAxis, AssignFrameParams and FrameSectionMesh are built from .4, .2 and .3,
+        // whose attributes give their components.
+#if FRAMEMODEL_FIRST_COPIES
         public static void ShowFrameLocalAxis(TigerKinLib.mGrasshopper.tgkFrameObject frame, out Line localY, out Line localZ, double size =1)
         {
             // Both lines start at the centre line's midpoint and run 100 times size along the
@@ -157,6 +159,7 @@ namespace NortaFen.mGeneral
 
             return frame.GenAreaObejctAsMesh(frameline, frame_outline);
         }
+#endif
 
         public static List<Brep> FrameSectionBrep(tgkFrameObject frame)
         {

@@ -26,8 +26,6 @@ using TigerKinLib.RhinoFunc;
 using TigerKinLib.Geometry.mExtension;
 using TigerKinLib.mEPPlus;
 using TriangleNet.Geometry;
-using TriangleNet.Tools;
-using Wpf.Ui.Controls;
 namespace NortaFen.mGeneral
 {
     public static class Comp_General_07_Utility

@@ -11,7 +11,6 @@ using Rhino.Geometry;
 using Rhino.Collections;
 using ArchiToolkit.Grasshopper;
 using System.Windows.Forms;
-using ClosedXML.Excel;
 using Microsoft.Win32;
 using ArchiToolkit.Grasshopper.Parameters;
 using GH_IO.Serialization;

@@ -11,7 +11,6 @@ using Rhino.Geometry;
 using Rhino.Collections;
 using ArchiToolkit.Grasshopper;
 using System.Windows.Forms;
-using ClosedXML.Excel;
 using Microsoft.Win32;
 using ArchiToolkit.Grasshopper.Parameters;
 using GH_IO.Serialization;
@@ -91,7 +90,7 @@ namespace NortaFen.mGeneral
         protected override void SolveInstance(IGH_DataAccess DA)
         {
             // Input variables
-            var excelfile = ActiveObjectHelper.GetDataItem<string>(DA, 0);
+            string excelfile = ActiveObjectHelper.GetDataItem<string>(DA, 0);
             var runit = ActiveObjectHelper.GetDataItem<bool>(DA, 1);
 
             // Output variables

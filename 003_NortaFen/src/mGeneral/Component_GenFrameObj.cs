@@ -30,7 +30,11 @@ namespace NortaFen.mGeneral
 {
     [ArchiToolkitCategory("Tigerkin")]
     [ArchiToolkitSubcategory("02.单元 Element")]
+#if WPF
     public sealed partial class Component_GenFrameObj : GhWpfComponent<Frameobj_View, Comp_Frameobj_ViewModel>
+#else
+    public sealed partial class Component_GenFrameObj : GH_Component
+#endif
     {
         /// <summary>
         /// When true, DrawViewportMeshes draws the joined frame mesh; when false, only the base

@@ -11,7 +11,6 @@ using Rhino.Geometry;
 using Rhino.Collections;
 using ArchiToolkit.Grasshopper;
 using System.Windows.Forms;
-using ClosedXML.Excel;
 using Microsoft.Win32;
 using ArchiToolkit.Grasshopper.Parameters;
 using GH_IO.Serialization;
@@ -103,8 +102,8 @@ namespace NortaFen.mGeneral
         protected override void SolveInstance(IGH_DataAccess DA)
         {
             // Input variables
-            var excelfile = ActiveObjectHelper.GetDataItem<string>(DA, 0);
-            var sheet = ActiveObjectHelper.GetDataItem<string>(DA, 1);
+            string excelfile = ActiveObjectHelper.GetDataItem<string>(DA, 0);
+            string sheet = ActiveObjectHelper.GetDataItem<string>(DA, 1);
             var runit = ActiveObjectHelper.GetDataItem<bool>(DA, 2);
 
             // Output variables

@@ -71,7 +71,9 @@ Public Class BS_AreaBase
     End Function
 
     Public Sub New(areaname As String, secname As String, vertexList As List(Of ptBase))
-
+        name = areaname
+        Section = secname
+        Vertex = vertexList
     End Sub
 
     Public Sub New()

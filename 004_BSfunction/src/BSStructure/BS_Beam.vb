@@ -6,7 +6,7 @@ Namespace BSStructure
         Inherits BS_FrameBase
 
         Public Sub New(Frame As String, Sec As String, j1 As ptBase, j2 As ptBase)
-
+            MyBase.New(Frame, Sec, j1, j2)
         End Sub
 
         Public Sub New()

@@ -6,7 +6,7 @@ Namespace BSStructure
         Inherits BS_FrameBase
 
         Public Sub New(frame As String, sec As String, j1 As ptBase, j2 As ptBase)
-
+            MyBase.New(frame, sec, j1, j2)
         End Sub
 
         ''' <summary>
@@ -19,10 +19,6 @@ Namespace BSStructure
         Public Property ZYB_ZH As Double
 
 
-        ''' <summary>
-        ''' Starts at the underlying enum value 0 because the constructor assigns nothing, and ZYB
-        ''' and ZYB_ZH likewise start at 0 until the caller sets them.
-        ''' </summary>
         Public Property BraceKind As BS_YJK_Enum.BraceKind
 
     End Class

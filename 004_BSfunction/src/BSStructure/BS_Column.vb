@@ -58,8 +58,7 @@ Public Class BS_Column
         ' Four times the corner bar area over the section area: AsCorner 400 and SecArea 160000
         ' give 0.01; a SecArea of 0 gives Infinity or NaN, not an exception.
         AsRatio = AsCorner * 4 / SecArea
-        ' The result is stored in AsRatio; the return value is always 0.
-        Return 0
+        Return AsRatio
     End Function
 End Class
 End Namespace

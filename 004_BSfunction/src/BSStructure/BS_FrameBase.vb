@@ -34,21 +34,22 @@ Namespace BSStructure
         Property jybratio As Double '剪压比
         Property jyb As Double '剪压比
         Property jybmax As Double '剪压比
-        ''' <summary>
-        ''' The ptBase references and Section start as Nothing until a caller assigns them.
-        ''' </summary>
         Property JD1 As ptBase '节点1
         Property JD2 As ptBase '节点2
         Property Section As String '截面名称
 
         Sub getCoord(framename As String,
                               ByRef x1 As Double, ByRef y1 As Double, ByRef z1 As Double, ByRef x2 As Double, ByRef y2 As Double, ByRef z2 As Double)
-
+            x1 = JD1.x : y1 = JD1.y : z1 = JD1.z
+            x2 = JD2.x : y2 = JD2.y : z2 = JD2.z
 
         End Sub
 
         Sub New(frame As String, sec As String, j1 As ptBase, j2 As ptBase)
-
+            name = frame
+            Section = sec
+            JD1 = j1
+            JD2 = j2
         End Sub
         Sub New()
 
@@ -60,9 +61,13 @@ Namespace BSStructure
         ''' throws.
         ''' </summary>
         Property KZDJ_Dic As Dictionary(Of String, Integer) '控制工况计数器
+        '截面类型：名称（如"矩形"）或编号
         Public Function getSecKind(shapeVal As String) As Integer
+            Return CInt([Enum].Parse(GetType(BS_YJK_Enum.SecKind), shapeVal.Trim()))
         End Function
+        '材料类型：名称（如"混凝土"）或编号
         Public Function getMatKind(shapeVal As String) As Integer
+            Return CInt([Enum].Parse(GetType(BS_YJK_Enum.MatKind), shapeVal.Trim()))
         End Function
 
         ''' <summary>

@@ -488,11 +488,25 @@ Public Class BS_ModelData
     ''' result can be assigned to it directly.
     ''' </summary>
     Public Property WallPLObjects As List(Of BS_WallPLObject)
+    ''' <summary>
+    ''' Sets yjkpostDataLabel to the names of the properties in the 模型数据 category, in
+    ''' declaration order: the per-floor results that YJK post-processing shows.
+    ''' </summary>
     Public Sub getPropForYJKPost()
-
+        yjkpostDataLabel = New List(Of String)
+        For Each p In Me.GetType().GetProperties()
+            Dim cat = CType(Attribute.GetCustomAttribute(p, GetType(System.ComponentModel.CategoryAttribute)), System.ComponentModel.CategoryAttribute)
+            If cat IsNot Nothing AndAlso cat.Category = "模型数据" Then
+                yjkpostDataLabel.Add(p.Name)
+            End If
+        Next
     End Sub
+    ''' <summary>
+    ''' Adds one property name to yjkpostDataLabel (made when still Nothing) unless it is listed.
+    ''' </summary>
     Public Sub addPropForYJKPost(name As String)
-
+        If yjkpostDataLabel Is Nothing Then yjkpostDataLabel = New List(Of String)
+        If Not yjkpostDataLabel.Contains(name) Then yjkpostDataLabel.Add(name)
     End Sub
     ''' <summary>
     ''' The list is created inside the call, so each call returns a separate instance owned by the
@@ -500,7 +514,10 @@ Public Class BS_ModelData
     ''' </summary>
     Public Function getValueListByPropName(propname As String, yjkmodel As BS_ModelData) As List(Of Double)
         Dim dataList As New List(Of Double)
-
+        '逐项转为数值，文字按 Val 读
+        For Each item In PropValues(propname, yjkmodel)
+            dataList.Add(If(TypeOf item Is String, Val(item), Convert.ToDouble(item)))
+        Next
 
         Return dataList
     End Function
@@ -511,7 +528,9 @@ Public Class BS_ModelData
     ''' </summary>
     Public Function getValueListByPropName_String(propname As String, yjkmodel As BS_ModelData) As List(Of String)
         Dim dataList As New List(Of String)
-
+        For Each item In PropValues(propname, yjkmodel)
+            dataList.Add(Convert.ToString(item))
+        Next
 
         Return dataList
     End Function
@@ -528,9 +547,60 @@ Public Class BS_ModelData
 
     End Sub
 
+    ''' <summary>
+    ''' 从 yjkpath 的 dtlCalculate.db3（柱、墙及其所在自然层）和 dsnModelData.db3（轴压比）取柱、墙
+    ''' 轴压比，按楼层自下而上分组（ZYB_CoLu、ZYB_Wall 及其 _id），并拍平（...Flatten）。
+    ''' </summary>
     Public Sub ExtractZYB()
-
+        Dim calc As New yjk_sql.dtlCalc(yjkpath)
+        Dim dsn As New yjk_sql.BS_YJK_SQL_dsnModel(yjkpath)
+        Dim mdlno, flrno, j1, j2, id As List(Of String)
+        calc.get_ColumnInfonew(mdlno, flrno, j1, j2, id)
+        Dim colZyb = id.Select(Function(x)
+                                   Dim jkb, scx, scy, zyb As Double
+                                   dsn.getCoLumnInf(CInt(x), jkb, scx, scy, zyb)
+                                   Return zyb.ToString()
+                               End Function).ToList()
+        GroupByFloor(flrno, id, colZyb, ZYB_CoLu_id, ZYB_CoLu)
+        Dim wid As List(Of Integer), lb, rb, rt, lt, wflr, wno As List(Of String)
+        calc.get_WallInfo(wid, lb, rb, rt, lt, wflr, wno)
+        Dim wallZyb = wid.Select(Function(x)
+                                     Dim zyb, zh, jkb, scx, scy As Double
+                                     dsn.getWallInf(x, zyb, zh, jkb, scx, scy)
+                                     Return zyb.ToString()
+                                 End Function).ToList()
+        GroupByFloor(wflr, wid.Select(Function(x) x.ToString()).ToList(), wallZyb, ZYB_Wall_id, ZYB_Wall)
+        ZYB_CoLuFlatten = DealYJK_ZYB(ZYB_CoLu)
+        ZYB_CoLu_idFlatten = DealYJK_ZYB(ZYB_CoLu_id)
+        ZYB_WallFlatten = DealYJK_ZYB(ZYB_Wall)
+        ZYB_Wall_idFlatten = DealYJK_ZYB(ZYB_Wall_id)
     End Sub
+
+    ''' <summary>
+    ''' Groups ids and values by floor number, floors in ascending order.
+    ''' </summary>
+    Private Shared Sub GroupByFloor(flr As List(Of String), ids As List(Of String), values As List(Of String), ByRef idGroups As List(Of List(Of String)), ByRef valueGroups As List(Of List(Of String)))
+        idGroups = New List(Of List(Of String))
+        valueGroups = New List(Of List(Of String))
+        For Each f In flr.Select(Function(x) CInt(x)).Distinct().OrderBy(Function(x) x)
+            Dim idx = Enumerable.Range(0, flr.Count).Where(Function(i) CInt(flr(i)) = f).ToList()
+            idGroups.Add(idx.Select(Function(i) ids(i)).ToList())
+            valueGroups.Add(idx.Select(Function(i) values(i)).ToList())
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The value of the property propname of yjkmodel as a sequence: a list or array item by item,
+    ''' a single value as one item, Nothing as none.
+    ''' </summary>
+    Private Shared Function PropValues(propname As String, yjkmodel As BS_ModelData) As IEnumerable(Of Object)
+        Dim p = GetType(BS_ModelData).GetProperty(propname)
+        If p Is Nothing Then Throw New ArgumentException("没有这个属性: " & propname, NameOf(propname))
+        Dim value = p.GetValue(yjkmodel)
+        If value Is Nothing Then Return New List(Of Object)
+        If TypeOf value Is IEnumerable AndAlso Not TypeOf value Is String Then Return CType(value, IEnumerable).Cast(Of Object)()
+        Return New List(Of Object) From {value}
+    End Function
     ''' <summary>
     ''' The signature takes nested rows and returns one flat list, the same shapes as
     ''' ZYB_CoLu/ZYB_CoLuFlatten and ZYB_Wall/ZYB_WallFlatten. flatList is the instance that gets
@@ -539,7 +609,13 @@ Public Class BS_ModelData
     Public Function DealYJK_ZYB(zybdata As List(Of List(Of String))) As List(Of String)
         Dim flowStringListList As New List(Of List(Of String))
         Dim flatList As New List(Of String)
-
+        '各层去掉空项后依次拼接
+        For Each row In zybdata
+            flowStringListList.Add(row.Where(Function(x) Not String.IsNullOrWhiteSpace(x)).ToList())
+        Next
+        For Each row In flowStringListList
+            flatList.AddRange(row)
+        Next
 
         Return flatList
     End Function
@@ -548,8 +624,101 @@ Public Class BS_ModelData
     ''' above.
     ''' </summary>
     Public Sub ExtractDataFromOut(yjkFoldPath As String)
+        ' wmass.out、WDISP.OUT、REVIEW\v02q.out 从 BS_yjkout_base.yjkfilespath 读，wzq.out 从
+        ' yjkFoldPath & ".OUT" 读；报告或其中某段不存在时，对应属性保持原值
+        yjkpath = yjkFoldPath
+        bswmass = New yjk_out.wmassObject(yjkFoldPath)
+        bsdis = New yjk_out.wdispObject(yjkFoldPath)
+        bswzq = New yjk_out.wzqObject(yjkFoldPath)
+        bsv02q = New yjk_out.v02qObject(yjkFoldPath)
+        bswzq.get_wzqtxt()
+        Dim m = bswmass, q = bswzq, v = bsv02q
+        Fill(Sub() DXSNumber = CInt(Val(m.get_DXSnumber())))
+        Fill(Sub() CalcSeis = m.get_Calc地震())
+        Fill(Sub() CalcWind = (m.get_Calc风() = "计算风"))
+        Fill(Sub()
+                 Dim ax, ay As List(Of String)
+                 m.get_ShearWallArea(ax, ay)
+                 ShearWallAreaX = ax : ShearWallAreaY = ay
+             End Sub)
+        Fill(Sub()
+                 Dim area As List(Of String)
+                 m.get_各层楼层面积(area)
+                 FloorArea = area
+             End Sub)
+        Fill(Sub()
+                 Dim flr, ratio, dead, live As List(Of String)
+                 m.get_MassRatio(flr, ratio, dead, live)
+                 MassRatio = ratio
+                 NDead = dead.Select(Function(x) Val(x)).ToList() : NLive = live.Select(Function(x) Val(x)).ToList()
+             End Sub)
+        Fill(Sub()
+                 Dim mass As String = Nothing
+                 m.get_MassAll(mass)
+                 MassAll = Val(mass)
+             End Sub)
+        Fill(Sub()
+                 Dim flr, tower As List(Of String)
+                 m.get_楼层属性(flr, tower)
+                 FloorList = flr : TowerList = tower : FlrNumber = flr.Count
+             End Sub)
+        Fill(Sub()
+                 SeiS_GZBX = m.get_刚重比X("地震") : SeiS_GZBY = m.get_刚重比Y("地震")
+                 Wind_GZBX = m.get_刚重比X("风") : Wind_GZBY = m.get_刚重比Y("风")
+             End Sub)
+        Fill(Sub() IsModifyV02 = m.isModifyV02())
+        Fill(Sub() V02_Uound = m.get_V02Ubound())
+        Fill(Sub()
+                 Dim flr, fx, fy As List(Of String)
+                 m.get_02V0Factor(flr, fx, fy)
+                 ModifyV02Fac_X = fx : ModifyV02Fac_Y = fy
+             End Sub)
+        Fill(Sub()
+                 Dim flr As List(Of String), rx, ry As List(Of Double)
+                 m.get_KJCZLRatio(flr, rx, ry)
+                 ShearCapacityRatioX = rx : ShearCapacityRatioY = ry
+             End Sub)
+        Fill(Sub()
+                 Dim x As String = Nothing, y As String = Nothing
+                 q.get_MassPaticipateInfo(x, y)
+                 ParticipateMassInfo_X = x : ParticipateMassInfo_Y = y
+             End Sub)
+        Fill(Sub()
+                 Dim zq, pdxs As List(Of String), nzxs As New List(Of String)
+                 q.get_Period(zq, pdxs, nzxs)
+                 Period = zq.Select(Function(x) Val(x)).ToList() : PDXSInfo = pdxs
+             End Sub)
+        Fill(Sub()
+                 Dim flr, jzb, dzjl, mx, df As List(Of String)
+                 q.get_JZB_X(flr, jzb, dzjl, mx, df)
+                 FloorList_JZB = flr : JZBX = jzb.Select(Function(x) Val(x)).ToList()
+             End Sub)
+        Fill(Sub()
+                 Dim flr, jzb, dzjl, my, df As List(Of String)
+                 q.get_JZB_Y(flr, jzb, dzjl, my, df)
+                 JZBY = jzb.Select(Function(x) Val(x)).ToList()
+             End Sub)
+        Fill(Sub()
+                 Dim vx, vy, fx, fy As List(Of String)
+                 v.get_V(vx, vy, fx, fy)
+                 CoLu_Seis_VRatio_X = vx : CoLu_Seis_VRatio_Y = vy
+             End Sub)
+        Fill(Sub()
+                 Dim flr, cmx, tmx, rx, cmy, tmy, ry As List(Of String)
+                 v.Get柱风倾覆力矩占比(flr, cmx, tmx, rx, cmy, tmy, ry)
+                 CoLu_QFLJRatio_X_Wind = rx : CoLu_QFLJRatio_Y_Wind = ry
+             End Sub)
+    End Sub
 
-
+    ''' <summary>
+    ''' Runs one extraction step of ExtractDataFromOut; a step whose report or section is missing
+    ''' (the parser throws) leaves its properties as they were.
+    ''' </summary>
+    Private Shared Sub Fill(dataStep As Action)
+        Try
+            dataStep()
+        Catch ex As Exception When TypeOf ex Is ArgumentException OrElse TypeOf ex Is NullReferenceException OrElse TypeOf ex Is InvalidCastException OrElse TypeOf ex Is IndexOutOfRangeException OrElse TypeOf ex Is InvalidOperationException
+        End Try
     End Sub
     ''' <summary>
     ''' A new list is returned on each call, so assigning the result to WallPLObjects replaces the

@@ -7,7 +7,9 @@ Public Class ptBase
     Public Property y As Double
     Public Property z As Double
     Public Sub New(ptx As Double, pty As Double, ptz As Double)
-
+        x = ptx
+        y = pty
+        z = ptz
     End Sub
 End Class
 End Namespace

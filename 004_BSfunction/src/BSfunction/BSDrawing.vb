@@ -6,8 +6,15 @@ Imports System.Math
 
 Namespace BSfunction
 Public Class BSDrawing
+    '按坐标画多边形，缩放到图框大小
     Public Sub drawpologon(picbox As PictureBox, x As List(Of String), y As List(Of String))
-
+        Dim ptF = x.Select(Function(k, i) New PointF(CSng(k), CSng(y(i)))).ToList()
+        Dim ratio = RatioCalc(picbox, ptF)
+        Dim bmp As New Bitmap(picbox.Width, picbox.Height)
+        Using g = Graphics.FromImage(bmp)
+            drawpologonByPointF(g, ptF, ratio)
+        End Using
+        picbox.Image = bmp
     End Sub
     Public Sub drawpologonByPointF(graph As Graphics, ptF As List(Of PointF), Optional ratio As Single = 1.0, Optional isfill As Boolean = False, Optional penwidth As Integer = 1)
 

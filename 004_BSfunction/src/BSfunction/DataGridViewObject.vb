@@ -8,6 +8,18 @@ Public Class DataGridViewObject
         dv.ColumnCount = columnname.Count
         Dim lo As New BSfunction.ListObject
         lo.AllIndexof(columnname, "n")
+        SetHeaders(dv, columnname, rownames)
+    End Sub
+    '列标题与行标题
+    Private Shared Sub SetHeaders(dv As UIDataGridView, columnname As List(Of String), rownames As List(Of String))
+        For i = 0 To columnname.Count - 1
+            dv.Columns(i).HeaderText = columnname(i)
+        Next
+        If rownames Is Nothing Then Return
+        If rownames.Count > dv.RowCount Then dv.RowCount = rownames.Count
+        For i = 0 To rownames.Count - 1
+            dv.Rows(i).HeaderCell.Value = rownames(i)
+        Next
     End Sub
     Public Shared Sub AddDataTnew(Of T)(dv As UIDataGridView, ColumnIdex As Integer, addedData As List(Of T))
         If dv.ColumnCount <= ColumnIdex Then
@@ -25,6 +37,7 @@ Public Class DataGridViewObject
         dv.RowCount = 20
         dv.ColumnCount = columnname.Count
         Dim lo As New BSfunction.ListObject
+        SetHeaders(dv, columnname, rownames)
     End Sub
 
     Public Sub ModifyCoLuWidth(udv As UIDataGridView, Optional ind As Integer = 0, Optional width As Double = 100)
@@ -41,7 +54,7 @@ Public Class DataGridViewObject
     Public Function GetDataByRows(UDV As UIDataGridView) As List(Of List(Of String))
         Dim returnValue As New List(Of List(Of String))
         For i = 0 To UDV.Rows.Count - 1
-            returnValue.Add(getDataString(UDV, i))
+            returnValue.Add(UDV.Rows(i).Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value)).ToList())
         Next
         Return returnValue
     End Function

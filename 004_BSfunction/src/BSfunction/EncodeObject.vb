@@ -11,8 +11,16 @@ Namespace BSfunction
 Public Class EncodeObject
     Public Function GetMAC(Optional qz As String = "")
         Dim mc As String
-        Dim mq As ManagementClass = New ManagementClass("Win32_NetworkAdapterConfiguration")
-        Dim moc As ManagementObjectCollection = mq.GetInstances()
+        Dim moc As ManagementObjectCollection
+        Try
+            Dim mq As ManagementClass = New ManagementClass("Win32_NetworkAdapterConfiguration")
+            moc = mq.GetInstances()
+        Catch ex As NotImplementedException
+            'Mono 没有 WMI：取第一个启用的非回环网卡
+            Dim nic = NetworkInformation.NetworkInterface.GetAllNetworkInterfaces().FirstOrDefault(Function(x) x.OperationalStatus = NetworkInformation.OperationalStatus.Up AndAlso x.NetworkInterfaceType <> NetworkInformation.NetworkInterfaceType.Loopback)
+            If nic Is Nothing Then Return Nothing
+            Return String.Join(":", nic.GetPhysicalAddress().GetAddressBytes().Select(Function(x) x.ToString("X2")))
+        End Try
         For Each mo In moc
             If (CType(mo, ManagementObject)("IPEnabled")) = True Then
                 mc = CType(mo, ManagementObject)("MacAddress").ToString()
@@ -87,26 +95,21 @@ Public Class EncodeObject
 
     '新一代加密
     Public Function Veri_Helper(Optional logpath As String = "\\fileserver.example\share\logs\YJKlog\YJKHelper.log") As Boolean
-        VeriTime(2024, 6, 7)
-        Return True
+        Return VeriTime(2024, 6, 7)
     End Function
     Public Function Veri_EHelper(Optional logpath As String = "\\fileserver.example\share\logs\YJKlog\YJKEHelper.log") As Boolean
-        VeriTime(2024, 6, 7)
-        Return True
+        Return VeriTime(2024, 6, 7)
     End Function
     Public Function Veri_POST(Optional str As String = "YJKPost", Optional Record As Boolean = True) As Boolean
-        VeriTime(2024, 6, 7)
-        Return True
+        Return VeriTime(2024, 6, 7)
     End Function
 
     Public Function VERI_SAP消能减震(Optional str As String = "XNJZ", Optional Record As Boolean = True) As Boolean
-        VeriTime(2024, 6, 7)
-        Return True
+        Return VeriTime(2024, 6, 7)
     End Function
 
     Public Function VERI_SAPTKnew(Optional str As String = "SAPTK", Optional Record As Boolean = True) As Boolean
-        VeriTime(2024, 6, 7)
-        Return True
+        Return VeriTime(2024, 6, 7)
     End Function
     Public Function Veri_SAPTK(Optional logpath As String = "\\fileserver.example\share\logs\SAP2000log\sap2k.log") As Boolean
         Return True

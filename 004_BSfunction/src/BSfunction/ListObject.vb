@@ -126,12 +126,25 @@ Public Class ListObject
     ''' holds the column names; any other object (such as a CalreVik.Hinge) is read as the table of
     ''' its private List(Of String) columns, named after its fields without their "m" prefix. Column names
     ''' match without regard to case or underscores ("Output_Case" is OutputCase). The result has
-    ''' Keys (in the order first met) and Values: for each key, the table of its rows, header first.
+    ''' Keys (in the order first met) and Values: for each key, the table of its rows, header first;
+    ''' and, when the table has a Frame column, ByFrame: the column Key1 frame by frame (for each
+    ''' frame in the order first met, its values).
     ''' </summary>
     Public Function groupBy(table As Object, Key1 As String)
         Dim rows = AsTable(table)
         Dim col = ColumnIndex(rows(0), Key1)
         Dim result As New KeyedTables
+        Dim frame = rows(0).FindIndex(Function(h) h.Replace("_", "").ToLowerInvariant() = "frame")
+        Dim frames As New List(Of String)
+        For i = 1 To If(frame < 0, 0, rows.Count - 1)
+            Dim f = frames.IndexOf(rows(i)(frame))
+            If f < 0 Then
+                frames.Add(rows(i)(frame))
+                result.ByFrame.Add(New List(Of String))
+                f = frames.Count - 1
+            End If
+            result.ByFrame(f).Add(rows(i)(col))
+        Next
         For i = 1 To rows.Count - 1
             Dim k = result.Keys.IndexOf(rows(i)(col))
             If k < 0 Then
@@ -152,11 +165,12 @@ Public Class ListObject
         Return Enumerable.Range(0, keys.Count).Where(Function(i) keys(i) = Value).ToList()
     End Function
     ''' <summary>
-    ''' The keys and the tables of a groupBy, in the same order.
+    ''' The keys and the tables of a groupBy, in the same order, and its column frame by frame.
     ''' </summary>
     Public Class KeyedTables
         Public ReadOnly Property Keys As New List(Of String)
         Public ReadOnly Property Values As New List(Of List(Of List(Of String)))
+        Public ReadOnly Property ByFrame As New List(Of List(Of String))
     End Class
     Private Shared Function AsTable(table As Object) As List(Of List(Of String))
         If TypeOf table Is List(Of List(Of String)) Then Return table

@@ -22,7 +22,18 @@ Public Class SQLObject
 
     Public Sub insert_data(tablename As String, c As List(Of String), value As List(Of String))
         Dim [cstr] = String.Join(",", c.Select(Function(x) "'" & x & "'").ToList)
-        Dim valuestr = String.Join(",", value.Select(Function(x) "'" & x & "'").ToList)
+        Dim valuestr = String.Join(",", value.Select(Function(x, i) "@p" & i).ToList)
+        Dim conn As SQLiteConnection = OpenDB()
+        Try
+            Using cmd As New SQLiteCommand("insert into """ & tablename.Replace("""", """""") & """ (" & [cstr] & ") values (" & valuestr & ")", conn)
+                For i = 0 To value.Count - 1
+                    cmd.Parameters.AddWithValue("@p" & i, value(i))
+                Next
+                cmd.ExecuteNonQuery()
+            End Using
+        Finally
+            CloseDB(conn)
+        End Try
     End Sub
     Public Function ReadDB(connection As SQLiteConnection, tablename As String, colname As String) As List(Of String)
         Dim selectCmd = "select distinct(""" & colname.Replace("""", """""") & """) from """ & tablename.Replace("""", """""") & """"

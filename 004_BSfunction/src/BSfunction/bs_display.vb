@@ -7,20 +7,19 @@ Public Class BS_Display
     Public Sub New()
     End Sub
 
-    ''' <summary>
-    ''' Get returns Nothing and Set discards the value. mColorList is never assigned and addColor
-    ''' does nothing.
-    ''' </summary>
     Public Property colorlist
         Get
-            Return Nothing
+            Return mColorList
         End Get
         Set(value)
+            mColorList = value
         End Set
     End Property
 
+    '加入 BS_Color 的全部颜色
     Public Sub addColor()
-
+        If mColorList Is Nothing Then mColorList = New List(Of Color)
+        mColorList.AddRange(New BS_Color().ColorList())
     End Sub
 
 End Class

@@ -31,9 +31,18 @@ Public Class Frame
         Return list
     End Function
 
+    ''' <summary>
+    ''' The beam's direction in plan: the angle from the global X axis to the line from its first to
+    ''' its second end, in degrees from 0 up to 180 (a beam along Y gives 90, either way round).
+    ''' </summary>
     Function getBeamDirection(ByVal beamname As String)
         '获取梁的方向
-        Return Nothing
+        Dim vx, vy, vz As Double
+        getDirection(beamname, vx, vy, vz)
+        Dim ang As Double = Math.Round(Math.Atan2(vy, vx) * 180 / Math.PI, 9)
+        If ang < 0 Then ang += 180
+        If ang >= 180 Then ang -= 180
+        Return ang
     End Function
     ''' <summary>
     ''' Straight-line distance between the frame's end joints in the model's current units, returned
@@ -168,12 +177,31 @@ Public Class Frame
         Return list
     End Function
 
+    ''' <summary>
+    ''' The unit vector from the frame's first end to its second.
+    ''' </summary>
     Sub getDirection(ByVal framename As String, ByRef vx As Double, ByRef vy As Double, ByRef vz As Double)
+        Dim s1, s2 As String
+        Dim x1, y1, z1, x2, y2, z2 As Double
+        mSapModel.FrameObj.GetPoints(framename, s1, s2)
+        mSapModel.PointObj.GetCoordCartesian(s1, x1, y1, z1)
+        mSapModel.PointObj.GetCoordCartesian(s2, x2, y2, z2)
+        Dim l As Double = get_FrameLength(framename)
+        vx = (x2 - x1) / l
+        vy = (y2 - y1) / l
+        vz = (z2 - z1) / l
     End Sub
 
+    ''' <summary>
+    ''' True when the two frames run the same way or opposite ways: the cross product of their unit
+    ''' directions is shorter than 1e-6.
+    ''' </summary>
     Function isParallel(ByVal f1 As String, ByVal f2 As String)
         '判断两根线是不是平行
-        Return True
+        Dim ax, ay, az, bx, by, bz As Double
+        getDirection(f1, ax, ay, az)
+        getDirection(f2, bx, by, bz)
+        Return Math.Sqrt((ay * bz - az * by) ^ 2 + (az * bx - ax * bz) ^ 2 + (ax * by - ay * bx) ^ 2) < 0.000001
     End Function
 
 End Class

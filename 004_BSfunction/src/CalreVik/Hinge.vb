@@ -206,9 +206,10 @@ Public Class Hinge
                           ByRef groupedstatusBeam As List(Of List(Of String)), ByRef groupedstatusCol As List(Of List(Of String)))
         ' Narrows this table to one case and splits it into beams and columns. Rows are grouped by
         ' Output_Case and the group at the first index matching Casename is taken; that group is
-        ' split by FrameType into the "梁" (beam) and "柱" (column) groups. Each of those is grouped
-        ' again by GenHinge, HingeState and HingeStatus, and the group values are returned. Only
-        ' index 0 of each lookup is read, so a match must exist.
+        ' split by FrameType into the "梁" (beam) and "柱" (column) groups. Each of those is split
+        ' frame by frame into its GenHinge, HingeState and HingeStatus values, and the Frame outputs
+        ' become the frame names frame by frame, as DealMaxMinData takes them. Only index 0 of each
+        ' lookup is read, so a match must exist.
         Dim Langui As New General
         '根据"梁铰状态数据.xlsx"按照以下分类：{1}StepType(分析类型)
         Dim bsquery As New BSfunction.ListObject '分类类实例
@@ -226,21 +227,24 @@ Public Class Hinge
         groupedFrameCol = groupedFrameBeamValue(framecolindex(0))
         '分类Stephinge ,根据工况进行分类
         Dim groupedGenHinge = bsquery.groupBy(groupedFrameBeam, Key1:="GenHinge")
-        groupedGenHingeBeam = groupedGenHinge.Values
+        groupedGenHingeBeam = groupedGenHinge.ByFrame
         Dim groupedGenHingeColGroup = bsquery.groupBy(groupedFrameCol, Key1:="GenHinge")
-        groupedGenHingeCol = groupedGenHingeColGroup.Values
+        groupedGenHingeCol = groupedGenHingeColGroup.ByFrame
         '按照Hingestdate分类，Hinge state
         Dim groupedstate = bsquery.groupBy(groupedFrameBeam, Key1:="HingeState")
-        groupedstateBeam = groupedstate.Values
+        groupedstateBeam = groupedstate.ByFrame
         Dim groupedStateColGroup = bsquery.groupBy(groupedFrameCol, Key1:="HingeState")
         Dim groupedstatekey = groupedStateColGroup.keys
-        groupedstateCol = groupedStateColGroup.values
+        groupedstateCol = groupedStateColGroup.ByFrame
         '按照Hinge status分类,梁的分类
         Dim groupedstatus = bsquery.groupBy(groupedFrameBeam, Key1:="HingeStatus")
-        groupedstatusBeam = groupedstatus.Values
+        groupedstatusBeam = groupedstatus.ByFrame
         '分类，列的分类
         Dim groupedStatusColGroup = bsquery.groupBy(groupedFrameCol, Key1:="HingeStatus")
-        groupedstatusCol = groupedStatusColGroup.values
+        groupedstatusCol = groupedStatusColGroup.ByFrame
+        '构件名按构件分组，与以上各组一一对应
+        groupedFrameBeam = bsquery.groupBy(groupedFrameBeam, Key1:="Frame").ByFrame
+        groupedFrameCol = bsquery.groupBy(groupedFrameCol, Key1:="Frame").ByFrame
 
 
     End Sub
@@ -264,9 +268,9 @@ Public Class Hinge
             Dim outframei As List(Of String)
             Dim collisti As List(Of String)
             Dim collisti2 As List(Of String)
-            Dim hingeisting As List(Of String)
-            Dim hingestatusting As List(Of String)
-            Dim collisti3 As List(Of List(Of String))
+            Dim hingeisting As New List(Of String)
+            Dim hingestatusting As New List(Of String)
+            Dim collisti3 As New List(Of List(Of String))
             For j = 0 To groupedGenhinge(i).Count - 1 'hinge {2}筛去隐藏（unactive)的铰点
                 ' Exact, case-sensitive match on "Unactive".
                 If groupedGenhinge(i)(j) <> "Unactive" Then

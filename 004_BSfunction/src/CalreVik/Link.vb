@@ -49,8 +49,7 @@ Public Class Link
         Return sd
     End Function
     ''' <summary>
-    ''' Reads the link's two end joint names and takes TickCount before and after that call. It then
-    ''' returns True for any link, area and diff.
+    ''' True when either end of the link lies on the area (Point.Point_is_on_Area with diff).
     ''' </summary>
     Public Function Link_is_linkto_Area(ByVal linkname As String, ByVal areaname As String, Optional diff As Double = 0.0) As Boolean
 
@@ -62,12 +61,13 @@ Public Class Link
         Dim Time1 As Integer = Environment.TickCount
         retcode = mSapModel.LinkObj.GetPoints(linkname, PointName1, PointName2)
         Dim Time2 As Integer = Environment.TickCount
-        Return True
+        Dim myPointclass As New CalreVik.Point(mSapModel)
+        Return myPointclass.Point_is_on_Area(areaname, PointName1, diff) OrElse myPointclass.Point_is_on_Area(areaname, PointName2, diff)
     End Function
 
     ''' <summary>
-    ''' Reads f1's end joints through a Frame helper on the same model, then reads each end's
-    ''' coordinates. This procedure creates no object in the model.
+    ''' Builds a link-restrained wall along frame f1 up to frame f2 above it: the floor height is the
+    ''' height of f2 over f1 (GenWallLink_ByFloorHeightAnd2Point from f1's ends).
     ''' </summary>
     Public Sub GenWallLinkByFrame(ByVal f1 As String, ByVal f2 As String, ByVal wallwidth As Double, ByVal linkheight As Double, ByVal offsetval As Double, ByVal wallprop As String, ByVal linkprop As String, Optional ByVal setAngle As Boolean = False)
         '![重要备注]创建一个可能作为墙变量,具有一定墙宽和墙高，link会沿着墙面进行转换，即对平面墙有效,该墙单元，用杆件来进行约束
@@ -96,10 +96,19 @@ Public Class Link
         p1 = (pl + 1) / 2
         mSapModel.PointObj.GetCoordCartesian(ptn2, x11, y11, z11)
         p2 = (pl + 1) / 2
+        '墙沿f1布置，层高为f2与f1的高差
+        Dim bx1, by1, bz1, bx2, by2, bz2, tz As Double
+        Dim ptf2, ptf22 As String
+        mSapModel.PointObj.GetCoordCartesian(ptn1, bx1, by1, bz1)
+        mSapModel.PointObj.GetCoordCartesian(ptn2, bx2, by2, bz2)
+        myframeclass.get_Point(f2, ptf2, ptf22)
+        mSapModel.PointObj.GetCoordCartesian(ptf2, dx, dy, tz)
+        GenWallLink_ByFloorHeightAnd2Point(New tg_Point(bx1, by1, bz1), New tg_Point(bx2, by2, bz2), tz - bz1, wallwidth, linkheight, offsetval, wallprop, linkprop, setAngle)
     End Sub
     ''' <summary>
-    ''' Reads the coordinates of pt1 and pt2. When their Y values agree within 0.001 model units, it
-    ''' orders f1's end joints into AFnm1. Nothing is written to the model.
+    ''' Builds a link-restrained wall from point pt1 towards pt2 up to frame f1 above them: the floor
+    ''' height is the height of f1 over pt1 (GenWallLink_ByFloorHeightAnd2Point). When the Y values
+    ''' of pt1 and pt2 agree within 0.001 model units, f1's end joints are also ordered into AFnm1.
     ''' </summary>
     Public Sub GenWallLink_ByPointFrame(ByVal f1 As String, ByVal pt1 As String, ByVal pt2 As String, ByVal wallwidth As Double, ByVal linkheight As Double, ByVal offsetval As Double, ByVal propwall As String, ByVal proplink As String, Optional ByVal setAngle As Boolean = False)
         Dim s As String, sd As Double
@@ -146,15 +155,20 @@ Public Class Link
                 AFnm1(1) = ptn1
             End If
         End If
+        '层高为f1与pt1的高差
+        myframeclass.get_Point(f1, ptn1, ptn2)
+        mSapModel.PointObj.GetCoordCartesian(ptn1, Lx1, Ly1, f1z1)
+        GenWallLink_ByFloorHeightAnd2Point(New tg_Point(px1, py1, ptz1), New tg_Point(px2, py2, ptz2), f1z1 - ptz1, wallwidth, linkheight, offsetval, propwall, proplink, setAngle)
     End Sub
 
 
 #Region "link内部的程序"
 
     ''' <summary>
-    ''' tg_Point and Tg_Point are one type, since Visual Basic names are case-insensitive. Apart
-    ''' from the declarations, the only statement copies linklist, which is Nothing, into linkcopy,
-    ''' so the call leaves the model unchanged.
+    ''' Adds a wall (an area of propwall) from the floor at pt1 towards pt2, starting offsetval from
+    ''' pt1 and wallwidth wide, floorheight − linkheight high, and a link of proplink from the middle
+    ''' of its top up to the floor above. tg_Point and Tg_Point are one type, since Visual Basic
+    ''' names are case-insensitive.
     ''' </summary>
     Public Sub GenWallLink_ByFloorHeightAnd2Point(ByVal pt1 As tg_Point, ByVal pt2 As tg_Point, ByVal floorheight As Double, ByVal wallwidth As Double, ByVal linkheight As Double, ByVal offsetval As Double, ByVal propwall As String, ByVal proplink As String, Optional ByVal setAngle As Boolean = False)
         '![用途]  根据一段长度，创建一堵墙,可以直接选择用哪根构件约束，进行定义，以适应不同的情况，这也是之所以创建link约束墙的原因
@@ -240,36 +254,103 @@ Public Class Link
         Dim rt() As Double
         Dim linkcopy, linklist As List(Of String)
         linkcopy = linklist
-
+        '墙底两点：自pt1沿pt1→pt2偏移offsetval，宽wallwidth；墙高为层高减去link高度，link自墙顶中点至层顶
+        Dim wallvec As New tg_Vector(pt1, New tg_Point(pt2.x, pt2.y, pt1.z))
+        wallheight = floorheight - linkheight
+        p1 = tg_Point.OffsetByDistance(pt1, wallvec, offsetval)
+        p2 = tg_Point.OffsetByDistance(p1, wallvec, wallwidth)
+        p3 = New tg_Point(p2.x, p2.y, p2.z + wallheight)
+        p4 = New tg_Point(p1.x, p1.y, p1.z + wallheight)
+        p5 = New tg_Point((p3.x + p4.x) / 2, (p3.y + p4.y) / 2, p3.z)
+        p6 = New tg_Point(p5.x, p5.y, p1.z + floorheight)
+        mpoint = {AddPoint(p1), AddPoint(p2), AddPoint(p3), AddPoint(p4)}
+        mSapModel.AreaObj.AddByPoint(4, mpoint, pnml1, propwall)
+        AddLink(AddPoint(p5), AddPoint(p6), proplink, setAngle, pt1, pt2)
     End Sub
 
     ''' <summary>
-    ''' Empty body, so the call leaves the model unchanged.
+    ''' Adds a chevron brace: two frames of propFrame from the floor points offsetval and
+    ''' offsetval + wallwidth from pt1 (towards pt2) up to their middle at half the floor height, and
+    ''' a link of proplink from there up to the floor above.
     ''' </summary>
     Public Sub GenKBraceLink_ByFloorHeightAnd2Point(ByVal pt1 As tg_Point, ByVal pt2 As tg_Point, ByVal floorheight As Double, ByVal wallwidth As Double, ByVal offsetval As Double, ByVal propFrame As String, ByVal proplink As String, Optional ByVal setAngle As Boolean = False)
+        '人字撑：两根支撑自底部两点交于半层高处的中点，link自交点竖向至层顶
+        Dim vec As New tg_Vector(pt1, New tg_Point(pt2.x, pt2.y, pt1.z))
+        Dim a = tg_Point.OffsetByDistance(pt1, vec, offsetval)
+        Dim b = tg_Point.OffsetByDistance(a, vec, wallwidth)
+        Dim c As New tg_Point((a.x + b.x) / 2, (a.y + b.y) / 2, a.z + floorheight / 2)
+        Dim t As New tg_Point(c.x, c.y, a.z + floorheight)
+        Dim cn = AddPoint(c)
+        Dim fname As String = ""
+        mSapModel.FrameObj.AddByPoint(AddPoint(a), cn, fname, propFrame)
+        mSapModel.FrameObj.AddByPoint(AddPoint(b), cn, fname, propFrame)
+        AddLink(cn, AddPoint(t), proplink, setAngle, pt1, pt2)
     End Sub
 
     ''' <summary>
-    ''' Empty body, like the K-brace procedure, so calling it leaves the model unchanged.
+    ''' Adds a diagonal brace from the floor point offsetval from pt1 (towards pt2) to the point
+    ''' wallwidth further on at the floor above: a frame of propFrame, and a link of proplink as its
+    ''' top linkheight.
     ''' </summary>
     Public Sub GenBraceLink_ByFloorHeightAnd2Point2(ByVal pt1 As tg_Point, ByVal pt2 As tg_Point, ByVal floorheight As Double, ByVal linkheight As Double, ByVal wallwidth As Double, ByVal offsetval As Double, ByVal propFrame As String, ByVal proplink As String, Optional ByVal setAngle As Boolean = False)
+        '斜撑：自底部点(偏移offsetval)至顶部点(再沿墙宽wallwidth)，顶端linkheight长的一段为link
+        Dim vec As New tg_Vector(pt1, New tg_Point(pt2.x, pt2.y, pt1.z))
+        Dim a = tg_Point.OffsetByDistance(pt1, vec, offsetval)
+        Dim b = tg_Point.OffsetByDistance(a, vec, wallwidth)
+        b.z = a.z + floorheight
+        Dim diag As New tg_Vector(a, b)
+        Dim m = tg_Point.OffsetByDistance(a, diag, diag.GetLength() - linkheight)
+        Dim mn = AddPoint(m)
+        Dim fname As String = ""
+        mSapModel.FrameObj.AddByPoint(AddPoint(a), mn, fname, propFrame)
+        AddLink(mn, AddPoint(b), proplink, setAngle, pt1, pt2)
     End Sub
 
     ''' <summary>
-    ''' Returns Nothing for every link, so a caller must test for Nothing before indexing the
-    ''' result.
+    ''' The name of the model's point at p, added when there is none.
+    ''' </summary>
+    Private Function AddPoint(ByVal p As tg_Point) As String
+        Dim name As String = ""
+        mSapModel.PointObj.AddCartesian(p.x, p.y, p.z, name)
+        Return name
+    End Function
+
+    ''' <summary>
+    ''' Adds a link of property proplink; with setAngle its local axes turn by the plan angle of the
+    ''' line pt1 → pt2, so that they follow the wall.
+    ''' </summary>
+    Private Sub AddLink(ByVal n1 As String, ByVal n2 As String, ByVal proplink As String, ByVal setAngle As Boolean, ByVal pt1 As tg_Point, ByVal pt2 As tg_Point)
+        Dim name As String = ""
+        mSapModel.LinkObj.AddByPoint(n1, n2, name, False, proplink)
+        If setAngle Then
+            mSapModel.LinkObj.SetLocalAxes(name, Math.Atan2(pt2.y - pt1.y, pt2.x - pt1.x) * 180 / Math.PI)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The midpoint {x, y, z} of the link's two ends.
     ''' </summary>
     Public Function CenterPoint(ByVal linkname As String) As List(Of Double)
-
-        Return Nothing
+        Dim n1, n2 As String
+        Dim x1, y1, z1, x2, y2, z2 As Double
+        mSapModel.LinkObj.GetPoints(linkname, n1, n2)
+        mSapModel.PointObj.GetCoordCartesian(n1, x1, y1, z1)
+        mSapModel.PointObj.GetCoordCartesian(n2, x2, y2, z2)
+        Return New List(Of Double) From {(x1 + x2) / 2, (y1 + y2) / 2, (z1 + z2) / 2}
     End Function
     ''' <summary>
-    ''' Return Nothing in an Integer function gives 0, so every link is reported at position 0.
+    ''' Where the link's midpoint lies between the floor levels FlrZ (ascending): 1 in the upper half
+    ''' of its storey, 0 in the lower half (the middle counts as lower), -1 outside the floors.
     ''' </summary>
     Public Function Position(ByVal linkname As String, ByVal FlrZ As List(Of Double)) As Integer
         '用于判断link在相邻楼层的上部还是下部
-
-        Return Nothing
+        Dim zc As Double = CenterPoint(linkname)(2)
+        For i = 0 To FlrZ.Count - 2
+            If zc >= FlrZ(i) AndAlso zc <= FlrZ(i + 1) Then
+                Return If(zc - FlrZ(i) > FlrZ(i + 1) - zc, 1, 0)
+            End If
+        Next
+        Return -1
     End Function
 #End Region
 End Class

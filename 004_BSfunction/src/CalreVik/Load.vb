@@ -79,8 +79,22 @@ Public Class Load
         getHistorycase2 = th
     End Function
 
+    ''' <summary>
+    ''' The cases whose analysis status is 4 (run and finished), in model order.
+    ''' </summary>
     Function getFinishedLoadCase() As List(Of String)
         '提取工况后面分析出结果的的所有设置了输出的时程，静力工况  （(添加自动构建/合并)的工况可能设置了保存，可能未设置保存也有结果）
+        Dim n As Integer
+        Dim casename() As String
+        Dim status() As Integer
+        mSapModel.Analyze.GetCaseStatus(n, casename, status)
+        Dim finished As New List(Of String)
+        For i = 0 To n - 1
+            If status(i) = 4 Then
+                finished.Add(casename(i))
+            End If
+        Next
+        Return finished
     End Function
 
 End Class

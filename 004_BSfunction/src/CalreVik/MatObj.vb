@@ -6,8 +6,8 @@ Imports SAP2000v1
 
 Namespace CalreVik
 ''' <summary>
-''' The constructor stores the model handle. The three setters have empty bodies, so calling them
-''' defines no concrete, steel or rebar material whatever flags are passed.
+''' Material setters: the same definitions as Prop.set_Mat_Concrete, set_MatSteel and set_MatRebar,
+''' which they call.
 ''' </summary>
 Public Class MatObj
     Private mSapModel As cSapModel
@@ -16,15 +16,15 @@ Public Class MatObj
     End Sub
 
     Public Sub SetMatConcrete(ByVal conc As String, Optional ByVal QZ As String = "", Optional ByVal clr As Boolean = False)
-
+        Call New Prop(mSapModel).set_Mat_Concrete(conc, QZ, clr)
     End Sub
 
     Public Sub SetMatSteel(ByVal level As String, Optional ByVal clr As Boolean = False)
-
+        Call New Prop(mSapModel).set_MatSteel(level, clr)
     End Sub
 
     Public Sub SetMatRebar(Optional ByVal clr As Boolean = False)
-
+        Call New Prop(mSapModel).set_MatRebar(clr)
     End Sub
 
 

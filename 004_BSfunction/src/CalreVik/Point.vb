@@ -77,25 +77,23 @@ Public Class Point
     End Function
 
     ''' <summary>
-    ''' Reads ptnm's coordinates six times into the same variables, forms ratios of the point's own
-    ''' coordinates, and returns Nothing. The arguments x1 through z2 and diff are not read.
+    ''' True when point ptnm lies on the straight line through (x1, y1, z1) and (x2, y2, z2): its
+    ''' distance from the line is less than diff.
     ''' </summary>
     Public Function Point_is_on_Line2(ByVal x1 As String, ByVal y1 As String, ByVal z1 As String, ByVal x2 As String, ByVal y2 As String, ByVal z2 As String, ByVal ptnm As String, Optional diff As Double = 0.0)
         Dim d1 As Double, d2 As Double, d3 As Double, d4 As Double
         Dim i As Integer
-        For i = 0 To 5
-            Dim flag = Nothing
-            mSapModel.PointObj.GetCoordCartesian(ptnm, d1, d2, d3)
-        Next
-        Dim d11 As Double = Sqrt(Pow(d1 - d2, 2) + Pow(d2 - d3, 2) + Pow(d3 - d1, 2))     '向量长度
-        Dim d22 As Double = (d1 - d2) / (d2 - d3)               '使用比例分别求出三个轴上的比例系数
-        Dim d33 As Double = (d1 - d2) / (d3 - d1)
-        Dim d44 As Double = (d2 - d3) / (d3 - d1)
-        Return Nothing
+        mSapModel.PointObj.GetCoordCartesian(ptnm, d1, d2, d3)
+        Dim ux As Double = x2 - x1, uy As Double = y2 - y1, uz As Double = z2 - z1
+        Dim wx As Double = d1 - x1, wy As Double = d2 - y1, wz As Double = d3 - z1
+        Dim d11 As Double = Sqrt(Pow(ux, 2) + Pow(uy, 2) + Pow(uz, 2))     '向量长度
+        d4 = Sqrt(Pow(uy * wz - uz * wy, 2) + Pow(uz * wx - ux * wz, 2) + Pow(ux * wy - uy * wx, 2)) / d11
+        Return d4 < diff
     End Function
 
     ''' <summary>
-    ''' Reads ptnm's coordinates and returns True for any area and diff.
+    ''' True when point ptnm lies on the area: within diff of the area's plane and inside its
+    ''' outline or on an edge.
     ''' </summary>
     Public Function Point_is_on_Area(ByVal Areanm As String, ByVal ptnm As String, Optional ByVal diff As Double = 0.0) As Boolean
 
@@ -104,13 +102,35 @@ Public Class Point
         Dim line_is_on_area, line_is_on_area2 As Boolean
         Dim edges As List(Of tg_line)
         mSapModel.PointObj.GetCoordCartesian(ptnm, px, py, pz)
-
-
-        Return True
+        Dim n As Integer, corners() As String
+        mSapModel.AreaObj.GetPoints(Areanm, n, corners)
+        Dim c = corners.Select(Function(nm) ParsePoint(nm)).ToList
+        '面的法向量
+        Dim nx = (c(1)(1) - c(0)(1)) * (c(2)(2) - c(0)(2)) - (c(1)(2) - c(0)(2)) * (c(2)(1) - c(0)(1))
+        Dim ny = (c(1)(2) - c(0)(2)) * (c(2)(0) - c(0)(0)) - (c(1)(0) - c(0)(0)) * (c(2)(2) - c(0)(2))
+        Dim nz = (c(1)(0) - c(0)(0)) * (c(2)(1) - c(0)(1)) - (c(1)(1) - c(0)(1)) * (c(2)(0) - c(0)(0))
+        Dim nl = Sqrt(nx * nx + ny * ny + nz * nz)
+        If Abs(((px - c(0)(0)) * nx + (py - c(0)(1)) * ny + (pz - c(0)(2)) * nz) / nl) > diff Then Return False
+        '投影到法向量最大分量以外的两个轴上
+        Dim a As Integer = If(Abs(nx) >= Abs(ny) AndAlso Abs(nx) >= Abs(nz), 1, 0)
+        Dim b As Integer = If(Abs(nz) >= Abs(nx) AndAlso Abs(nz) >= Abs(ny), 1, 2)
+        Dim p = {px, py, pz}
+        line_is_on_area = False
+        For i = 0 To n - 1
+            Dim s = c(i), e = c((i + 1) Mod n)
+            Dim cross = (e(a) - s(a)) * (p(b) - s(b)) - (e(b) - s(b)) * (p(a) - s(a))
+            Dim dot = (p(a) - s(a)) * (e(a) - p(a)) + (p(b) - s(b)) * (e(b) - p(b))
+            If Abs(cross) <= diff * Sqrt((e(a) - s(a)) ^ 2 + (e(b) - s(b)) ^ 2) AndAlso dot >= 0 Then Return True '位于边上
+            If (s(b) > p(b)) <> (e(b) > p(b)) AndAlso p(a) < s(a) + (p(b) - s(b)) * (e(a) - s(a)) / (e(b) - s(b)) Then
+                line_is_on_area = Not line_is_on_area
+            End If
+        Next
+        Return line_is_on_area
     End Function
 
     ''' <summary>
-    ''' Returns Nothing whatever point names and heights are passed.
+    ''' Groups the points by floor: for each height of z, the names of the points whose Z lies within
+    ''' offvalue of it, in the order of pointname.
     ''' </summary>
     Public Function PointGroupByZ(ByVal pointname As List(Of String), ByVal z As List(Of Double), Optional ByVal offvalue As Double = 0.0)
         '按层高分组，返回值，层高坐标，节点名称
@@ -119,10 +139,27 @@ Public Class Point
         Dim i, j As Integer
         Dim list2 As New List(Of Double)
         Dim list3 As New List(Of Double)
-        Return Nothing
+        Dim groups As New List(Of List(Of String))
+        For i = 0 To pointname.Count - 1
+            mSapModel.PointObj.GetCoordCartesian(pointname(i), d1, d2, d3)
+            list3.Add(d3)
+        Next
+        For j = 0 To z.Count - 1
+            list = New List(Of String)
+            For i = 0 To pointname.Count - 1
+                If Abs(list3(i) - z(j)) <= offvalue Then list.Add(pointname(i))
+            Next
+            groups.Add(list)
+        Next
+        Return groups
     End Function
+    ''' <summary>
+    ''' The point's coordinates {x, y, z}.
+    ''' </summary>
     Private Function ParsePoint(ByVal pointname As String)
-        Return Nothing
+        Dim x, y, z As Double
+        mSapModel.PointObj.GetCoordCartesian(pointname, x, y, z)
+        Return New Double() {x, y, z}
     End Function
 
 

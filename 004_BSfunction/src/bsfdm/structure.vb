@@ -5,11 +5,15 @@ Namespace bsfdm
 Public Class [Structure]
     Public Property Nodes As List(Of Node)
     Public Property Elements As List(Of Element)
+    ''' <summary>
+    ''' FindShape 的结果：每层（按 Z 由低到高）的底部公共点，底层为该层全部节点
+    ''' </summary>
+    Public Property JCList As List(Of List(Of Node))
 
     Public Sub FindShape()
         Dim lo As New BSfunction.ListObject
         'Step1 find floor according to Z value
-        Dim ZLvL = lo.UniqueT(Nodes.Select(Function(x) Round(x.Z, 1)).ToList)
+        Dim ZLvL = lo.UniqueT(Nodes.Select(Function(x) Round(x.Z, 1)).ToList).OrderBy(Function(z) z).ToList '由低到高，第0层为底部
         Dim StoreyList As New List(Of List(Of Node))
         Dim TotalElementList As New List(Of List(Of Element))
         For i = 0 To ZLvL.Count - 1
@@ -19,7 +23,7 @@ Public Class [Structure]
                                                   End Function))
         Next
         'Step2 找每层所有竖向构件下节点作为底部公共点，顶部暂时不互相连接，因为顶部构件可能没有
-        Dim JCList As New List(Of List(Of Node))
+        JCList = New List(Of List(Of Node))
         For i = 0 To ZLvL.Count - 1
             If i = 0 Then
                 JCList.Add(StoreyList(i))

@@ -71,11 +71,28 @@ Public Class DataCollector
     Property WallRatio As List(Of String)
     Property CoLu_Seis_Vratio_X As List(Of String)
     Property CoLu_Seis_Vratio_Y As List(Of String)
+    ''' <summary>
+    ''' Flattens the per-floor rows of axial compression ratios (as Col_ZYB or Wall_ZYB hold them)
+    ''' into one list, row after row; an empty cell is left out.
+    ''' </summary>
     Function DealYJK_ZYB(zybdata As List(Of List(Of String))) As List(Of String)
-        Return Nothing
+        Dim flat As New List(Of String)
+        For Each row In zybdata
+            flat.AddRange(row.Where(Function(v) v <> ""))
+        Next
+        Return flat
     End Function
+    ''' <summary>
+    ''' Gives every collection a new empty list (item a new dictionary), ready for data to be
+    ''' gathered.
+    ''' </summary>
     Sub DGData()
-
+        item = New Dictionary(Of String, List(Of String))
+        zq = New List(Of String)
+        For Each p In Me.GetType().GetProperties()
+            If p.PropertyType Is GetType(List(Of String)) Then p.SetValue(Me, New List(Of String))
+            If p.PropertyType Is GetType(List(Of List(Of String))) Then p.SetValue(Me, New List(Of List(Of String)))
+        Next
     End Sub
 
 End Class

@@ -6,14 +6,22 @@ Namespace yjk_out
 Public Class DynaObject
     Public bso As gengeralFunc
 
+    ''' <summary>
+    ''' The lines of the time-history output file (wdyna.out), read as GBK.
+    ''' </summary>
     Public Function get_dynatxt_all(ByVal wdynapath As String)
         '        ** 注意：弯矩单位均为kN.m                                                                                      内力与配筋结果                                                             四边形各顶点
         '(12X,A1,6X,4(A2,5X),6X,3(A1,9X),1X,2(A1,11X),2(A1,12X),10X,3(A2,5X),9X,2(12X,A1)/)
         '        ** 注意：弯矩单位均为kN.m                                                           动力时程输出文件
+        Return File.ReadAllLines(wdynapath, Encoding.GetEncoding(936))
     End Function
+    ''' <summary>
+    ''' The lines of the spectrum output file (wdyna_spec.out), read as GBK.
+    ''' </summary>
     Public Function get_dynaSpectxt_all(ByVal wdynaSpectpath As String)
         '   振型底部剪力
         ' * T,A,VX,RX,VY,RY,VZ,RZ
+        Return File.ReadAllLines(wdynaSpectpath, Encoding.GetEncoding(936))
     End Function
     ''' <summary>
     ''' Returns the text that follows the marker on the file's first line, up to any next occurrence
@@ -143,36 +151,110 @@ Public Class DynaObject
             End If
         End Using
     End Function
+    ''' <summary>
+    ''' For every wave of wdyna.out, in order, its largest floor displacements as GetWaveDisp gives
+    ''' them.
+    ''' </summary>
     Public Function GetWdynaoutDis(ByVal wdynafilepath As String)
 
         '        ** 注意：弯矩单位均为kN.m                                                           动力时程输出文件
-
+        Dim dis As New List(Of String)
+        For Each wave As String In GetWdynaoutWaveName(wdynafilepath)
+            dis.Add(GetWaveDisp(wdynafilepath, wave))
+        Next
+        Return dis
     End Function
+    ''' <summary>
+    ''' The names of the waves of wdyna.out, from its "地震波: name" lines, in order.
+    ''' </summary>
     Public Function GetWdynaoutWaveName(ByVal wdynafilepath As String)
-
+        Dim names As New List(Of String)
+        For Each line As String In get_dynatxt_all(wdynafilepath)
+            Dim m = Regex.Match(line, "地震波\s*[:：]\s*(\S+)")
+            If m.Success Then names.Add(m.Groups(1).Value)
+        Next
+        Return names
     End Function
+    ''' <summary>
+    ''' The largest X and Y floor displacements of one wave, "Ux,Uy", from the floor rows
+    ''' ("层号 塔号 Ux Uy") under its "地震波: wavename" line; "" when the wave is not in the file.
+    ''' </summary>
     Public Function GetWaveDisp(ByVal wdynafilepath As String, ByVal wavename As String) As String
-
+        Dim rows = DispRows(get_dynatxt_all(wdynafilepath), "地震波\s*[:：]\s*" & Regex.Escape(wavename) & "\s*$")
+        If rows Is Nothing Then Return ""
+        Return rows.Max(Function(r) r(1)).ToString & "," & rows.Max(Function(r) r(2)).ToString
     End Function
 
+    ''' <summary>
+    ''' The largest, over floors and both directions, of the amplification factor of the average
+    ''' time-history displacement over the spectrum one (平均值 table over 反应谱 table).
+    ''' </summary>
     Public Function GetAmplificationFactorXY_平均值(ByVal wdynafilepath As String)
 
         Dim A As Double
         '  平均值：Ux/Ux0
+        A = CType(GetAmplificationFactorXY_平均值_FloorName(wdynafilepath)(1), Double()).Max()
         Return A
     End Function
+    ''' <summary>
+    ''' {floor numbers, factors}: for each floor the larger of Ux/Ux0 and Uy/Uy0, Ux the 平均值 and
+    ''' Ux0 the 反应谱 displacement.
+    ''' </summary>
     Public Function GetAmplificationFactorXY_平均值_FloorName(ByVal wdynafilepath As String)
 
         Dim flname() As String
         Dim flname_value() As Double
+        AmplificationFactors(wdynafilepath, "平均值", flname, flname_value)
         Return {flname, flname_value}
     End Function
+    ''' <summary>
+    ''' The largest, over floors and both directions, of the envelope (包络值) displacement over
+    ''' the spectrum one.
+    ''' </summary>
     Public Function GetAmplificationFactorXY_包络值(ByVal wdynafilepath As String)
         '  包络值： UxMax/Ux0
-
+        Return CType(GetAmplificationFactorXY_包络值_FloorName(wdynafilepath)(1), Double()).Max()
     End Function
+    ''' <summary>
+    ''' {floor numbers, factors}: for each floor the larger of UxMax/Ux0 and UyMax/Uy0.
+    ''' </summary>
     Public Function GetAmplificationFactorXY_包络值_FloorName(ByVal wdynafilepath As String)
+        Dim flname() As String
+        Dim flname_value() As Double
+        AmplificationFactors(wdynafilepath, "包络值", flname, flname_value)
+        Return {flname, flname_value}
+    End Function
 
+    ''' <summary>
+    ''' Per floor of the table headed by table (平均值 or 包络值), the larger of its Ux and Uy over
+    ''' those of the 反应谱 table on the same row. A file lacking either table throws.
+    ''' </summary>
+    Private Sub AmplificationFactors(wdynafilepath As String, table As String, ByRef flname As String(), ByRef values As Double())
+        Dim lines As String() = get_dynatxt_all(wdynafilepath)
+        Dim th = DispRows(lines, "^\s*" & table & "\s*[:：]")
+        Dim spec = DispRows(lines, "^\s*反应谱\s*[:：]")
+        If th Is Nothing OrElse spec Is Nothing Then Throw New InvalidDataException(wdynafilepath & " has no " & table & " or 反应谱 table.")
+        flname = th.Select(Function(r) r(0).ToString).ToArray
+        values = th.Select(Function(r, i) Math.Max(r(1) / spec(i)(1), r(2) / spec(i)(2))).ToArray
+    End Sub
+
+    ''' <summary>
+    ''' The rows "层号 塔号 Ux Uy" that follow the first line matching heading, as {floor, Ux, Uy},
+    ''' up to the first other non-blank line; Nothing when no line matches heading.
+    ''' </summary>
+    Private Function DispRows(lines As String(), heading As String) As List(Of Double())
+        Dim start = Array.FindIndex(lines, Function(l) Regex.IsMatch(l, heading))
+        If start < 0 Then Return Nothing
+        Dim rows As New List(Of Double())
+        For j = start + 1 To lines.Length - 1
+            Dim m = Regex.Match(lines(j), "^\s*(\d+)\s+\d+\s+(-?\d+(?:\.\d+)?)\s+(-?\d+(?:\.\d+)?)\s*$")
+            If m.Success Then
+                rows.Add({CDbl(m.Groups(1).Value), CDbl(m.Groups(2).Value), CDbl(m.Groups(3).Value)})
+            ElseIf rows.Count > 0 OrElse Regex.IsMatch(lines(j), "[:：]") Then
+                Exit For
+            End If
+        Next
+        Return rows
     End Function
 End Class
 End Namespace

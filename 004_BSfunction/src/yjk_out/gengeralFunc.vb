@@ -24,15 +24,14 @@ Public Class wzqObject
 
 
     ''' <summary>
-    ''' Reads with Encoding.Default, which on .NET Framework is the system ANSI code page, so the
-    ''' report must be saved in that code page for the Chinese headings to match. A missing file
-    ''' leaves wzqtext as Nothing rather than throwing.
+    ''' Reads the report as GBK (code page 936), as YJK writes it. A missing file leaves wzqtext as
+    ''' Nothing rather than throwing.
     ''' </summary>
     Public Sub get_wzqtxt() Implements IcheckFlag.get_txt
         Dim a As String = _yjkpath & ".OUT\wzq.out"
         If InspectFileExist(a) Then
 
-            Dim text() As String = System.IO.File.ReadAllLines(a, System.Text.Encoding.Default)
+            Dim text() As String = System.IO.File.ReadAllLines(a, System.Text.Encoding.GetEncoding(936))
             wzqtext = text
         Else
             wzqtext = Nothing
@@ -227,10 +226,11 @@ Public Class wzqObject
     End Sub
 
     ''' <summary>
-    ''' Reports success for every path without inspecting it.
+    ''' True when the model at iyjkpath (its path without extension, as given to New) has a
+    ''' .OUT\wzq.out report.
     ''' </summary>
     Public Function IsPass(iyjkpath As String) As Boolean Implements IcheckFlag.IsPass
-        Return True
+        Return InspectFileExist(iyjkpath & ".OUT\wzq.out")
 
     End Function
 End Class
@@ -860,7 +860,7 @@ Public Class 上部工程量Object
         _outpath = yjkpath & ".OUT\上部工程量.txt"
     End Sub
     Public Function FileExist() As Boolean
-        If IO.File.Exists(_outpath) = True Then
+        If InspectFileExist(_outpath) = True Then
             Return True
         Else
             Return False
@@ -869,7 +869,7 @@ Public Class 上部工程量Object
 
     Public Sub get_outtext()
 
-        Dim text() As String = System.IO.File.ReadAllLines(_outpath, System.Text.Encoding.Default)
+        Dim text() As String = System.IO.File.ReadAllLines(_outpath, System.Text.Encoding.GetEncoding(936))
         outtxt = text
     End Sub
     Public Function get_outtext_all()
@@ -956,7 +956,7 @@ Public Class 基础工程量Object
     ''' </summary>
     Public Sub get_outtext()
 
-        Dim text() As String = System.IO.File.ReadAllLines(_outpath, System.Text.Encoding.Default)
+        Dim text() As String = System.IO.File.ReadAllLines(_outpath, System.Text.Encoding.GetEncoding(936))
         Dim txtlist = text.ToList
         Dim s2 = New BSfunction.ListObject().AllIndexof(txtlist, "汇总信息")
         Dim s3 = txtlist.GetRange(s2(0), s2(1) - s2(0))
@@ -1043,7 +1043,7 @@ Public Class 全楼钢筋用量Object
         _outpath = yjkpath & ".OUT\全楼钢筋SDS.TXT"
     End Sub
     Public Function FileExist() As Boolean
-        If IO.File.Exists(_outpath) = True Then
+        If InspectFileExist(_outpath) = True Then
             Return True
         Else
             Return False
@@ -1051,7 +1051,7 @@ Public Class 全楼钢筋用量Object
     End Function
     Public Sub get_gjtext()
 
-        Dim text() As String = System.IO.File.ReadAllLines(_outpath, System.Text.Encoding.Default)
+        Dim text() As String = System.IO.File.ReadAllLines(_outpath, System.Text.Encoding.GetEncoding(936))
         gjtxt = text
     End Sub
     Public Function get_gjtext_ALL()
@@ -1102,7 +1102,7 @@ Public Class 全楼楼板钢筋用量Object
         _outpath = yjkpath & ".OUT\全楼楼板.txt"
     End Sub
     Public Function FileExist() As Boolean
-        If IO.File.Exists(_outpath) = True Then
+        If InspectFileExist(_outpath) = True Then
             Return True
         Else
             Return False
@@ -1110,7 +1110,7 @@ Public Class 全楼楼板钢筋用量Object
     End Function
     Public Sub get_gjtext()
 
-        Dim text() As String = System.IO.File.ReadAllLines(_outpath, System.Text.Encoding.Default)
+        Dim text() As String = System.IO.File.ReadAllLines(_outpath, System.Text.Encoding.GetEncoding(936))
         gjtxt = text
     End Sub
     Public Function get_gjtext_ALL()

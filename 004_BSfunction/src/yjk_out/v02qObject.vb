@@ -24,6 +24,7 @@ Public Class v02qObject
     ''' construction; the path comes from yjkfilespath.
     ''' </summary>
     Public Sub New(iyjkpath As String)
+        yjkpath = iyjkpath
         get_v02qtxt()
     End Sub
 
@@ -88,10 +89,10 @@ Public Class v02qObject
             ' block becomes one string and the row pattern depends on the spaces between columns.
             TempStr = Regex.Replace(TempStr, "(\r\n)+|\r+|\n+|\t+", "")
             ' Row pattern: an optional 层塔号 prefix giving 楼层号 and 塔号, then 楼层数 as digits or ><,
-            ' then six E-notation numbers. The 2nd number becomes 短肢墙风, and the optional 3rd and
-            ' 5th become 地震X and 地震Y. Under IgnorePatternWhitespace the literal spaces in the
-            ' pattern are not matched.
-            Dim sr As String = "^\s+(层塔号:第(?<楼层号>\d+)层\s+第(?<塔号>\d+)塔( ))?(?<楼层数>\d+|><)\s+[-|\d|\.|\+]+E[-|+]\d+" & "\s+(?<短肢墙风>[-|\d|\.|\+]+E[-|+]\d+)\s+(?<地震X>[-|\d|\.|\+]+E[-|+]\d+)?\s+[-|\d|\.|\+]+E[-|+]\d+\s+(?<地震Y>[-|\d|\.|\+]+E[-|+]\d+)?\s+[-|\d|\.|\+]+E[-|+]\d+(?= )"
+            ' then six E-notation numbers. The 2nd number becomes 短肢墙风 (X), the 4th 框架Y, and the
+            ' optional 3rd and 5th become 地震X and 地震Y. Under IgnorePatternWhitespace the literal
+            ' spaces in the pattern are not matched.
+            Dim sr As String = "^\s+(层塔号:第(?<楼层号>\d+)层\s+第(?<塔号>\d+)塔( ))?(?<楼层数>\d+|><)\s+[-|\d|\.|\+]+E[-|+]\d+" & "\s+(?<短肢墙风>[-|\d|\.|\+]+E[-|+]\d+)\s+(?<地震X>[-|\d|\.|\+]+E[-|+]\d+)?\s+(?<框架Y>[-|\d|\.|\+]+E[-|+]\d+)\s+(?<地震Y>[-|\d|\.|\+]+E[-|+]\d+)?\s+[-|\d|\.|\+]+E[-|+]\d+(?= )"
             oFlrnx = New List(Of String)
             oFrameX = New List(Of String)
             oFrameY = New List(Of String)
@@ -103,7 +104,7 @@ Public Class v02qObject
                 If group.Value.Length < 25 Then
                     oFlrnx.Add(group.Groups("楼层数").Value)
                     oFrameX.Add(group.Groups("短肢墙风").Value)
-                    oFrameY.Add(group.Groups("短肢墙风").Value)
+                    oFrameY.Add(group.Groups("框架Y").Value)
                     ' An optional group that took no part in the match gives an empty string, so a
                     ' missing column still adds an entry and alignment is kept.
                     oDwallX.Add(group.Groups("地震X").Value)
@@ -116,6 +117,7 @@ Public Class v02qObject
             Mo_Dwall_x.AddRange(oDwallX)
             Mo_Dwall_y.AddRange(oDwallY)
             Flrnx.AddRange(oFlrnx)
+            Flrny.AddRange(oFlrnx)
         Next
     End Sub
 
@@ -172,13 +174,37 @@ Public Class v02qObject
         Next
     End Sub
 
+    ''' <summary>
+    ''' 框架柱风倾覆力矩占比: the rows after the heading holding 柱风倾覆力矩, "层号 塔号 柱Mx 总Mx
+    ''' 柱My 总My", give per floor the column and total wind overturning moments and the column
+    ''' share in percent (two decimals; "" where the total is 0). Rows are appended to the lists.
+    ''' </summary>
     Public Sub Get柱风倾覆力矩占比(ByRef oFlr As List(Of String), ByRef cmX As List(Of String), ByRef tmX As List(Of String), ByRef ratioX As List(Of String), ByRef cmY As List(Of String), ByRef tmY As List(Of String), ByRef ratioY As List(Of String))
+        Dim start = Array.FindIndex(v02qLines, Function(l) l.Contains("柱风倾覆力矩"))
+        If start < 0 Then Exit Sub
+        Dim num = "([-+]?\d+(?:\.\d+)?(?:E[-+]\d+)?)"
+        Dim inRows = False
+        For j = start + 1 To v02qLines.Length - 1
+            Dim row = Regex.Match(v02qLines(j), "^\s*(\d+)\s+\d+\s+" & num & "\s+" & num & "\s+" & num & "\s+" & num & "\s*$")
+            If Not row.Success Then
+                If inRows Then Exit For
+                Continue For
+            End If
+            inRows = True
+            oFlr.Add(row.Groups(1).Value)
+            cmX.Add(row.Groups(2).Value)
+            tmX.Add(row.Groups(3).Value)
+            ratioX.Add(If(CDbl(row.Groups(3).Value) = 0, "", Math.Round(CDbl(row.Groups(2).Value) / CDbl(row.Groups(3).Value) * 100, 2).ToString))
+            cmY.Add(row.Groups(4).Value)
+            tmY.Add(row.Groups(5).Value)
+            ratioY.Add(If(CDbl(row.Groups(5).Value) = 0, "", Math.Round(CDbl(row.Groups(4).Value) / CDbl(row.Groups(5).Value) * 100, 2).ToString))
+        Next
     End Sub
 
     ''' <summary>
     ''' Unlike get_V, each block adds one inner list to every output, so the outer index picks the
-    ''' block and the inner index the row. Fx is the 1st number, Fy the optional 2nd and Vx the
-    ''' optional 4th.
+    ''' block and the inner index the row. Fx is the 1st number, Fy the optional 2nd, Vx the
+    ''' optional 4th and Vy the 5th.
     ''' </summary>
     Public Sub get_FlrV(ByRef Vx As List(Of List(Of String)), ByRef Vy As List(Of List(Of String)), ByRef Fx As List(Of List(Of String)), ByRef Fy As List(Of List(Of String)), Optional casename As String = " 地震外力、层剪力、倾覆力矩统计")
         Dim group As Match
@@ -212,7 +238,7 @@ Public Class v02qObject
                 Next
             End If
             TempStr = Regex.Replace(TempStr, "(\r\n)+|\r+|\n+|\t+", "")
-            Dim sr As String = "^\s+(层塔号:第(?<楼层号>\d+)层\s+第(?<塔号>\d+)塔( ))?(?<楼层数>\d+|><)\s+(?<Fx>[-|\d|\.|\+]+E[-|+]\d+)" & "\s+(?<Fy>[-|\d|\.|\+]+E[-|+]\d+)?\s+[-|\d|\.|\+]+E[-|+]\d+\s+(?<Vx>[-|\d|\.|\+]+E[-|+]\d+)?\s+[-|\d|\.|\+]+E[-|+]\d+(?= )"
+            Dim sr As String = "^\s+(层塔号:第(?<楼层号>\d+)层\s+第(?<塔号>\d+)塔( ))?(?<楼层数>\d+|><)\s+(?<Fx>[-|\d|\.|\+]+E[-|+]\d+)" & "\s+(?<Fy>[-|\d|\.|\+]+E[-|+]\d+)?\s+[-|\d|\.|\+]+E[-|+]\d+\s+(?<Vx>[-|\d|\.|\+]+E[-|+]\d+)?\s+(?<Vy>[-|\d|\.|\+]+E[-|+]\d+)(?= )"
             oFXi = New List(Of String)
             oFYi = New List(Of String)
             oVx = New List(Of String)
@@ -222,6 +248,7 @@ Public Class v02qObject
                     oFXi.Add(group.Groups("Fx").Value)
                     oFYi.Add(group.Groups("Fy").Value)
                     oVx.Add(group.Groups("Vx").Value)
+                    oVy.Add(group.Groups("Vy").Value)
                 End If
             Next
             Vx.Add(oVx)

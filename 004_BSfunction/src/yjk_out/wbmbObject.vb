@@ -9,7 +9,7 @@ Public Class wbmbObject
         Me.wbmbpath = wwnlpath
     End Sub
     Public Sub get_wwnltext()
-        wmbmtxt = File.ReadAllLines(Me.wbmbpath, System.Text.Encoding.Default)
+        wmbmtxt = File.ReadAllLines(Me.wbmbpath, System.Text.Encoding.GetEncoding(936))
 
     End Sub
     ''get reinforcement ratio data in wbmb

@@ -11,6 +11,7 @@ Public Class wdispObject
     Private Property wdispContent As String
     Private Property wdispLines As String()
     Public Sub New(iyjkpath As String)
+        yjkpath = iyjkpath
         get_wdisptxt()
     End Sub
 
@@ -39,7 +40,7 @@ Public Class wdispObject
 
 
         '记录工况，及工况位置
-        For Each temp As String In _wdispContent
+        For Each temp As String In wdispLines
             If ocasename.Any(Function(s) s.Equals(getName(temp))) Then
                 templine = getNumber(temp) - 1
                 ntemplength = ntemplength + 1
@@ -58,8 +59,8 @@ Public Class wdispObject
 
         Dim temptxt = wdispContent
 
-        ' Extraction runs only when casename is among the collected names; otherwise Flr and wyb
-        ' keep whatever the caller passed in.
+        ' Extraction runs only when casename is among the collected names; otherwise Flr, wyb and
+        ' cjwyb keep whatever the caller passed in.
         If ocasename2.Any(Function(s) s.Equals(casename)) Then
 
 
@@ -79,6 +80,8 @@ Public Class wdispObject
             ' The captured ratio is a single digit, a point and decimals, found after labelled row
             ' text that ends in = and followed directly by a semicolon.
             wyb = getRegexmatch_DoubleList(temp, "(?<=(;最小位移比+)?(\(扣除最小、最大质量\)最大、最小位移比+)?(\(扣除整体扭转\)最大、最小位移比+)?(\(不扣除偶然偏心\)最大层间位移角\d\:)\d+\.\d{2}/\d+\s+-?\d+\.?\d?Μ+/\d\s=\s)\d\.\d+(?=;)", RegexOptions.Compiled Or RegexOptions.CultureInvariant)
+            ' 层间位移比: the ratio written after the semicolon that closes the 位移比.
+            cjwyb = getRegexmatch_DoubleList(temp, "(?<=(\(不扣除偶然偏心\)最大层间位移角\d\:)\d+\.\d{2}/\d+\s+-?\d+\.?\d?Μ+/\d\s=\s\d\.\d+;\s*)\d\.\d+", RegexOptions.Compiled Or RegexOptions.CultureInvariant)
         End If
 
 
@@ -97,7 +100,7 @@ Public Class wdispObject
 
         Dim templine As Integer
         Dim ntemplength As Integer
-        For Each temp As String In _wdispContent
+        For Each temp As String In wdispLines
             If ocasename2.Any(Function(s) s.Equals(getName(temp))) Then
                 templine = getNumber(temp) - 1
                 ntemplength = ntemplength + 1
@@ -117,8 +120,8 @@ Public Class wdispObject
         Dim casenum As Integer
         casenum = ocasename2.FindIndex(Function(s) s.Equals(casename)) + 1
         Dim tempFlr2 As String = temptxt
-        ' Item(0) throws ArgumentOutOfRangeException when getModelType yields nothing.
-        Dim models As String = yjk_tablepub.getModelType(tempFlr2).ToList.Item(0)
+        ' A report naming no format tag is read as the per-tower (分塔) output.
+        Dim models As String = yjk_tablepub.getModelType(tempFlr2).FirstOrDefault
         If models = "PM2.5" Then
             ' All five PM2.5 patterns anchor on the same row prefix: a newline, a decimal with one
             ' or two places, spaces, a signed height, the marker run, a slash and an integer. Flr
@@ -136,7 +139,11 @@ Public Class wdispObject
 
             Dim reg2 As String = "层塔号:第(\d+)层\s+第(\d+)塔\s+(\d+|><)\s+(\d+)\s+(\d+\.?\d?|-\d+\.?\d?)M"
             Dim reg2g As Match
-
+            Flr = New List(Of String)
+            oheight = New List(Of String)
+            omaxdis = New List(Of String)
+            odrift = New List(Of String)
+            omaxFlrdis = New List(Of String)
             ' Groups are 1 floor, 2 tower, 3 floor count or ><, 4 an integer, and 5 a signed
             ' number just before M.
             For Each reg2g In Regex.Matches(tempFlr2, reg2, RegexOptions.Singleline)
@@ -147,6 +154,10 @@ Public Class wdispObject
                 tempdis = Regex.Match(tempFlr2, "(?<=第" & reg2g.Groups(2).Value & "塔(\D*).*?\r\n\s+\d+\.\d+(.+)?\s+\d+\.\d+\s+)\d+\.\d+(?=\s+)", RegexOptions.RightToLeft).Value
                 tempdrift = Regex.Match(tempFlr2, "(?<=第" & reg2g.Groups(2).Value & "塔(\D*).*\r\n\s+\d+\.\d+(.+)?\s+\d+\.\d+\s+\d+\.\d+\s+)\d+\.\d+(?=\s+)", RegexOptions.RightToLeft).Value
                 flrstri.Add(reg2g.Groups(3).Value)
+                Flr.Add(reg2g.Groups(1).Value)
+                oheight.Add(reg2g.Groups(5).Value)
+                omaxdis.Add(tempdis)
+                odrift.Add(tempdrift)
             Next
         End If
     End Sub

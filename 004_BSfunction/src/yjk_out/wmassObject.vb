@@ -28,6 +28,7 @@ Public Class wmassObject
         End Set
     End Property
     Public Sub New(iyjkpath As String)
+        yjkpath = iyjkpath
         get_wmasstext()
     End Sub
 
@@ -38,7 +39,7 @@ Public Class wmassObject
         wmassLines = read.get_txtall
     End Sub
     Public Function get_wmasstextAll() As String
-        Return "V"
+        Return wmassContent
     End Function
     Public Function get_DXSnumber()
         ' Takes the digits after the label and its colons, up to a space; a failed Match gives an
@@ -46,7 +47,7 @@ Public Class wmassObject
         Return Regex.Match(wmassContent, "(?<=考虑扭转藕联时的计算振型个数\:+)\d+(?=\ )").Value
     End Function
     Public Function get_Calc地震() As Boolean
-        Return True
+        Return Regex.Match(wmassContent, "(?<=是否计算地震\:+)(不计算地震|计算地震)+(?=\r)").Value = "计算地震"
     End Function
     Public Function get_Calc风()
         ' Yields 计算风 or 不计算风 when that text sits just before a carriage return, and an empty
@@ -132,10 +133,10 @@ Public Class wmassObject
         Return 1
     End Function
     Public Function get_MinRatX()
-        Return getRegexmatch_String(wmassContent, "(?<=结构楼层最小剪重比\s\=\s)\d+\.?\d?(?=吨)", RegexOptions.Compiled Or RegexOptions.CultureInvariant)
+        Return getRegexmatch_String(wmassContent, "(?<=X向结构楼层最小剪重比\s\=\s)\d+\.?\d?(?=吨)", RegexOptions.Compiled Or RegexOptions.CultureInvariant)
     End Function
     Public Function get_MinRatY()
-        Return getRegexmatch_String(wmassContent, "(?<=结构楼层最小剪重比\s\=\s)\d+\.?\d?(?=吨)", RegexOptions.Compiled Or RegexOptions.CultureInvariant)
+        Return getRegexmatch_String(wmassContent, "(?<=Y向结构楼层最小剪重比\s\=\s)\d+\.?\d?(?=吨)", RegexOptions.Compiled Or RegexOptions.CultureInvariant)
     End Function
     ''' <summary>
     ''' 提取考虑折减后的X方向基底剪力
@@ -203,7 +204,22 @@ Public Class wmassObject
         End If
 
     End Function
+    ''' <summary>
+    ''' 抽取楼层抗剪承载力之比: the rows after the 楼层抗剪承载力 heading, "层号 塔号 X向承载力
+    ''' Y向承载力 X向比值 Y向比值" with the capacities in E notation, give the floor numbers and the X
+    ''' and Y ratios of each floor's capacity to the floor above's. The lists are made new.
+    ''' </summary>
     Public Function get_KJCZLRatio(ByRef FlrList As List(Of String), ByRef oRatxlist As List(Of Double), ByRef oRatylist As List(Of Double)) As Integer
+        FlrList = New List(Of String)
+        oRatxlist = New List(Of Double)
+        oRatylist = New List(Of Double)
+        Dim i = wmassContent.IndexOf("楼层抗剪承载力")
+        If i < 0 Then Return 1
+        For Each row As Match In Regex.Matches(wmassContent.Substring(i), "^\s*(\d+)\s+\d+\s+\S+E[-+]\d+\s+\S+E[-+]\d+\s+(\d+\.\d+)\s+(\d+\.\d+)\s*$", RegexOptions.Multiline)
+            FlrList.Add(row.Groups(1).Value)
+            oRatxlist.Add(CDbl(row.Groups(2).Value))
+            oRatylist.Add(CDbl(row.Groups(3).Value))
+        Next
         Return 1
     End Function
     ''' <summary>
@@ -214,7 +230,12 @@ Public Class wmassObject
     ''' <param name="oRatylist"></param>
     ''' <returns></returns>
     Public Function get_RatX(ByRef FlrList As List(Of String), ByRef oRatxlist As List(Of Double), ByRef oRatylist As List(Of Double))
-
+        ' Ratx/Raty: 本层与下一层侧移刚度的比值, one pair per floor in floor order.
+        Dim ratx = getRegexmatch_DoubleList(wmassContent, "(?<=Ratx\s*=\s*)\d+\.\d+")
+        Dim raty = getRegexmatch_DoubleList(wmassContent, "(?<=Raty\s*=\s*)\d+\.\d+")
+        oRatxlist.AddRange(ratx.Take(FlrList.Count))
+        oRatylist.AddRange(raty.Take(FlrList.Count))
+        Return 1
     End Function
 
     Public Function get_RatX1(ByRef oRatx1list As List(Of Double), ByRef oRaty1list As List(Of Double)) As Integer
@@ -245,6 +266,19 @@ Public Class wmassObject
     End Function
     Public Function get_02V0Factor(ByRef Flr As List(Of String), ByRef oXf As List(Of String), ByRef oYf As List(Of String)) As Integer
         '多个文字描述：结构主轴地震作用分配数据
+        ' The rows after the 0.2V0 heading, "层号 塔号 X向调整系数 Y向调整系数", up to the next
+        ' line that is not such a row. The lists are made new.
+        Flr = New List(Of String)
+        oXf = New List(Of String)
+        oYf = New List(Of String)
+        Dim i = wmassContent.IndexOf("0.2V0")
+        If i < 0 Then Return 1
+        Dim rows = Regex.Match(wmassContent.Substring(i), "(?<=\n)(\s*\d+\s+\d+\s+\d+\.\d+\s+\d+\.\d+\s*\n)+").Value
+        For Each row As Match In Regex.Matches(rows, "^\s*(\d+)\s+\d+\s+(\d+\.\d+)\s+(\d+\.\d+)", RegexOptions.Multiline)
+            Flr.Add(row.Groups(1).Value)
+            oXf.Add(row.Groups(2).Value)
+            oYf.Add(row.Groups(3).Value)
+        Next
         Return 1
     End Function
     Public Function IsPass(iyjkpath As String) As Boolean Implements IcheckFlag.ispass

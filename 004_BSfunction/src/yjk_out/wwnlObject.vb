@@ -19,12 +19,11 @@ Public Class wwnlObject
         Me.wwnlpath = wwnlpath
     End Sub
     ''' <summary>
-    ''' Reads the whole file with Encoding.Default, which on .NET Framework is the system ANSI code
-    ''' page. Each Get method calls this first, so parsing always uses the file as it is at call
-    ''' time. Any earlier array is replaced.
+    ''' Reads the whole file as GBK (code page 936), as YJK writes it. Each Get method calls this
+    ''' first, so parsing always uses the file as it is at call time. Any earlier array is replaced.
     ''' </summary>
     Public Sub get_wwnltext()
-        Wwnltxt = File.ReadAllLines(Me.wwnlpath, System.Text.Encoding.Default)
+        Wwnltxt = File.ReadAllLines(Me.wwnlpath, System.Text.Encoding.GetEncoding(936))
 
     End Sub
     ''get internal forces data in wwnl

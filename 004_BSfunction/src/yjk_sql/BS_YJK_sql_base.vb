@@ -88,11 +88,10 @@ Public Class BS_YJK_sql_base
         If _conn IsNot Nothing Then
             Return _conn
         Else
-            ' The data source is a bare file name, so neither yjkpath nor the paths built in New
-            ' take part. Synchronous=OFF skips waiting for disk flushes and Journal Mode=MEMORY
-            ' keeps the rollback journal in RAM, which gives speed at the cost of durability after
-            ' a crash.
-            Dim conn As New SQLite.SQLiteConnection("Data Source=dsnModelData.db3;Version=3;Synchronous=OFF;Journal Mode=MEMORY")
+            ' The data source is dsnModelData.db3 in the project folder. Synchronous=OFF skips
+            ' waiting for disk flushes and Journal Mode=MEMORY keeps the rollback journal in RAM,
+            ' which gives speed at the cost of durability after a crash.
+            Dim conn As New SQLite.SQLiteConnection("Data Source=" & m_dsnModelDataPath & ".db3;Version=3;Synchronous=OFF;Journal Mode=MEMORY")
 
             Return conn
 
@@ -108,16 +107,76 @@ Public Class BS_YJK_sql_base
         conn.Close()
     End Sub
 
+    ''' <summary>
+    ''' Whether the project folder holds dtlmodel.sdb.
+    ''' </summary>
     Public Function CheckDtlmodel() As Boolean
-        Return True
+        Return File.Exists(Path.Combine(m_yjkpath, "dtlmodel.sdb"))
     End Function
 
+    ''' <summary>
+    ''' Whether the project folder holds dtlCalculate\dtlCalculate.db3.
+    ''' </summary>
     Public Function CheckDtlCalc() As Boolean
-        Return True
+        Return New dtlCalc(m_yjkpath).checkdtlCalcExist()
     End Function
 
+    ''' <summary>
+    ''' Whether the project folder holds dsnModelData.db3.
+    ''' </summary>
     Public Function CheckDsnModel() As Boolean
-        Return True
+        Return File.Exists(m_dsnModelDataPath & ".db3")
+    End Function
+
+    ''' <summary>
+    ''' The rows of a query on the design database, each as its column values (Null stays DBNull);
+    ''' parameters are given as name, value, name, value... No rows when the database is missing.
+    ''' </summary>
+    Protected Function QueryRows(sql As String, ParamArray nameValues As Object()) As List(Of Object())
+        Dim rows As New List(Of Object())
+        If Not CheckDsnModel() Then Return rows
+        Dim conn = OpenDB()
+        Dim opened = conn.State <> ConnectionState.Open
+        If opened Then conn.Open()
+        Try
+            Using cmd As New SQLiteCommand(sql, conn)
+                For i = 0 To nameValues.Length - 2 Step 2
+                    cmd.Parameters.AddWithValue(nameValues(i), nameValues(i + 1))
+                Next
+                Using rd = cmd.ExecuteReader()
+                    While rd.Read
+                        Dim row(rd.FieldCount - 1) As Object
+                        rd.GetValues(row)
+                        rows.Add(row)
+                    End While
+                End Using
+            End Using
+        Finally
+            If opened Then CloseDB(conn)
+        End Try
+        Return rows
+    End Function
+
+    ''' <summary>
+    ''' The named columns of the row of table whose TotID is given, or Nothing when there is no such
+    ''' row (or no database).
+    ''' </summary>
+    Protected Function RowByTotID(table As String, TotID As Integer, ParamArray columns As String()) As Object()
+        Dim rows = QueryRows("select " & String.Join(", ", columns) & " from " & table & " where TotID = @id", "@id", TotID)
+        If rows.Count = 0 Then Return Nothing
+        Return rows(0)
+    End Function
+
+    ''' <summary>
+    ''' One column of the per-floor table dsnFloor as Doubles, from the bottom floor up.
+    ''' </summary>
+    Protected Function FloorColumn(column As String) As List(Of Double)
+        Return QueryRows("select " & column & " from dsnFloor order by FlrNo").Select(Function(r) ToDouble(r(0))).ToList()
+    End Function
+
+    Protected Shared Function ToDouble(value As Object) As Double
+        If value Is Nothing OrElse IsDBNull(value) Then Return 0
+        Return Convert.ToDouble(value)
     End Function
 
 End Class

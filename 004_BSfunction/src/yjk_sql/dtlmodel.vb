@@ -24,7 +24,7 @@ Public Class dtlmodel
     Dim dtlconnection As SQLiteConnection
     Public Sub New(yjkpath As String)
         _yjkpath = yjkpath
-        _dtlmodelpath = yjkpath & "\dtlmodel.sdb"
+        _dtlmodelpath = Path.Combine(yjkpath, "dtlmodel.sdb")
         If checkdtlmodelExist() Then
             dtlconnection = OpenDB()
         End If
@@ -101,7 +101,7 @@ Public Class dtlmodel
     Public Sub get_BeamInfo(ByRef x1 As List(Of String), ByRef y1 As List(Of String), ByRef x2 As List(Of String), ByRef y2 As List(Of String), ByRef HDiff1 As List(Of String), ByRef HDiff2 As List(Of String), ByRef StdFlrID As List(Of String), ByRef No As List(Of String), ByRef ID As List(Of String), ByRef ecc As List(Of String), ByRef rotate As List(Of String))
         Dim sqlreader As New SQLGeneral
         StdFlrID = sqlreader.ReadDB(dtlconnection, "beam_definitions", "std_flr_id", "beam_id")
-        ID = sqlreader.ReadDB(dtlconnection, "beam_definitions", "beam_id", "section_prop_id")
+        ID = sqlreader.ReadDB(dtlconnection, "beam_definitions", "beam_id", "beam_id")
         No = sqlreader.ReadDB(dtlconnection, "beam_definitions", "section_prop_id", "beam_id")
         x1 = sqlreader.ReadDB(dtlconnection, "beam_definitions", "start_point_x", "beam_id")
         y1 = sqlreader.ReadDB(dtlconnection, "beam_definitions", "start_point_y", "beam_id")
@@ -115,18 +115,18 @@ Public Class dtlmodel
 
     Public Sub get_ColumnInfo(ByRef X As List(Of String), ByRef Y As List(Of String), ByRef StdFlrID As List(Of String), ByRef No As List(Of String), ByRef eccx As List(Of String), ByRef eccy As List(Of String))
         Dim sqlreader As New SQLGeneral
-        X = sqlreader.ReadDB(dtlconnection, "column_definitions", "std_flr_id", "beam_id")
-        Y = sqlreader.ReadDB(dtlconnection, "column_definitions", "beam_id", "section_prop_id")
-        StdFlrID = sqlreader.ReadDB(dtlconnection, "column_definitions", "start_point_x", "beam_id")
-        No = sqlreader.ReadDB(dtlconnection, "column_definitions", "start_point_y", "beam_id")
-        eccx = sqlreader.ReadDB(dtlconnection, "column_definitions", "end_point_x", "beam_id")
-        eccy = sqlreader.ReadDB(dtlconnection, "column_definitions", "end_point_y", "beam_id")
+        X = sqlreader.ReadDB(dtlconnection, "column_definitions", "point_x", "column_id")
+        Y = sqlreader.ReadDB(dtlconnection, "column_definitions", "point_y", "column_id")
+        StdFlrID = sqlreader.ReadDB(dtlconnection, "column_definitions", "std_flr_id", "column_id")
+        No = sqlreader.ReadDB(dtlconnection, "column_definitions", "section_prop_id", "column_id")
+        eccx = sqlreader.ReadDB(dtlconnection, "column_definitions", "eccentricity_x", "column_id")
+        eccy = sqlreader.ReadDB(dtlconnection, "column_definitions", "eccentricity_y", "column_id")
     End Sub
 
     Public Sub get_Wallthick(ByRef thick As List(Of String), ByRef StdFlrID As List(Of String), ByRef No As List(Of String))
         Dim sqlreader As New SQLGeneral
         thick = sqlreader.ReadDB(dtlconnection, "wall_definitions", "wall_thick", "std_flr_id")
-        StdFlrID = sqlreader.ReadDB(dtlconnection, "wall_definitions", "std_flr_id", "beam_id")
+        StdFlrID = sqlreader.ReadDB(dtlconnection, "wall_definitions", "std_flr_id", "std_flr_id")
         No = sqlreader.ReadDB(dtlconnection, "wall_definitions", "wall_id", "std_flr_id")
     End Sub
 
@@ -144,16 +144,17 @@ Public Class dtlmodel
     End Sub
 
     ''' <summary>
-    ''' Reads six columns of brace_section_definitions, each ordered by section_prop_id.
+    ''' Reads seven columns of brace_section_definitions, each ordered by section_prop_id.
     ''' </summary>
     Public Sub get_BreceSect(ByRef mlno As List(Of String), ByRef shapeval As List(Of String), ByRef stdflrid As List(Of String), ByRef secname As List(Of String), ByRef rotate As List(Of String), ByRef Mat As List(Of String), ByRef Kind As List(Of String))
         Dim sqlreader As New SQLGeneral
-        mlno = sqlreader.ReadDB(dtlconnection, "brace_section_definitions", "brace_mat", "section_prop_id")
-        stdflrid = sqlreader.ReadDB(dtlconnection, "brace_section_definitions", "section_info", "section_prop_id")
+        mlno = sqlreader.ReadDB(dtlconnection, "brace_section_definitions", "section_prop_id", "section_prop_id")
+        Mat = sqlreader.ReadDB(dtlconnection, "brace_section_definitions", "brace_mat", "section_prop_id")
+        shapeval = sqlreader.ReadDB(dtlconnection, "brace_section_definitions", "section_info", "section_prop_id")
         secname = sqlreader.ReadDB(dtlconnection, "brace_section_definitions", "section_name", "section_prop_id")
         rotate = sqlreader.ReadDB(dtlconnection, "brace_section_definitions", "rotate", "section_prop_id")
-        shapeval = sqlreader.ReadDB(dtlconnection, "brace_section_definitions", "shape_method", "section_prop_id")
-        Kind = sqlreader.ReadDB(dtlconnection, "brace_section_definitions", "brace_use_method", "section_prop_id")
+        Kind = sqlreader.ReadDB(dtlconnection, "brace_section_definitions", "shape_method", "section_prop_id")
+        stdflrid = sqlreader.ReadDB(dtlconnection, "brace_section_definitions", "brace_use_method", "section_prop_id")
     End Sub
 
     ''' <summary>
@@ -201,6 +202,8 @@ Public Class dtlmodel
         y = sqlreader.ReadDB(dtlconnection, "slab_definitions", "point_y")
         z = sqlreader.ReadDB(dtlconnection, "slab_definitions", "h_diff")
         t = sqlreader.ReadDB(dtlconnection, "slab_definitions", "slab_type")
+        d = sqlreader.ReadDB(dtlconnection, "slab_definitions", "dead_load")
+        l = sqlreader.ReadDB(dtlconnection, "slab_definitions", "live_load")
         ishole = sqlreader.ReadDB(dtlconnection, "slab_definitions", "is_hole")
     End Sub
     ''' <summary>
@@ -213,11 +216,22 @@ Public Class dtlmodel
         y = sqlreader.ReadDB(dtlconnection, "slab_definitions", "point_y")
         z = sqlreader.ReadDB(dtlconnection, "slab_definitions", "h_diff")
         t = sqlreader.ReadDB(dtlconnection, "slab_definitions", "slab_type")
+        d = sqlreader.ReadDB(dtlconnection, "slab_definitions", "dead_load")
+        l = sqlreader.ReadDB(dtlconnection, "slab_definitions", "live_load")
         ishole = sqlreader.ReadDB(dtlconnection, "slab_definitions", "is_hole")
+        ID = sqlreader.ReadDB(dtlconnection, "slab_definitions", "slab_id")
     End Sub
 
 
+    ''' <summary>
+    ''' Beam loads of beam_load, one entry per load ordered by load_id: the load's shape text, the
+    ''' beam_id it sits on and its load type.
+    ''' </summary>
     Public Sub get_BeamLoad(ByRef Shape As List(Of String), ByRef id As List(Of String), ByRef type As List(Of String))
+        Dim sqlreader As New SQLGeneral
+        Shape = sqlreader.ReadDB(dtlconnection, "beam_load", "load_shape", "load_id")
+        id = sqlreader.ReadDB(dtlconnection, "beam_load", "beam_id", "load_id")
+        type = sqlreader.ReadDB(dtlconnection, "beam_load", "load_type", "load_id")
     End Sub
 
     ''' <summary>

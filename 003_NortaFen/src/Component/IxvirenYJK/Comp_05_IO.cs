@@ -34,9 +34,7 @@ namespace NortaFen.Component.IxvirenYJK;
 public static class Comp_05_IO
 {
     /// <summary>
-    /// Shared run switch for GetDBFromAPI, GetGeometryFromAPI and IsolatorSendToCSI. Those methods
-    /// test this field instead of their runIt argument, so they return early while it holds its
-    /// initial false.
+    /// The run switches' default (off).
     /// </summary>
     internal static bool runFlag = false;
     #region 方法重写
@@ -180,14 +178,14 @@ public static class Comp_05_IO
     public static APIData.Hi_DbModelData? GetDBFromAPI(bool runIt)
     {
         //获得数据-----------------
-        if (!runFlag) return null;
+        if (!runIt) return null;
         // Reads the model currently open over the live link.
         return YJKtgkAPIFunction.GetcurrentModel();
     }
 
     public static List<Curve> GetGeometryFromAPI(bool runIt, out List<Curve> columns, out List<Curve> braces, out List<Mesh> walls, out List<Mesh> slabs)
     {
-        if (!runFlag)
+        if (!runIt)
         {
             columns = new List<Curve>();
             braces = new List<Curve>();
@@ -449,7 +447,7 @@ public static class Comp_05_IO
     public static bool IsolatorSendToCSI(IGH_Component comp, bool runIt,Io<tgkIsolatorEntity> isolator,Io<string> stroyName, Io<Curve> curve)
     {
         // The run switch and the isolator are both required.
-        if (!runFlag) return false;
+        if (!runIt) return false;
         if (!isolator.HasGot) return false;
         // A story name takes precedence: the ETABS branch is used whenever it is supplied, and the
         // curve is considered only when it is absent.
@@ -476,7 +474,7 @@ public static class Comp_05_IO
             // The curve's start and end Z become the two elevations stored in Sap_Z before the
             // isolator is written to the SAP2000 model.
             isolator.Value.Sap_Z = new double[2] { curve.Value.PointAtStart.Z, curve.Value.PointAtEnd.Z };
-            if (TigerKinLib.CSI.ETABS.eGeneral.linkSuccess)
+            if (TigerKinLib.CSI.SAP2000.General.linkSuccess)
             {
                 var sapModel = TigerKinLib.CSI.SAP2000.General.SapModel;
                 sapModel.SetPresentUnits(SAP2000v1.eUnits.kN_mm_C);

@@ -9,6 +9,7 @@ using ArchiToolkit.Grasshopper;
 using DataFuncApplication;
 using GH_IO.Serialization;
 using Grasshopper.Kernel;
+using NortaFen.Component.IxvirenYJK;
 using Grasshopper.Kernel.Parameters;
 using System;
 using System.Collections.Generic;

@@ -17,6 +17,7 @@ namespace NortaFen.Component.TigerkinYJK
     using Grasshopper.Kernel.Parameters;
     using GH_IO.Serialization;
     using DataFuncApplication;
+    using NortaFen.Component.IxvirenYJK;
 
     public sealed class Component_BuildDataFunc : GH_Component
     {

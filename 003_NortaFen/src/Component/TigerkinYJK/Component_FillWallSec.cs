@@ -7,6 +7,7 @@
 using ArchiToolkit.Grasshopper;
 using GH_IO.Serialization;
 using Grasshopper.Kernel;
+using NortaFen.Component.IxvirenYJK;
 using Grasshopper.Kernel.Parameters;
 using System;
 using System.Drawing;

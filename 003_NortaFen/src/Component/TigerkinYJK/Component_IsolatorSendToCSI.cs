@@ -10,6 +10,7 @@ using System;
 using System.Drawing;
 using ArchiToolkit.Grasshopper;
 using Grasshopper.Kernel;
+using NortaFen.Component.IxvirenYJK;
 using Grasshopper.Kernel.Parameters;
 using TigerKinLib.CSIGHComp.Wrapper.ObjectModel;
 

@@ -9,6 +9,7 @@ using System;
 using System.Drawing;
 using ArchiToolkit.Grasshopper;
 using Grasshopper.Kernel;
+using NortaFen.Component.IxvirenYJK;
 using Grasshopper.Kernel.Parameters;
 
 namespace NortaFen.Component.TigerkinYJK

@@ -11,7 +11,7 @@ namespace NortaFen.Component.mMidas
 {
     public static class Comp_00_General
     {
-        internal static string myurl = "https://gen-server.example:443/gen";
+        internal static string myurl = Environment.GetEnvironmentVariable("MIDAS_URL") ?? "https://gen-server.example:443/gen";
         internal static string name = "C:\\1.mgb";
         internal static Boolean runit = false;
 
@@ -24,15 +24,15 @@ namespace NortaFen.Component.mMidas
 
         public static Task<string> Save(bool runit, ref MRequest mapikey)
         {
-            // A false flag returns null instead of a task, so callers must check for null before
-            // awaiting.
-            if (runit == false) { return null; }
+            // A false flag returns a finished task with no result, so the caller's await does
+            // nothing.
+            if (runit == false) { return Task.FromResult<string>(null); }
             return mdsProjectControlBLL.SaveProject(mapikey);
         }
 
         public static Task<string> SaveAs(bool runit, string name, ref MRequest mapikey)
         {
-            if (runit == false) { return null; }
+            if (runit == false) { return Task.FromResult<string>(null); }
             return mdsProjectControlBLL.SaveAs(mapikey, name);
         }
 

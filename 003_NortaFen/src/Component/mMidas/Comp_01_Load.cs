@@ -2,7 +2,7 @@
  * Builds dynamic loads and sends time-history definitions to the remote analysis service.
  * DynamicPointLoad works locally: it turns a vector into a list of axes and factors for a point
  * load. The other three methods contact the service only when runIt is true; otherwise they return
- * null instead of a task. Each of those three takes an MRequest made elsewhere, as
+ * a finished task with no result. Each of those three takes an MRequest made elsewhere, as
  * Comp_00_General.MidasKey does. AddDynamicNodalLoad first flattens its Grasshopper trees into
  * nested lists, branch by branch.
  */
@@ -50,7 +50,7 @@ namespace NortaFen.Component.mMidas
 
         public static Task<string> AddDynamicNodalLoad(string loadName, List<string> functions, Grasshopper.Kernel.Data.GH_Structure<Grasshopper.Kernel.Types.GH_Integer> directions, List<int> nodeIds, Grasshopper.Kernel.Data.GH_Structure<Grasshopper.Kernel.Types.GH_Number> scaleFactors, ref MRequest mapikey, double arriveTime = 0, bool runIt = false)
         {
-            if (runIt == false) { return null; }
+            if (runIt == false) { return Task.FromResult<string>(null); }
 
             List<List<Dir>> allDirections = new List<List<Dir>>();
             // Each branch becomes one list of Dir values, cast from its integers. Branch paths are
@@ -83,13 +83,13 @@ namespace NortaFen.Component.mMidas
 
         public static Task<string> AddTimeHisFunction(int ID, ref MRequest mapikey, string funcnames, List<double> times, List<double> values, FunctionType funcType = FunctionType.ACC, THDataType dataTyep = THDataType.Value, ScaleMethod method = ScaleMethod.NONE, double scaleFactor = 1, double gravity = 9.81, bool runIt = false)
         {
-            if (!runIt) { return null; }
+            if (!runIt) { return Task.FromResult<string>(null); }
             return mdsTHFunctionBLL.AddTHFunction(ID, mapikey, funcnames, times, values, funcType, dataTyep, method, scaleFactor, gravity);
         }
 
         public static Task AddTimeHisLoadCase(ref string loadname, double endTime, double timestep, int ID, ref MRequest key, double damp = 0.05000000074505806, bool runIt = false)
         {
-            if (!runIt) { return null; }
+            if (!runIt) { return Task.CompletedTask; }
             // damp is narrowed to float here. Its default 0.05000000074505806 is the float nearest
             // to 0.05, so the default passes through the cast unchanged.
             return mdsTHLoadCaseBLL.AddLinearTHLoad(loadname, endTime, timestep, (float)damp, ID, key);

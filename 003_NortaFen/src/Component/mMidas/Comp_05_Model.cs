@@ -1,11 +1,11 @@
 /*
  * Reads model data from the structural analysis program through its API and turns it into Rhino
  * geometry, and can start an analysis or send nonlinear control settings. Every method first
- * checks runit: when it is false the method returns null and sets any outputs to null, so callers
- * must null-check both. Otherwise the read methods build API helpers from the MRequest key, run
- * the async calls inside Task.Run and block on task.Result. The caller therefore gets filled
- * outputs and a task that has already finished. The analysis methods instead return the API's task
- * without waiting on it.
+ * checks runit: when it is false the method returns a finished task and sets any outputs to null,
+ * so callers must null-check the outputs. Otherwise the read methods build API helpers from the
+ * MRequest key, run the async calls inside Task.Run and block on task.Result. The caller
+ * therefore gets filled outputs and a task that has already finished. The analysis methods
+ * instead return the API's task without waiting on it.
  */
 using System;
 using System.Collections.Generic;
@@ -40,7 +40,7 @@ namespace NortaFen.Component.mMidas
             , List<int> nodetags
             ,out List<Rhino.Geometry.Point3d> points)
         {
-            if (!runit) { points = null; return null; }
+            if (!runit) { points = null; return Task.CompletedTask; }
             Element elefunc = new Element(key);
             var task = Task.Run(async () =>
             {
@@ -73,7 +73,7 @@ namespace NortaFen.Component.mMidas
                 area_tags = null; area_secid = null; area_matid = null;
                 mshs = null;
                 mshs =null;
-                return null; }
+                return Task.CompletedTask; }
             // Entity dictionaries are keyed by tag, so each tag appears at most once in the
             // outputs.
             Dictionary<int, mdl_Node> Nodes = new Dictionary<int, mdl_Node>();
@@ -183,7 +183,7 @@ namespace NortaFen.Component.mMidas
         {
             // The returned task is not awaited here, so the caller must await it to know when the
             // analysis has ended.
-            if (!runit) return null;
+            if (!runit) return Task.CompletedTask;
             var task = new Analyze(key);
             return task.RunAnalysis();
         }
@@ -199,7 +199,7 @@ namespace NortaFen.Component.mMidas
             , double energynorm, double displnorm, double forcenorm
             , int numStep = 1, int maxIter = 30)
         {
-            if (!runit) return null;
+            if (!runit) return Task.CompletedTask;
             mds_NLCT.NonlinearType _nonlinearType = nonlinearType;
             mds_NLCT.IterationMethod _iterationMethod = iterationMethod;
             int _numStep = numStep;

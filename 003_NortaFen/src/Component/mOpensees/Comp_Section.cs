@@ -8,10 +8,7 @@
 using System.Collections.Generic;
 using TigerKinLib.RhinoFunc;
 using TigerKinLib.Entities.mEntity.mDefine.mSection.General.Frame.Special;
-using TigerKinLib.TgkEntity.Analysis.mLoadPattern;
 using TigerKinLib.TgkEntity.Define.Material;
-using TigerKinLib.TgkEntity.Enum.mEnum.mDefine.Material;
-using TigerKinLib.TgkEntity.Enum.mEnum.mLoad;
 
 namespace NortaFen.Component.mOpensees
 {
