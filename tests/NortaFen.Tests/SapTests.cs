@@ -447,4 +447,67 @@ public class SapTests
         Assert.Equal(new[] { "2" }, framelabels);
         Assert.Empty(arealabels);
     }
+
+    [Fact]
+    public void GenXNBJBuildsAWallWithALinkOnTopAndPreviewsThem()
+    {
+        const string Sections = @"
+            {0}.linksec = json TigerKinLib.mGrasshopper.tgkLinkSectionBase {{""Label"": ""LD1""}}
+            {0}.wallsec = json TigerKinLib.mGrasshopper.tgkAreaSection {{""Label"": ""WALL200""}}";
+        var c = Solve("xnbj = Component_GenXNBJ" + string.Format(Sections, "xnbj") + @"
+            xnbj.position = 1000,0,3000
+            xnbj.vector = 0,2,1
+            xnbj.linkrotate = 90
+            up = Component_GenXNBJ" + string.Format(Sections, "up") + @"
+            up.position = 0,0,0
+            up.vector = 0,0,1");
+        var x = (tgkWallType_XNBJ)Item(c["xnbj"], "result");
+        Assert.Equal(("LD1", "WALL200", 90.0), (x.LinkSection.Label, x.WallSection.Label, x.LinkRotate));
+        // Along the plan direction only, 1500 wide and 3000 − 400 high; the link up to the floor above.
+        Assert.Equal(new[] { (1000.0, 0.0, 3000.0), (1000, 1500, 3000), (1000, 1500, 5600), (1000, 0, 5600) }, x.WallCorners.Select(p => (p.X, p.Y, p.Z)));
+        Assert.Equal(((1000.0, 750.0, 5600.0), (1000.0, 750.0, 6000.0)), ((x.LinkStart.X, x.LinkStart.Y, x.LinkStart.Z), (x.LinkEnd.X, x.LinkEnd.Y, x.LinkEnd.Z)));
+        var comp = (NortaFen.SAP2000.Component_GenXNBJ)c["xnbj"];
+        Assert.Equal(4, Assert.Single(comp.walls).VertexColors.Count);
+        Assert.Equal(new Rhino.Geometry.Point3d(1000, 750, 6000), Assert.Single(comp.links).PointAtEnd);
+        var args = new GH_PreviewArgs();
+        comp.DrawViewportMeshes(args);
+        Assert.Equal(new[] { "false colors", "wires Red", "curve Blue" }, args.Display.Drawn.Select(d => d.Key));
+        // A wall needs a direction in plan.
+        Assert.Contains(c["up"].RuntimeMessages(GH_RuntimeMessageLevel.Error), m => m.Contains("horizontal"));
+        Assert.Empty(((NortaFen.SAP2000.Component_GenXNBJ)c["up"]).walls);
+    }
+
+    [Fact]
+    public void ModePointMovesAPointAndMergesOneMovedOntoAnother()
+    {
+        var c = Solve(@"
+            move = Component_ModePoint
+            move.toggle = true
+            move.label = 2
+            move.vector = 0,500,100
+            merge = Component_ModePoint
+            merge.toggle = true
+            merge.label = 4
+            merge.vector = 0,0,3000
+            off = Component_ModePoint
+            off.toggle = false
+            off.label = 1
+            off.vector = 0,0,100
+            none = Component_ModePoint
+            none.toggle = true
+            none.label = 9
+            none.vector = 0,0,100");
+        Assert.Equal(("2", new Rhino.Geometry.Vector3d(0, 500, 3100)), ((string)Item(c["move"], "label"), (Rhino.Geometry.Vector3d)Item(c["move"], "result")));
+        Assert.Equal(("3", new Rhino.Geometry.Vector3d(6000, 0, 3000)), ((string)Item(c["merge"], "label"), (Rhino.Geometry.Vector3d)Item(c["merge"], "result")));
+        var sap = TigerKinLib.CSI.SAP2000.General.SapModel;
+        int n = 0;
+        string[] names = null;
+        string p1 = null, p2 = null;
+        sap.PointObj.GetNameList(ref n, ref names);
+        sap.FrameObj.GetPoints("3", ref p1, ref p2);
+        Assert.Equal(new[] { "1", "2", "3" }, names);
+        Assert.Equal(("3", "3"), (p1, p2));
+        Assert.Equal(("1", Rhino.Geometry.Vector3d.Zero), ((string)Item(c["off"], "label"), (Rhino.Geometry.Vector3d)Item(c["off"], "result")));
+        Assert.Contains(c["none"].RuntimeMessages(GH_RuntimeMessageLevel.Error), m => m.Contains("9"));
+    }
 }
