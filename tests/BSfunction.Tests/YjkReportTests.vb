@@ -144,3 +144,46 @@ Public Class YjkReportTests
         Assert.StartsWith("1.000000E-02" & vbCrLf & "2.000000E-02", wave.yjkwave())
     End Sub
 End Class
+
+' Each v02q job starts its blocks at the lines holding its casename (the table heading); a block
+' runs on to the next such heading or the report's end, so rows of later tables follow its own.
+Partial Public Class YjkReportFolderTests
+    <Fact>
+    Public Sub V02qOverturningMomentsStartAtTheirTable()
+        BS_yjkout_base.yjkfilespath = DataPath("model")
+        Dim v02q As New v02qObject(DataPath("model", "model.yjk"))
+        Dim fx, fy, dx, dy, nx, ny As New List(Of String)
+        v02q.get_OverturnM(fx, fy, dx, dy, nx, ny)
+        Assert.Equal({"3", "2", "1"}, nx.Take(3))
+        Assert.Equal({"1.100E+03", "2.100E+03", "5.100E+03"}, fx.Take(3))
+        Assert.Equal({"1.200E+03", "2.200E+03", "5.200E+03"}, fy.Take(3))
+        ' Floor 3 has no 地震 columns: empty entries keep the lists aligned.
+        Assert.Equal({"", "1.800E+03", "4.800E+03"}, dx.Take(3))
+        Assert.Equal({"", "1.900E+03", "4.900E+03"}, dy.Take(3))
+        Assert.Equal(nx, ny)
+    End Sub
+
+    <Fact>
+    Public Sub V02qColumnShearsStartAtTheirTable()
+        BS_yjkout_base.yjkfilespath = DataPath("model")
+        Dim v02q As New v02qObject(DataPath("model", "model.yjk"))
+        Dim vx, vy, nx, ny As New List(Of String)
+        v02q.get_V(vx, vy, nx, ny)
+        Assert.Equal({"2", "1"}, nx.Take(2))
+        Assert.Equal({"1.200E+02", "2.300E+02"}, vx.Take(2))
+        Assert.Equal({"1.100E+02", "2.100E+02"}, vy.Take(2))
+        Assert.Equal(nx, ny)
+    End Sub
+
+    <Fact>
+    Public Sub V02qStoreyForcesAndShearsComeOnePerBlock()
+        BS_yjkout_base.yjkfilespath = DataPath("model")
+        Dim v02q As New v02qObject(DataPath("model", "model.yjk"))
+        Dim vx, vy, fx, fy As New List(Of List(Of String))
+        v02q.get_FlrV(vx, vy, fx, fy)
+        Assert.Equal({"8.000E+02", "1.600E+03"}, Assert.Single(vx))
+        Assert.Equal({"7.000E+02", "1.500E+03"}, Assert.Single(vy))
+        Assert.Equal({"8.000E+02", "8.000E+02"}, Assert.Single(fx))
+        Assert.Equal({"7.000E+02", "8.000E+02"}, Assert.Single(fy))
+    End Sub
+End Class

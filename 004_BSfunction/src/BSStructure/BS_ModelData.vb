@@ -540,12 +540,53 @@ Public Class BS_ModelData
     ''' caller's variable. The same applies to the rebar overload below.
     ''' </summary>
     Public Sub Extrac_EcoDataFromOut_SuperQuatity(ByVal yjkFoldPath As String)
-
+        ' yjkFoldPath & ".OUT\上部工程量.txt"：楼层数取 get_FlrNumber；各层“小计”行的砼、钢、面积
+        ' 列依次存入 concrete_Quantity、steel_Quantity、FloorArea_Quantity。没有报告或某列时保持原值
+        Dim q As New yjk_out.上部工程量Object(yjkFoldPath)
+        If Not q.FileExist() Then Return
+        FloorNumber_Quantity = q.get_FlrNumber()
+        Dim text = CType(q.get_outtext_all(), String())
+        Dim rows As List(Of Integer) = q.get_小计RowIndex()
+        concrete_Quantity = ColumnOf(text, rows, "砼", concrete_Quantity)
+        steel_Quantity = ColumnOf(text, rows, "钢", steel_Quantity)
+        FloorArea_Quantity = ColumnOf(text, rows, "面积", FloorArea_Quantity)
     End Sub
 
     Public Sub Extrac_EcoDataFromOut_SuperQuatity_Rebar(ByVal yjkFolderpath As String)
-
+        ' yjkFolderpath & ".OUT\全楼钢筋SDS.TXT"：get_gjtext_list 的各层行中墙、柱、梁、板、支撑列的
+        ' 毛重存入对应的 rebar_Quantity_*。没有报告或某列时保持原值
+        Dim g As New yjk_out.全楼钢筋用量Object(yjkFolderpath)
+        If Not g.FileExist() Then Return
+        Dim text = CType(g.get_gjtext_ALL(), String())
+        Dim rows = CType(g.get_gjtext_list(), List(Of String)).Select(Function(x) Array.IndexOf(text, x)).ToList()
+        rebar_Quantity_wall = ColumnOf(text, rows, "墙", rebar_Quantity_wall)
+        rebar_Quantity_colu = ColumnOf(text, rows, "柱", rebar_Quantity_colu)
+        rebar_Quantity_beam = ColumnOf(text, rows, "梁", rebar_Quantity_beam)
+        rebar_Quantity_slab = ColumnOf(text, rows, "板", rebar_Quantity_slab)
+        rebar_Quantity_brace = ColumnOf(text, rows, "支撑", rebar_Quantity_brace)
     End Sub
+
+    ''' <summary>
+    ''' The value of the column whose title starts with key on each of the rows of a report table:
+    ''' the titles are on the nearest line above the row that has such a title, and titles and
+    ''' values line up from the right. Gives old when there are no rows or a row has no such column.
+    ''' </summary>
+    Private Shared Function ColumnOf(text As String(), rows As List(Of Integer), key As String, old As Double()) As Double()
+        Dim cells = Function(line As String) line.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
+        Dim values As New List(Of Double)
+        For Each r In rows
+            Dim t = r - 1
+            While t >= 0 AndAlso Not cells(text(t)).Any(Function(x) x.StartsWith(key))
+                t -= 1
+            End While
+            If t < 0 Then Return old
+            Dim titles = cells(text(t)), row = cells(text(r))
+            Dim c = Array.FindIndex(titles, Function(x) x.StartsWith(key)) - titles.Length + row.Length
+            If c < 0 Then Return old
+            values.Add(Val(row(c)))
+        Next
+        Return If(values.Count = 0, old, values.ToArray())
+    End Function
 
     ''' <summary>
     ''' 从 yjkpath 的 dtlCalculate.db3（柱、墙及其所在自然层）和 dsnModelData.db3（轴压比）取柱、墙
@@ -699,7 +740,8 @@ Public Class BS_ModelData
                  JZBY = jzb.Select(Function(x) Val(x)).ToList()
              End Sub)
         Fill(Sub()
-                 Dim vx, vy, fx, fy As List(Of String)
+                 ' get_V adds to the lists it is given.
+                 Dim vx As New List(Of String), vy As New List(Of String), fx As New List(Of String), fy As New List(Of String)
                  v.get_V(vx, vy, fx, fy)
                  CoLu_Seis_VRatio_X = vx : CoLu_Seis_VRatio_Y = vy
              End Sub)
@@ -726,7 +768,26 @@ Public Class BS_ModelData
     ''' </summary>
     Public Function Extract_WallPL_FromOut() As List(Of BS_WallPLObject)
         Dim li As New List(Of BS_WallPLObject)
-
+        ' 各层设计结果 wpj1.out、wpj2.out…（BS_yjkout_base.yjkfilespath 下，到第一个缺少的为止）中的
+        ' 每片墙：墙号、所在层、墙厚、墙长、两端节点号，ftk 由墙的混凝土等级得到。墙的内力、组合值和
+        ' 拉应力比不在这些报告里，留给调用方填
+        Dim bso As New yjk_out.gengeralFunc
+        Dim n = 1
+        While yjk_out.InspectFileExist(BS_yjkout_base.yjkfilespath & "\wpj" & n & ".out")
+            Dim wpj As New wpjObject(BS_yjkout_base.yjkfilespath & "\wpj" & n & ".out")
+            wpj.get_wpjtxt()
+            Dim iid As New List(Of Integer), jid As New List(Of Integer)
+            wpj.GetWallJTID(iid, jid)
+            For i = 0 To wpj.bso.Wall_list.Count - 1
+                ' 墙厚、墙长直接取自 bso：Get墙厚高层高aa 在最上一层的墙上会越界
+                li.Add(New BS_WallPLObject With {
+                    .wallid = wpj.bso.Wall_list(i).Wall_id, .Floor = CInt(wpj.bso.Wall_list(i).kernal_d_max),
+                    .Thick = wpj.bso.Wall_part_list(i).Wall_kz.thick, .Length = wpj.bso.mesh_Wall(i).len,
+                    .WallJTID1 = iid(i), .WallJTID2 = jid(i),
+                    .ftk = bso.conc2Ftk(wpj.bso.part_list_Wa(i).Wall_part_kz.concrete_level.ToString())})
+            Next
+            n += 1
+        End While
         Return li
     End Function
 End Class

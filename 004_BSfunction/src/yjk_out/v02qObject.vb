@@ -65,9 +65,8 @@ Public Class v02qObject
 
         '记录工况和工况位置
         For Each temp As String In v02qLines
-            ' A line matching this marker pattern, with 工程桢 directly in front of it, starts a new
-            ' case block.
-            If Regex.IsMatch(temp, "(?<=工程桢)Και<") Then
+            ' A line holding casename, the heading of the table read here, starts a new case block.
+            If temp.Contains(casename) Then
                 ' IndexOf returns the first line equal to temp, so two identical marker lines
                 ' record the same start index.
                 CaseLine.Add(v02qLines.ToList.IndexOf(temp))
@@ -85,9 +84,9 @@ Public Class v02qObject
                     TempStr += v02qLines(j)
                 Next
             End If
-            ' Lines are joined with no separator and all CR, LF and tab runs are stripped, so the
-            ' block becomes one string and the row pattern depends on the spaces between columns.
-            TempStr = Regex.Replace(TempStr, "(\r\n)+|\r+|\n+|\t+", "")
+            ' Lines are joined with their line feeds kept (CR and tab runs are stripped), so under
+            ' Multiline each row is matched from its line start by the spaces between columns.
+            TempStr = Regex.Replace(TempStr, "\r+|\t+", "")
             ' Row pattern: an optional 层塔号 prefix giving 楼层号 and 塔号, then 楼层数 as digits or ><,
             ' then six E-notation numbers. The 2nd number becomes 短肢墙风 (X), the 4th 框架Y, and the
             ' optional 3rd and 5th become 地震X and 地震Y. Under IgnorePatternWhitespace the literal
@@ -98,10 +97,10 @@ Public Class v02qObject
             oFrameY = New List(Of String)
             oDwallX = New List(Of String)
             oDwallY = New List(Of String)
-            For Each group In Regex.Matches(TempStr, sr, RegexOptions.IgnorePatternWhitespace)
+            For Each group In Regex.Matches(TempStr, sr, RegexOptions.IgnorePatternWhitespace Or RegexOptions.Multiline)
                 ' Length is measured on the whole match, including its leading whitespace; only
-                ' matches under 25 characters are recorded.
-                If group.Value.Length < 25 Then
+                ' matches over 25 characters (a whole row) are recorded.
+                If group.Value.Length > 25 Then
                     oFlrnx.Add(group.Groups("楼层数").Value)
                     oFrameX.Add(group.Groups("短肢墙风").Value)
                     oFrameY.Add(group.Groups("框架Y").Value)
@@ -137,7 +136,7 @@ Public Class v02qObject
 
         '记录工况和工况位置
         For Each temp As String In v02qLines
-            If Regex.IsMatch(temp, "(?<=工程桢)Και<") Then
+            If temp.Contains(casename) Then
                 CaseLine.Add(v02qLines.ToList.IndexOf(temp))
             End If
         Next
@@ -153,15 +152,15 @@ Public Class v02qObject
                     TempStr += v02qLines(j)
                 Next
             End If
-            TempStr = Regex.Replace(TempStr, "(\r\n)+|\r+|\n+|\t+", "")
+            TempStr = Regex.Replace(TempStr, "\r+|\t+", "")
             ' Five E-notation numbers follow the floor field; 剪力X is the optional 2nd and 剪力Y the
             ' optional 4th.
             Dim sr As String = "^\s+(层塔号:第(?<楼层号>\d+)层\s+第(?<塔号>\d+)塔( ))?(?<楼层数>\d+|><)\s+[-|\d|\.|\+]+E[-|+]\d+" & "\s+(?<剪力X>[-|\d|\.|\+]+E[-|+]\d+)?\s+[-|\d|\.|\+]+E[-|+]\d+\s+(?<剪力Y>[-|\d|\.|\+]+E[-|+]\d+)?\s+[-|\d|\.|\+]+E[-|+]\d+(?= )"
             oFlrnx = New List(Of String)
             oVx = New List(Of String)
             oVy = New List(Of String)
-            For Each group In Regex.Matches(TempStr, sr, RegexOptions.IgnorePatternWhitespace)
-                If group.Value.Length < 25 Then
+            For Each group In Regex.Matches(TempStr, sr, RegexOptions.IgnorePatternWhitespace Or RegexOptions.Multiline)
+                If group.Value.Length > 25 Then
                     oFlrnx.Add(group.Groups("楼层数").Value)
                     oVx.Add(group.Groups("剪力X").Value)
                     oVy.Add(group.Groups("剪力Y").Value)
@@ -171,6 +170,7 @@ Public Class v02qObject
             Vx.AddRange(oVx)
             Vy.AddRange(oVy)
             flrnx.AddRange(oFlrnx)
+            flrny.AddRange(oFlrnx)
         Next
     End Sub
 
@@ -221,7 +221,7 @@ Public Class v02qObject
 
         '记录工况和工况位置
         For Each temp As String In v02qLines
-            If Regex.IsMatch(temp, "(?<=工程桢)Και<") Then
+            If temp.Contains(casename) Then
                 CaseLine.Add(v02qLines.ToList.IndexOf(temp))
             End If
         Next
@@ -237,14 +237,14 @@ Public Class v02qObject
                     TempStr += v02qLines(j)
                 Next
             End If
-            TempStr = Regex.Replace(TempStr, "(\r\n)+|\r+|\n+|\t+", "")
+            TempStr = Regex.Replace(TempStr, "\r+|\t+", "")
             Dim sr As String = "^\s+(层塔号:第(?<楼层号>\d+)层\s+第(?<塔号>\d+)塔( ))?(?<楼层数>\d+|><)\s+(?<Fx>[-|\d|\.|\+]+E[-|+]\d+)" & "\s+(?<Fy>[-|\d|\.|\+]+E[-|+]\d+)?\s+[-|\d|\.|\+]+E[-|+]\d+\s+(?<Vx>[-|\d|\.|\+]+E[-|+]\d+)?\s+(?<Vy>[-|\d|\.|\+]+E[-|+]\d+)(?= )"
             oFXi = New List(Of String)
             oFYi = New List(Of String)
             oVx = New List(Of String)
             oVy = New List(Of String)
-            For Each group In Regex.Matches(TempStr, sr, RegexOptions.IgnorePatternWhitespace)
-                If group.Value.Length < 25 Then
+            For Each group In Regex.Matches(TempStr, sr, RegexOptions.IgnorePatternWhitespace Or RegexOptions.Multiline)
+                If group.Value.Length > 25 Then
                     oFXi.Add(group.Groups("Fx").Value)
                     oFYi.Add(group.Groups("Fy").Value)
                     oVx.Add(group.Groups("Vx").Value)

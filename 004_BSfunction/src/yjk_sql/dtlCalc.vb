@@ -77,12 +77,14 @@ Public Class dtlCalc
     End Sub
 
     ''' <summary>
-    ''' Shared, so it is called on the class without an instance. The result is preset to -1 and
-    ''' nothing assigns it afterwards, so every Totid gives -1.
+    ''' The number in dtlmodel (MdlNo) of the member whose total ID is Totid, from the member tables
+    ''' of this project's dtlCalculate.db3; -1 when no member has that TotID or there is no database.
     ''' </summary>
-    Public Shared Function GetIDByTotID(ByVal Totid As Integer) As Integer
+    Public Function GetIDByTotID(ByVal Totid As Integer) As Integer
 
         GetIDByTotID = -1
+        Dim r = Rows(String.Join(" union all ", {"tblBeam", "tblColumn", "tblBrace", "tblWallCol", "tblWallBeam"}.Select(Function(t) "select MdlNo from " & t & " where ID = @id")), "@id", Totid)
+        If r.Count > 0 Then GetIDByTotID = Convert.ToInt32(r(0)(0))
 
     End Function
 
