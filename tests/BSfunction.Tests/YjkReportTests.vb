@@ -103,6 +103,7 @@ Public Class YjkReportTests
         Assert.True(q.FileExist())
         Assert.Equal(2, q.get_FlrNumber())
         Assert.Equal({2}, q.get_小计RowIndex())
+        Assert.Equal({1, 67, 20}, q.get_FlrNumberRowIndex()(0))
         Assert.False(New 上部工程量Object(DataPath("none")).FileExist())
     End Sub
 

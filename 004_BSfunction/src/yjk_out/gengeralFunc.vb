@@ -907,7 +907,7 @@ Public Class 上部工程量Object
                 Dim value = New Integer(item.Count) {}
                 value(0) = i
                 For j = 1 To item.Count
-                    value(j) = item(j - 1).Value
+                    value(j) = Val(item(j - 1).Value)
                 Next
                 tmp.Add(value)
             End If
