@@ -5,14 +5,10 @@ using System.Linq;
 using Grasshopper.Kernel;
 using TigerKinLib.StructureAnalyze.SlabComfort.Loads;
 using Xunit;
+using static Host;
 
 public class LoadsTests
 {
-    static LoadsTests() => Host.Solve("");
-
-    /// <summary>Each component of the definition, by id.</summary>
-    static Dictionary<string, GH_Component> Solve(string definition) => GhHost.Solve(definition).ToDictionary(p => p.Key, p => p.Value);
-
     /// <summary>The numbers of an output, one list per branch in path order.</summary>
     static List<List<double>> Branches(GH_Component component, string output)
     {
@@ -35,7 +31,7 @@ public class LoadsTests
     [Fact]
     public void WalkingLoadHasOneHistoryPerTunedStepFrequency()
     {
-        var c = Solve(@"
+        var c = Components(@"
             w = ComfortLoadWalk
             w.f = 2.2
             w.deltaT = 0.005
@@ -55,7 +51,7 @@ public class LoadsTests
     [Fact]
     public void EachRhythmicKindHasItsHarmonicsAndRange()
     {
-        var solved = Solve(@"
+        var solved = Components(@"
             dance = RhythmicLoad
             dance.type = 0
             dance.f = 5
@@ -89,7 +85,7 @@ public class LoadsTests
     [Fact]
     public void BridgeCrowdLoadFollowsDensityAndFrequency()
     {
-        var solved = Solve(@"
+        var solved = Components(@"
             byDefault = BridgeLoad
             lateral = BridgeLoad
             lateral.type = 健身操
@@ -118,7 +114,7 @@ public class LoadsTests
         // about 1 / (2ξ) = 10 times the record; T = 0 gives the record's peak.
         var times = Enumerable.Range(0, 2001).Select(i => i * 0.01).ToList();
         string List(IEnumerable<double> xs) => "[" + string.Join(", ", xs.Select(x => x.ToString("R", System.Globalization.CultureInfo.InvariantCulture))) + "]";
-        var solved = Solve($@"
+        var solved = Components($@"
             s = CalculateResponseSpectrum
             s.timeSeries = {List(times)}
             s.accelerationSeries = {List(times.Select(t => Math.Sin(2 * Math.PI * t / 0.4)))}
@@ -145,7 +141,7 @@ public class LoadsTests
         var file = Path.Combine(Path.GetTempPath(), "nortafen-" + Guid.NewGuid().ToString("N") + ".xlsx");
         try
         {
-            var solved = Solve($@"
+            var solved = Components($@"
                 w = ComfortLoadWalk
                 w.deltaT = 0.01
                 w.timeSpan = 0.01
@@ -192,7 +188,7 @@ public class LoadsTests
         var outdir = Path.Combine(Path.GetTempPath(), "nortafen-" + Guid.NewGuid().ToString("N"));
         try
         {
-            var solved = Solve($@"
+            var solved = Components($@"
                 g = GraphConvert
                 g.sourcedir = ""{Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "loads")}""
                 g.outdir = ""{outdir}""

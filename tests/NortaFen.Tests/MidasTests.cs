@@ -9,12 +9,11 @@ using Newtonsoft.Json.Linq;
 using Rhino.Geometry;
 using TigerKinLib.Models.Structure.Define.Load;
 using Xunit;
+using static Host;
 
 /// <summary>The MIDAS jobs, each against its own stand-in server (stubs/Midas) started here.</summary>
 public class MidasTests
 {
-    static MidasTests() => Host.Solve("");
-
     const string Key = "test-key";
 
     static readonly string model = @"{
@@ -29,10 +28,7 @@ public class MidasTests
 
     /// <summary>Solves a definition that starts with a key component "k" for the server.</summary>
     static Dictionary<string, GH_Component> Solve(MidasServer server, string definition, string key = Key) =>
-        GhHost.Solve($"k = MidasKey\nk.url = {server.Url}\nk.key = {key}\n" + definition).ToDictionary(p => p.Key, p => p.Value);
-
-    static List<object> Output(GH_Component c, string name) =>
-        c.Params.Output.First(p => p.Name == name).VolatileData.AllGoo.Select(g => g.ScriptVariable()).ToList();
+        Components($"k = MidasKey\nk.url = {server.Url}\nk.key = {key}\n" + definition);
 
     static IList<string> Errors(GH_Component c) => c.RuntimeMessages(GH_RuntimeMessageLevel.Error);
 

@@ -11,18 +11,10 @@ using TigerKinLib.Entities.mEntity.mDefine.mSection.General.Frame.Special;
 using TigerKinLib.mGrasshopper;
 using TigerKinLib.TgkEntity.Define.Material;
 using Xunit;
+using static Host;
 
 public class OpenSeesTests
 {
-    static OpenSeesTests() => Host.Solve("");
-
-    static Dictionary<string, GH_Component> Solve(string definition) => GhHost.Solve(definition).ToDictionary(p => p.Key, p => p.Value);
-
-    /// <summary>Every item of an output, in path order.</summary>
-    static List<object> All(GH_Component component, string output) =>
-        component.Params.Output.First(p => p.Name == output).VolatileData.AllGoo.Select(g => g.ScriptVariable()).ToList();
-
-    static object One(GH_Component component, string output) => All(component, output).FirstOrDefault();
 
     /// <summary>Sets an input to a value made in code, as a wire from a script component would, and solves again.</summary>
     static void Resolve(GH_Component component, params (string input, object value)[] inputs)
@@ -35,7 +27,7 @@ public class OpenSeesTests
     [Fact]
     public void MaterialsComeApartIntoTheirProperties()
     {
-        var c = Solve(@"
+        var c = Components(@"
             steel = GenSteel01
             steel.fy = 345
             sp = Steel01Decontruc
@@ -43,18 +35,18 @@ public class OpenSeesTests
             concrete = GenConcrete01
             cp = Concrete01Decontruc
             cp.concrete01 = concrete.result");
-        var steel = new[] { "fy", "e0", "b", "a1", "a2", "a3", "a4", "rho" }.Select(o => (double)One(c["sp"], o));
+        var steel = new[] { "fy", "e0", "b", "a1", "a2", "a3", "a4", "rho" }.Select(o => (double)Item(c["sp"], o));
         // a1..a4 are OpenSees' defaults (no isotropic hardening), as GenSteel01 gives none.
         Assert.Equal(new[] { 345, 206000, 0.001, 0, 55, 0, 55, 7.85e-6 }, steel);
         // GenConcrete01's defaults are in Concrete01's order (fpc, epsc0, fpcu, epsU) and come back by meaning.
-        var concrete = new[] { "fp", "fu", "epsilonco", "epsiloncu", "rho" }.Select(o => (double)One(c["cp"], o));
+        var concrete = new[] { "fp", "fu", "epsilonco", "epsiloncu", "rho" }.Select(o => (double)Item(c["cp"], o));
         Assert.Equal(new[] { 35, 15, 0.002, 0.0033, 2.5e-6 }, concrete);
     }
 
     [Fact]
     public void MaterialToNonlinearFollowsTheMaterialKind()
     {
-        var c = Solve(@"
+        var c = Components(@"
             plastic = GenSteelPlasticMat
             toSteel = MaterialToNonlinear
             toSteel.mat = plastic.mat
@@ -64,26 +56,26 @@ public class OpenSeesTests
             grade = MaterialToNonlinear
             rebar = MaterialToNonlinear
             other = MaterialToNonlinear");
-        var steel01 = (tgkMaterial_Steel01)One(c["toSteel"], "result");
+        var steel01 = (tgkMaterial_Steel01)Item(c["toSteel"], "result");
         Assert.Equal(("y360e201000", 360d, 201000d, 0d), (steel01.Label, steel01.Fy, steel01.E0, steel01.b));
-        Assert.Same(One(c["concrete"], "result"), One(c["same"], "result"));
+        Assert.Same(Item(c["concrete"], "result"), Item(c["same"], "result"));
 
         Resolve(c["grade"], ("mat", new tgkMaterial(tgkMaterialConcrete.C30)));
-        var c30 = (tgkMaterial_Concrete01)One(c["grade"], "result");
+        var c30 = (tgkMaterial_Concrete01)Item(c["grade"], "result");
         Assert.Equal((20.1, 0.002, 20.1 * 0.2, 0.0033), (c30.FpCo, c30.EpsilonCo, c30.FpCu, c30.EpsilonCu), new Near());
 
         Resolve(c["rebar"], ("mat", new tgkMaterial { MatType = SAP2000v1.eMatType.Rebar, Label = "HRB400", Fy = 400, E = 200000 }));
-        var bar = (tgkMaterial_Steel01)One(c["rebar"], "result");
+        var bar = (tgkMaterial_Steel01)Item(c["rebar"], "result");
         Assert.Equal(("HRB400", 400d, 200000d), (bar.Label, bar.Fy, bar.E0));
 
         Resolve(c["other"], ("mat", new tgkMaterial()));
-        Assert.Empty(All(c["other"], "result"));
+        Assert.Empty(Output(c["other"], "result"));
     }
 
     [Fact]
     public void FibreSectionComesApartAndPreviewsOneDiscPerFibre()
     {
-        var c = Solve(@"
+        var c = Components(@"
             steel = GenSteel01
             concrete = GenConcrete01
             top = GenPointFiber
@@ -104,11 +96,11 @@ public class OpenSeesTests
             fibre.pointFiber = bottom.result
             preview = PreviewFiberSection
             preview.section = s.result");
-        Assert.Equal(("column", 2, 1e6), ((string)One(c["parts"], "name"), All(c["parts"], "pointfiber").Count, (double)One(c["parts"], "gj")));
-        Assert.Equal((new Point3d(0, -100, 0), 314d), ((Point3d)One(c["fibre"], "pos"), (double)One(c["fibre"], "area")));
-        Assert.Same(One(c["steel"], "result"), One(c["fibre"], "mat"));
+        Assert.Equal(("column", 2, 1e6), ((string)Item(c["parts"], "name"), Output(c["parts"], "pointfiber").Count, (double)Item(c["parts"], "gj")));
+        Assert.Equal((new Point3d(0, -100, 0), 314d), ((Point3d)Item(c["fibre"], "pos"), (double)Item(c["fibre"], "area")));
+        Assert.Same(Item(c["steel"], "result"), Item(c["fibre"], "mat"));
 
-        var mesh = (Mesh)One(c["preview"], "mesh");
+        var mesh = (Mesh)Item(c["preview"], "mesh");
         // Two discs of the fibres' areas, each one colour, one colour per material.
         Assert.Equal(40314, AreaMassProperties.Compute(mesh).Area, 40314 * 0.002);
         var colours = Enumerable.Range(0, mesh.VertexColors.Count).Select(i => mesh.VertexColors[i].ToArgb()).ToList();
@@ -120,7 +112,7 @@ public class OpenSeesTests
     [Fact]
     public void SectionBecomesFibresOfItsMainMaterialAndHinges()
     {
-        var c = Solve(@"
+        var c = Components(@"
             main = GenConcrete01
             sub = GenSteel01
             fibres = SectionToFiber
@@ -133,14 +125,14 @@ public class OpenSeesTests
             hinges.secstart = fibres.fibersection
             hinges.secend = fibres.fibersection");
         Resolve(c["fibres"], ("section", new tgkFrameSection_Rectangle("rec200x400", 200, 400, new tgkMaterial(tgkMaterialConcrete.C30))));
-        var section = (tgkFrameSection_Fiber)One(c["fibres"], "fibersection");
+        var section = (tgkFrameSection_Fiber)Item(c["fibres"], "fibersection");
         Assert.Equal(8, section.PointFibers.Count);
         Assert.Equal(80000, section.PointFibers.Sum(f => f.Area));
-        Assert.All(section.PointFibers, f => Assert.Same(One(c["main"], "result"), f.Material));
-        Assert.Same(One(c["main"], "result"), section.Material);
+        Assert.All(section.PointFibers, f => Assert.Same(Item(c["main"], "result"), f.Material));
+        Assert.Same(Item(c["main"], "result"), section.Material);
 
         c["hinges"].CollectAndSolve();
-        var hinges = (Attribute_Hinges)One(c["hinges"], "result");
+        var hinges = (Attribute_Hinges)Item(c["hinges"], "result");
         Assert.Equal((0.1, 0.2), (hinges.RatioI, hinges.RatioJ));
         Assert.Same(section, hinges.SectionStart);
     }
@@ -148,17 +140,17 @@ public class OpenSeesTests
     [Fact]
     public void QuickRcSectionHasMeshedConcreteAndSixteenBars()
     {
-        var c = Solve(@"
+        var c = Components(@"
             concrete = GenConcrete01
             steel = GenSteel01
             rc = QuickRecFiberSecion
             rc.matofConcrete = concrete.result
             rc.matofRebar = steel.result");
-        var fibres = All(c["rc"], "result").Cast<tgkPointFiber>().ToList();
+        var fibres = Output(c["rc"], "result").Cast<tgkPointFiber>().ToList();
         var concrete = fibres.Where(f => f.Material is tgkMaterial_Concrete01).ToList();
         var bars = fibres.Skip(concrete.Count).ToList();
         Assert.Equal(160000, concrete.Sum(f => f.Area), 1e-6);
-        Assert.Equal(concrete.Count, All(c["rc"], "mymesh").Count);
+        Assert.Equal(concrete.Count, Output(c["rc"], "mymesh").Count);
         Assert.Equal(16, bars.Count);
         Assert.All(bars, b => Assert.Equal(490.625, b.Area, 1e-9));
         Assert.Equal(new[] { -165, -82.5, 0, 82.5, 165 }, bars.Select(b => b.Point.X).Distinct().OrderBy(x => x));
@@ -199,7 +191,7 @@ public class OpenSeesTests
     {
         using (new ResultFolder("NodeDisp.xml", "ElemForce.xml", "ShellStress.xml", "ElemForceWithoutHZ3.xml"))
         {
-            var c = Solve($@"
+            var c = Components($@"
                 node = NodeResult
                 node.modelassem = {Model}
                 node.ld = wind
@@ -217,16 +209,16 @@ public class OpenSeesTests
                 section.sectionIndex = 3");
 
             // wind is the third line of the file: one vector per node.
-            Assert.Equal(new object[] { 1.5 }, All(c["node"], "result"));
-            Assert.Equal(new object[] { new Vector3d(0, 0, 0), new Vector3d(1.2, 0, -0.8) }, All(c["node"], "myout"));
+            Assert.Equal(new object[] { 1.5 }, Output(c["node"], "result"));
+            Assert.Equal(new object[] { new Vector3d(0, 0, 0), new Vector3d(1.2, 0, -0.8) }, Output(c["node"], "myout"));
 
             // gravity's two steps, one element, six forces at each end.
             var forces = c["frame"].Params.Output[0].VolatileData;
             Assert.Equal("{0;0;0} {0;0;1} {1;0;0} {1;0;1}", string.Join(" ", forces.Paths));
             Assert.Equal(new object[] { 100d, 0d, 0d, 0d, 0d, 0d }, forces.get_Branch(forces.Paths[2]).Cast<IGH_Goo>().Select(g => g.ScriptVariable()));
             // Section 3's own file, in the same layout.
-            Assert.Equal(new object[] { 0.5, 1d }, All(c["section"], "result"));
-            Assert.Equal(new object[] { 40d, 0d, 0d, 0d, 0d, 0d, -40d, 0d, 0d, 0d, 0d, 0d, 80d }, All(c["section"], "myout").Take(13));
+            Assert.Equal(new object[] { 0.5, 1d }, Output(c["section"], "result"));
+            Assert.Equal(new object[] { 40d, 0d, 0d, 0d, 0d, 0d, -40d, 0d, 0d, 0d, 0d, 0d, 80d }, Output(c["section"], "myout").Take(13));
 
             // Shell values in groups of eight (one per Gauss point), transposed: row k holds value k of each point.
             var stresses = c["area"].Params.Output[0].VolatileData;
@@ -240,7 +232,7 @@ public class OpenSeesTests
     {
         using (new ResultFolder("NodeDisp.xml"))
         {
-            var c = Solve($@"
+            var c = Components($@"
                 vel = NodeResult
                 vel.modelassem = {Model}
                 vel.ld = wind

@@ -8,13 +8,12 @@ using TigerKinLib.Entities.mEntity.mDefine.mElement.General;
 using TigerKinLib.mGrasshopper;
 using TigerKinLib.Models.Structure.Define.Load;
 using Xunit;
+using static Host;
 
 /// <summary>The SAP2000/ETABS jobs against the stand-in, each definition opening the test model
 /// (data/sap/model.txt) in the running SAP2000 and ETABS first.</summary>
 public class SapTests
 {
-    static SapTests() => Host.Solve("");
-
     static readonly string ModelFile = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "sap", "model.txt");
 
     const string Open = @"
@@ -30,12 +29,7 @@ public class SapTests
 ";
 
     static Dictionary<string, GH_Component> Solve(string definition) =>
-        GhHost.Solve(Open + $"open.file = \"{ModelFile}\"\neopen.file = \"{ModelFile}\"\n" + definition).ToDictionary(p => p.Key, p => p.Value);
-
-    static List<object> Output(GH_Component c, string name) =>
-        c.Params.Output.First(p => p.Name == name).VolatileData.AllGoo.Select(g => g?.ScriptVariable()).ToList();
-
-    static object Item(GH_Component c, string name) => Output(c, name).FirstOrDefault();
+        Components(Open + $"open.file = \"{ModelFile}\"\neopen.file = \"{ModelFile}\"\n" + definition);
 
     static string Temp(string name) => Path.Combine(Path.GetTempPath(), "sap-tests-" + name);
 

@@ -8,14 +8,13 @@ using Rhino.Geometry;
 using TigerKinLib.CSIGHComp.Wrapper.ObjectModel;
 using TigerKinLib.mGrasshopper;
 using Xunit;
+using static Host;
 using YJKAPI.YJKDataForDotNet;
 using YJKAPI.YJKDataForDotNet.YJKInfo;
 
 /// <summary>The YJK jobs over a small model file (data/yjk/model.ydb: two storeys of one standard floor, four beams, one slab, one wall).</summary>
 public class YjkTests : IDisposable
 {
-    static YjkTests() => Host.Solve("");
-
     static readonly string data = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "yjk");
     static readonly string model = Path.Combine(data, "model.ydb");
     readonly string dir = Path.Combine(Path.GetTempPath(), "yjk-tests-" + Guid.NewGuid().ToString("N"));
@@ -28,11 +27,6 @@ public class YjkTests : IDisposable
         Directory.Delete(dir, true);
     }
 
-    static Dictionary<string, GH_Component> Solve(string definition) => GhHost.Solve(definition).ToDictionary(p => p.Key, p => p.Value);
-
-    static List<object> Output(GH_Component c, string name) =>
-        c.Params.Output.First(p => p.Name == name).VolatileData.AllGoo.Select(g => g?.ScriptVariable()).ToList();
-
     static IList<string> Errors(GH_Component c) => c.RuntimeMessages(GH_RuntimeMessageLevel.Error);
 
     static Hi_DbModelData Read(string path) => new CsToYjk.Hi_AddToAndReadYjk().ReadYdb(path);
@@ -40,7 +34,7 @@ public class YjkTests : IDisposable
     [Fact]
     public void AModelFileGivesItsFloorsAndOneStandardFloorsBeamsAndSlabs()
     {
-        var c = Solve($@"
+        var c = Components($@"
             r = Component_GetDBFromYDB
             r.runIt = true
             r.ydbPath = {model}
@@ -79,7 +73,7 @@ public class YjkTests : IDisposable
     [Fact]
     public void LoadsDefinedAndAppliedInADataFuncGoIntoTheWrittenModel()
     {
-        var c = Solve($@"
+        var c = Components($@"
             r = Component_GetDBFromYDB
             r.runIt = true
             r.ydbPath = {model}
@@ -141,7 +135,7 @@ public class YjkTests : IDisposable
     [Fact]
     public void MembersAndAnInfillWallWrittenIntoAModelFile()
     {
-        var c = Solve($@"
+        var c = Components($@"
             r = Component_GetDBFromYDB
             r.runIt = true
             r.ydbPath = {model}
@@ -193,7 +187,7 @@ public class YjkTests : IDisposable
         YJKRunInfo.ProjectFile = Path.Combine(dir, "open.ydb");
         File.Copy(model, YJKRunInfo.ProjectFile);
         int analyses = YJKApp.Analyses.Count;
-        var c = Solve(@"
+        var c = Components(@"
             api = Component_GetDBFromAPI
             api.runIt = true
             geo = Component_GetGeometryFromAPI
@@ -233,7 +227,7 @@ public class YjkTests : IDisposable
     public void WithoutARunningYjkTheLinkJobsFail()
     {
         YJKRunInfo.ProjectFile = Path.Combine(dir, "none.ydb");
-        var c = Solve(@"
+        var c = Components(@"
             api = Component_GetDBFromAPI
             api.runIt = true
             run = Component_RunYJKAnalyze
@@ -247,7 +241,7 @@ public class YjkTests : IDisposable
     {
         var etabs = TigerKinLib.CSI.ETABS.eGeneral.SapModel;
         etabs.File.OpenFile(Path.Combine(data, "etabs.txt"));
-        var c = Solve(@"
+        var c = Components(@"
             e = Component_IsolatorSendToCSI
             e.runIt = true
             e.isolator = new TigerKinLib.CSIGHComp.Wrapper.ObjectModel.tgkIsolatorEntity
@@ -278,7 +272,7 @@ public class YjkTests : IDisposable
     [Fact]
     public void AFoundationModelFileGivesItsGeometryAndRecords()
     {
-        var c = Solve($@"
+        var c = Components($@"
             jc = Component_GetFoundationModel
             jc.runIt = true
             jc.ydb = {Path.Combine(data, "jc.ydb")}
@@ -306,7 +300,7 @@ public class YjkTests : IDisposable
     [Fact]
     public void AFoundationModelIsWrittenIntoAProjectFolderAndOverTheLinkOnlyIntoTheOpenProject()
     {
-        var c = Solve($@"
+        var c = Components($@"
             jc = Component_GetFoundationModel
             jc.runIt = true
             jc.ydb = {Path.Combine(data, "jc.ydb")}
@@ -329,7 +323,7 @@ public class YjkTests : IDisposable
     [Fact]
     public void AFoundationResultFileIsUnpackedByResultFamily()
     {
-        var c = Solve($@"
+        var c = Components($@"
             r = Component_GetFoundationResult
             r.runIt = true
             r.resultydb = {Path.Combine(data, "result.ydb")}

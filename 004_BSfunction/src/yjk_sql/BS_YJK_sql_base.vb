@@ -139,18 +139,7 @@ Public Class BS_YJK_sql_base
         Dim opened = conn.State <> ConnectionState.Open
         If opened Then conn.Open()
         Try
-            Using cmd As New SQLiteCommand(sql, conn)
-                For i = 0 To nameValues.Length - 2 Step 2
-                    cmd.Parameters.AddWithValue(nameValues(i), nameValues(i + 1))
-                Next
-                Using rd = cmd.ExecuteReader()
-                    While rd.Read
-                        Dim row(rd.FieldCount - 1) As Object
-                        rd.GetValues(row)
-                        rows.Add(row)
-                    End While
-                End Using
-            End Using
+            rows = SQLGeneral.QueryRows(conn, sql, nameValues)
         Finally
             If opened Then CloseDB(conn)
         End Try

@@ -1,3 +1,4 @@
+Imports yjk_sql.SQLGeneral
 Imports System.Data.SQLite
 Imports System.IO
 
@@ -360,18 +361,7 @@ Public Class dtlCalc
         Dim conn = OpenDB()
         conn.Open()
         Try
-            Using cmd As New SQLiteCommand(sql, conn)
-                For i = 0 To nameValues.Length - 2 Step 2
-                    cmd.Parameters.AddWithValue(nameValues(i), nameValues(i + 1))
-                Next
-                Using rd = cmd.ExecuteReader()
-                    While rd.Read
-                        Dim row(rd.FieldCount - 1) As Object
-                        rd.GetValues(row)
-                        result.Add(row)
-                    End While
-                End Using
-            End Using
+            result = SQLGeneral.QueryRows(conn, sql, nameValues)
         Finally
             CloseDB(conn)
         End Try
@@ -380,13 +370,6 @@ Public Class dtlCalc
 
     Private Function Texts(sql As String, ParamArray nameValues As Object()) As List(Of String)
         Return Col(Rows(sql, nameValues), 0)
-    End Function
-
-    ''' <summary>
-    ''' Column i of every row as text (Null gives "").
-    ''' </summary>
-    Private Shared Function Col(rows As List(Of Object()), i As Integer) As List(Of String)
-        Return rows.Select(Function(r) Convert.ToString(r(i))).ToList()
     End Function
 
     ''' <summary>

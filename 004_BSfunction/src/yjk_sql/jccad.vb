@@ -1,3 +1,4 @@
+Imports yjk_sql.SQLGeneral
 Imports System.Data.SQLite
 Imports System.IO
 
@@ -147,26 +148,11 @@ Public Class jccad
         Dim conn As SQLiteConnection = OpenDB()
         conn.Open()
         Try
-            Using cmd As New SQLiteCommand(sql, conn)
-                Using rd = cmd.ExecuteReader()
-                    While rd.Read
-                        Dim row(rd.FieldCount - 1) As Object
-                        rd.GetValues(row)
-                        result.Add(row)
-                    End While
-                End Using
-            End Using
+            result = SQLGeneral.QueryRows(conn, sql)
         Finally
             CloseDB(conn)
         End Try
         Return result
-    End Function
-
-    ''' <summary>
-    ''' Column i of every row as text (Null gives "").
-    ''' </summary>
-    Private Shared Function Col(rows As List(Of Object()), i As Integer) As List(Of String)
-        Return rows.Select(Function(r) Convert.ToString(r(i))).ToList()
     End Function
 
     Private Shared Function BlobOf(value As Object) As Byte()

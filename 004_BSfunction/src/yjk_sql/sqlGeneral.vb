@@ -49,6 +49,34 @@ Public Class SQLGeneral
         Return returnValue
     End Function
 
+    ''' <summary>
+    ''' The rows of a query on an open connection, each as its column values (Null stays DBNull);
+    ''' parameters are given as name, value, name, value...
+    ''' </summary>
+    Public Shared Function QueryRows(connection As SQLiteConnection, sql As String, ParamArray nameValues As Object()) As List(Of Object())
+        Dim rows As New List(Of Object())
+        Using cmd As New SQLiteCommand(sql, connection)
+            For i = 0 To nameValues.Length - 2 Step 2
+                cmd.Parameters.AddWithValue(nameValues(i), nameValues(i + 1))
+            Next
+            Using rd = cmd.ExecuteReader()
+                While rd.Read
+                    Dim row(rd.FieldCount - 1) As Object
+                    rd.GetValues(row)
+                    rows.Add(row)
+                End While
+            End Using
+        End Using
+        Return rows
+    End Function
+
+    ''' <summary>
+    ''' Column i of every row as text (Null gives "").
+    ''' </summary>
+    Public Shared Function Col(rows As List(Of Object()), i As Integer) As List(Of String)
+        Return rows.Select(Function(r) Convert.ToString(r(i))).ToList()
+    End Function
+
     Private Shared Function Q(name As String) As String
         Return """" & name.Replace("""", """""") & """"
     End Function
