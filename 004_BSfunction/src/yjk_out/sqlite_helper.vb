@@ -19,7 +19,7 @@ Public Class sqlite_helper
         If String.IsNullOrEmpty(dbpath) Then Throw New InvalidOperationException("sqlite_helper.dbpath is not set.")
         Using conn As New SQLiteConnection("Data Source=" & dbpath & ";Version=3")
             conn.Open()
-            Dim t = Quote(table), c = Quote(column)
+            Dim t = yjk_sql.SQLGeneral.Q(table), c = yjk_sql.SQLGeneral.Q(column)
             Using cmd As New SQLiteCommand("CREATE TABLE IF NOT EXISTS " & t & " (资料名称 TEXT PRIMARY KEY)", conn)
                 cmd.ExecuteNonQuery()
             End Using
@@ -47,12 +47,5 @@ Public Class sqlite_helper
             End Using
         End Using
     End Sub
-
-    ''' <summary>
-    ''' A table or column name as a quoted SQL identifier.
-    ''' </summary>
-    Private Shared Function Quote(identifier As String) As String
-        Return """" & identifier.Replace("""", """""") & """"
-    End Function
 End Class
 End Namespace

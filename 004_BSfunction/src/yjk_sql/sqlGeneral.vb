@@ -77,7 +77,7 @@ Public Class SQLGeneral
         Return rows.Select(Function(r) Convert.ToString(r(i))).ToList()
     End Function
 
-    Private Shared Function Q(name As String) As String
+    Friend Shared Function Q(name As String) As String
         Return """" & name.Replace("""", """""") & """"
     End Function
 End Class
