@@ -39,10 +39,7 @@ Public Class Frame
         '获取梁的方向
         Dim vx, vy, vz As Double
         getDirection(beamname, vx, vy, vz)
-        Dim ang As Double = Math.Round(Math.Atan2(vy, vx) * 180 / Math.PI, 9)
-        If ang < 0 Then ang += 180
-        If ang >= 180 Then ang -= 180
-        Return ang
+        Return BSfunction.GeoObject.PlanAngle(vx, vy)
     End Function
     ''' <summary>
     ''' Straight-line distance between the frame's end joints in the model's current units, returned
@@ -201,7 +198,7 @@ Public Class Frame
         Dim ax, ay, az, bx, by, bz As Double
         getDirection(f1, ax, ay, az)
         getDirection(f2, bx, by, bz)
-        Return Math.Sqrt((ay * bz - az * by) ^ 2 + (az * bx - ax * bz) ^ 2 + (ax * by - ay * bx) ^ 2) < 0.000001
+        Return BSfunction.GeoObject.AreParallel(ax, ay, az, bx, by, bz)
     End Function
 
 End Class

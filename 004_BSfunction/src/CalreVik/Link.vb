@@ -344,13 +344,7 @@ Public Class Link
     ''' </summary>
     Public Function Position(ByVal linkname As String, ByVal FlrZ As List(Of Double)) As Integer
         '用于判断link在相邻楼层的上部还是下部
-        Dim zc As Double = CenterPoint(linkname)(2)
-        For i = 0 To FlrZ.Count - 2
-            If zc >= FlrZ(i) AndAlso zc <= FlrZ(i + 1) Then
-                Return If(zc - FlrZ(i) > FlrZ(i + 1) - zc, 1, 0)
-            End If
-        Next
-        Return -1
+        Return BSfunction.GeoObject.HalfOfStorey(CenterPoint(linkname)(2), FlrZ)
     End Function
 #End Region
 End Class

@@ -143,7 +143,7 @@ Public Class Frame
         Dim ax, ay, az, bx, by, bz As Double
         getDirection(f1, ax, ay, az)
         getDirection(f2, bx, by, bz)
-        Return Math.Sqrt((ay * bz - az * by) ^ 2 + (az * bx - ax * bz) ^ 2 + (ax * by - ay * bx) ^ 2) < 0.000001
+        Return BSfunction.GeoObject.AreParallel(ax, ay, az, bx, by, bz)
 
     End Function
     ''' <summary>
@@ -163,10 +163,7 @@ Public Class Frame
     Public Function getBeamDirection(beamname As String)
         Dim vx, vy, vz As Double
         getDirection(beamname, vx, vy, vz)
-        Dim ang As Double = Math.Round(Math.Atan2(vy, vx) * 180 / Math.PI, 9)
-        If ang < 0 Then ang += 180
-        If ang >= 180 Then ang -= 180
-        Return ang
+        Return BSfunction.GeoObject.PlanAngle(vx, vy)
 
     End Function
 
@@ -394,13 +391,7 @@ Public Class Link
     ''' of its storey, 0 in the lower half (the middle counts as lower), -1 outside the floors.
     ''' </summary>
     Public Function Position(linkname As String, FlrZ As List(Of Double)) As Integer
-        Dim zc As Double = CenterPoint(linkname)(2)
-        For i = 0 To FlrZ.Count - 2
-            If zc >= FlrZ(i) AndAlso zc <= FlrZ(i + 1) Then
-                Return If(zc - FlrZ(i) > FlrZ(i + 1) - zc, 1, 0)
-            End If
-        Next
-        Return -1
+        Return BSfunction.GeoObject.HalfOfStorey(CenterPoint(linkname)(2), FlrZ)
 
     End Function
 
