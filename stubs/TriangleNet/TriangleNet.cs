@@ -2,7 +2,7 @@
 // contours (outlines and holes) is meshed by NetTopologySuite's conforming Delaunay triangulation,
 // with the contours as constraints; triangles outside the outlines or inside a hole are dropped, and
 // triangles larger than QualityOptions.MaximumArea or with an angle below MinimumAngle are refined by
-// inserting points (a bounded number of rounds).
+// inserting points (a bounded number of rounds; the angle with no more points than the start had).
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -140,6 +140,9 @@ namespace TriangleNet.Meshing
                     }
             }
 
+            // Circumcentres can crowd a contour without end, so the angle is tried only while it has
+            // added fewer points than the contours and the grid gave.
+            int angleBudget = sites.Count;
             List<Coordinate[]> kept = null;
             for (int round = 0; round < Rounds; round++)
             {
@@ -156,9 +159,12 @@ namespace TriangleNet.Meshing
                     if (!Inside(centroid)) continue;
                     kept.Add(t);
                     if (maxArea > 0 && Area(t) > maxArea) added.Add(centroid);
-                    else if (minAngle > 0 && MinAngle(t) < minAngle && Circumcentre(t) is Coordinate cc && Inside(cc)
+                    else if (minAngle > 0 && angleBudget > 0 && MinAngle(t) < minAngle && Circumcentre(t) is Coordinate cc && Inside(cc)
                              && sites.All(s => s.Distance(cc) > 1e-6 * (1 + Math.Sqrt(Area(t)))))
+                    {
                         added.Add(cc);
+                        angleBudget--;
+                    }
                 }
                 // Angle refinement stops after the size limit is met and a round adds nothing new.
                 if (added.Count == 0 || (round >= Rounds / 2 && kept.All(t => maxArea <= 0 || Area(t) <= maxArea))) break;

@@ -105,10 +105,20 @@ public class FrameModelTests
             params = AssignFrameParams
             params.midasType = TRUSS
             params.analyzeType = elasticBeamColumn
+            modifier = Component_FrameSetModifier
+            modifier.area = 1
+            modifier.shear2 = 1
+            modifier.shear3 = 1
+            modifier.t = 1
+            modifier.m2 = 1
+            modifier.m3 = 2
+            modifier.mass = 1
+            modifier.weight = 1
             beam = GenFrameObj
             beam.curve = polyline 0,0,0; 6000,0,0
             beam.startPin = true
-            beam.frameparams = params.frameparams";
+            beam.frameparams = params.frameparams
+            beam.attributes = modifier.result";
         var result = Host.Solve(definition);
         var defaults = (FrameObject_Param)result("defaults");
         Assert.Equal((tgkFrameObject_Base.mMidasType.BEAM, tgkFrameObject_Base.OSBeamType.nonlinearBeamColumn), (defaults.MidasMethod, defaults.AnalyzeType));
@@ -117,6 +127,8 @@ public class FrameModelTests
         Assert.Equal("rec200x400", beam.Section.Label);
         Assert.Equal((tgkFrameObject_Base.mMidasType.TRUSS, tgkFrameObject_Base.OSBeamType.elasticBeamColumn), (beam.MidasType, beam.FrameAnalyzeTpye));
         Assert.Equal((true, false), (beam.StartPin, beam.EndPin));
+        // the wired modifier stays on the frame
+        Assert.Equal(2, ((TigerKinLib.Entities.mEntity.mDefine.mElement.General.tgkFrameAttri_FrameSetModifier)beam.ElemAttributes.Single()).M3);
 
         var component = (Component_GenFrameObj)Solved(definition, "beam");
         Assert.Equal("Set Brief Release", component.Message);

@@ -73,6 +73,20 @@ public class GeometryTests
     }
 
     [Fact]
+    public void AnOutlineWithAHoleAndNoGridIsMeshedInBoundedTime()
+    {
+        // Grid 0 sets no area limit; the 20-degree angle is tried within a bound, so the meshing ends.
+        var solve = System.Threading.Tasks.Task.Run(() => GhHost.Solve(@"
+            brep = Component_TriangulateBrep
+            brep.brep = planar 0,0,0; 8,0,0; 8,4,0; 0,4,0 | 3,1,0; 5,1,0; 5,3,0; 3,3,0
+            brep.grid_size = 0"));
+        Assert.True(solve.Wait(TimeSpan.FromSeconds(60)), "meshing did not end");
+        var brep = solve.Result.Single().Value;
+        Assert.Equal(28, Area((Mesh)brep.Params.Output[0].VolatileData.AllGoo.Single().ScriptVariable()), 6);
+        Assert.DoesNotContain(brep.Params.Output[1].VolatileData.AllGoo.Select(g => (Point3d)g.ScriptVariable()), p => p.X > 3 && p.X < 5 && p.Y > 1 && p.Y < 3);
+    }
+
+    [Fact]
     public void MeshOffsetRunsOnlyWhenAskedAndClosesASolid()
     {
         var result = Solve(@"

@@ -418,28 +418,39 @@ public class SapTests
     [Fact]
     public void GetModelReadsAllOrSelectedObjects()
     {
-        Solve("");
-        var sap = TigerKinLib.CSI.SAP2000.General.SapModel;
-        var input = new ArchiToolkit.Grasshopper.Io<object>(true, 0, new GH_ObjectWrapper(sap));
-        var comp = new NortaFen.Component.mSAP2000.Component_MySapModel();
-        var view = new NortaFen.WPF.Comp_GetModel_ViewModel { Cable = false };
-        NortaFen.Component.mSAP2000.Comp_05_AnalyzeDesign.GetModel(view, comp, input, true, true, false, out var points, out var pointlabels,
-            out var frames, out var framelabels, out var areas, out var arealabels, out var cables, out _, out var links, out _, out var tendons, out _);
-        Assert.Equal(new[] { "1", "2", "3", "4" }, pointlabels);
-        Assert.Equal(new Rhino.Geometry.Point3d(6000, 0, 3000), points[2]);
-        Assert.Equal(new[] { "1", "2", "3" }, framelabels);
-        Assert.Equal(new Rhino.Geometry.Point3d(0, 0, 3000), frames[0].PointAtEnd);
-        Assert.Equal(new[] { "1" }, arealabels);
-        Assert.Null(cables);
-        Assert.Empty(links);
-        // Only what is selected in the program.
+        // The program's selection: frame 2 and point 4.
         File.WriteAllText(Temp("selected.txt"), File.ReadAllText(ModelFile) + "[Selection]\nObjectType\tName\n2\t2\n1\t4\n\n");
-        sap.File.OpenFile(Temp("selected.txt"));
-        NortaFen.Component.mSAP2000.Comp_05_AnalyzeDesign.GetModel(view, comp, input, true, true, true, out _, out pointlabels,
-            out _, out framelabels, out _, out arealabels, out _, out _, out _, out _, out _, out _);
-        Assert.Equal(new[] { "4" }, pointlabels);
-        Assert.Equal(new[] { "2" }, framelabels);
-        Assert.Empty(arealabels);
+        var c = Solve($@"
+            all = Component_GetModel
+            all.sapmodel = open.result
+            all.toggle = true
+            viaEtabs = Component_GetModel
+            viaEtabs.sapmodel = eopen.result
+            viaEtabs.runtime = false
+            viaEtabs.toggle = true
+            unlinked = Component_GetModel
+            unlinked.sapmodel = eopen.result
+            unlinked.toggle = true
+            reopen = Component_SAPOpenfile
+            reopen.sapmodel = sap.model
+            reopen.file = ""{Temp("selected.txt")}""
+            reopen.runit = true
+            selected = Component_GetModel
+            selected.sapmodel = reopen.result
+            selected.toggle = true
+            selected.selected = true");
+        Assert.Equal(new object[] { "1", "2", "3", "4" }, Output(c["all"], "pointlabels"));
+        Assert.Equal(new Rhino.Geometry.Point3d(6000, 0, 3000), Output(c["all"], "points")[2]);
+        Assert.Equal(new object[] { "1", "2", "3" }, Output(c["all"], "framelabels"));
+        Assert.Equal(new Rhino.Geometry.Point3d(0, 0, 3000), ((Rhino.Geometry.Curve)Item(c["all"], "frames")).PointAtEnd);
+        Assert.Equal(new object[] { "1" }, Output(c["all"], "arealabels"));
+        Assert.Empty(Output(c["all"], "links"));
+        Assert.Equal(Output(c["all"], "framelabels"), Output(c["viaEtabs"], "framelabels"));
+        Assert.Contains("未连接到SAP2000！", c["unlinked"].RuntimeMessages(GH_RuntimeMessageLevel.Error));
+        Assert.Empty(Output(c["unlinked"], "pointlabels"));
+        Assert.Equal(new object[] { "4" }, Output(c["selected"], "pointlabels"));
+        Assert.Equal(new object[] { "2" }, Output(c["selected"], "framelabels"));
+        Assert.Empty(Output(c["selected"], "arealabels"));
     }
 
     [Fact]

@@ -31,7 +31,7 @@ namespace TigerKinLib.Entities.mEntity.mDefine.mElement.General
 
     /// <summary>Frame property modifiers: area, shear areas 2 and 3, torsion, moments of inertia 2
     /// and 3, mass and weight.</summary>
-    public class tgkFrameAttri_FrameSetModifier
+    public class tgkFrameAttri_FrameSetModifier : TigerKinLib.mGrasshopper.Interface.ItgkElemAttribute
     {
         public tgkFrameAttri_FrameSetModifier(double area, double shear2, double shear3, double t, double m2, double m3, double mass, double weight)
         {
