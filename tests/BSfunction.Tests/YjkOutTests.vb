@@ -103,6 +103,28 @@ Public Class YjkReportFileTests
     End Sub
 
     <Fact>
+    Public Sub WzqShearCapacityRatioTablesLieBetweenTheirHeadings()
+        Using f As New ReportFolder
+            f.Write("model.OUT/wzq.out", Encoding.GetEncoding(936), "  指定X-Z平面内的楼层最小抗剪承载力比", "  层号", "  -", "  1 X-Z 0.95", "  2 X-Z 0.88", "  指定X-Z平面内的楼层最小抗剪承载力比",
+                    "  指定Y-Z平面内的楼层最小抗剪承载力比", "  层号", "  -", "  1 Y-Z 0.91", "  指定Y-Z平面内的楼层最小抗剪承载力比")
+            Dim wzq As New wzqObject(Path.Combine(f.Path, "model"))
+            wzq.get_wzqtxt()
+            Dim flr, jzb, dzjl, m, df, yflr As List(Of String)
+            wzq.get_JZB_X(flr, jzb, dzjl, m, df)
+            wzq.get_JZB_Y(yflr, jzb, dzjl, m, df)
+            Assert.Equal({"  1 X-Z 0.95", "  2 X-Z 0.88"}, flr.Take(2))
+            Assert.Equal("  1 Y-Z 0.91", yflr(0))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NoRatioBelowTheLimitCountsNone()
+        Dim result = New wzqObject("model").get_JZB_不满足数量(New List(Of Double) From {0.95, 0.88}, 0.8)
+        Assert.Equal(0, result.ct)
+        Assert.Null(result.minjzbcomponent)
+    End Sub
+
+    <Fact>
     Public Sub WwnlGivesWallShearStandardValuesAsMinMax()
         Using f As New ReportFolder
             Dim file = f.Write("wwnl.out", Encoding.ASCII, "Data= ShearForce", "Joint=7", "  QX QY",

@@ -32,6 +32,16 @@ Friend Module _bsf
     End Function
 
     ''' <summary>
+    ''' The indexes of the lines of text that hold keystr, counted as gengeralFunc.txtQueryCount counts
+    ''' them (gengeralFunc.txtqueryall gives the lines themselves).
+    ''' </summary>
+    Public Function txtqueryall(text As String(), keystr As String) As List(Of Integer)
+        Dim indexes As New List(Of Integer)
+        gengeralFunc.txtQueryCount(text, keystr, indexes)
+        Return indexes
+    End Function
+
+    ''' <summary>
     ''' The items of values (numbers or numeric text) as numbers: a List(Of Double), or a Double()
     ''' with returnArray.
     ''' </summary>

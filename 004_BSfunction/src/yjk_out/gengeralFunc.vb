@@ -78,12 +78,14 @@ Public Class wzqObject
     ''' <summary>
     ''' Returns an anonymous object: ct is the number of ratios below limit, and minjzbcomponent is
     ''' the smallest of them as a string. Example: {0.85, 0.72, 0.95} with limit 0.8 gives ct 1 and
-    ''' minimum 0.72. A positive dxsnumber rounds the minimum to that many decimals.
+    ''' minimum 0.72. A positive dxsnumber rounds the minimum to that many decimals. With none below
+    ''' limit, ct is 0 and minjzbcomponent is Nothing.
     ''' </summary>
     Public Function get_JZB_不满足数量(jzblist As List(Of Double), limit As Double, Optional dxsnumber As Integer = 0)
         Dim a1 = jzblist.FindAll(Function(x) x < limit)
         Dim t2 As String
-        If dxsnumber > 0 Then
+        If a1.Count = 0 Then
+        ElseIf dxsnumber > 0 Then
             t2 = Math.Round(_bsf.stringlistgetmin(_bsf.stringlisttodouble(a1, True)), dxsnumber)
         Else
             t2 = _bsf.stringlistgetmin(_bsf.stringlisttodouble(a1, True))
@@ -125,8 +127,8 @@ Public Class wzqObject
     Public Sub get_JZB_X(ByRef oFlr As List(Of String), ByRef oJzbx As List(Of String), ByRef odzjlx As List(Of String), ByRef oMx As List(Of String), ByRef FlrdeltaF As List(Of String))
 
 
-        Dim s1 = _bsf.gengeralFunc.txtqueryall(wzqtext, "指定X-Z平面内的楼层最小抗剪承载力比")(0)
-        Dim s2 = _bsf.gengeralFunc.txtqueryall(wzqtext, "指定X-Z平面内的楼层最小抗剪承载力比")(1)
+        Dim s1 = _bsf.txtqueryall(wzqtext, "指定X-Z平面内的楼层最小抗剪承载力比")(0)
+        Dim s2 = _bsf.txtqueryall(wzqtext, "指定X-Z平面内的楼层最小抗剪承载力比")(1)
         Dim s = _bsf.gengeralFunc.GenList(s2 - s1 - 1, "1")
 
         Dim s3 = _bsf.gengeralFunc.GetRepeatIndex(s.Select(Function(x) Integer.Parse(x)).ToArray)
@@ -180,8 +182,8 @@ Public Class wzqObject
     ''' parallel-array accumulation.
     ''' </summary>
     Public Sub get_JZB_Y(ByRef oFlr As List(Of String), ByRef oJzby As List(Of String), ByRef odzjly As List(Of String), ByRef oMy As List(Of String), ByRef FlrdeltaF As List(Of String))
-        Dim s1 = _bsf.gengeralFunc.txtqueryall(wzqtext, "指定Y-Z平面内的楼层最小抗剪承载力比")(0)
-        Dim s2 = _bsf.gengeralFunc.txtqueryall(wzqtext, "指定Y-Z平面内的楼层最小抗剪承载力比")(1)
+        Dim s1 = _bsf.txtqueryall(wzqtext, "指定Y-Z平面内的楼层最小抗剪承载力比")(0)
+        Dim s2 = _bsf.txtqueryall(wzqtext, "指定Y-Z平面内的楼层最小抗剪承载力比")(1)
         Dim s = _bsf.gengeralFunc.GenList(s2 - s1 - 1, "1")
 
         Dim s3 = _bsf.gengeralFunc.GetRepeatIndex(s.Select(Function(x) Integer.Parse(x)).ToArray)
@@ -676,7 +678,7 @@ Public Class gengeralFunc
     ''' <summary>
     ''' Keeps every line whose space-collapsed form is not empty, in the original order.
     ''' </summary>
-    Public Function txtRemoveNull(text As String())
+    Public Function txtRemoveNull(text As IEnumerable(Of String))
         Dim fa = New List(Of String)
         For Each item In text
             If SpaceCleanall(item) = "" Then
