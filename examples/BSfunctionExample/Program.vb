@@ -13,10 +13,10 @@ Module Program
         End If
         Dim folder = args(0).TrimEnd("/"c, "\"c)
 
-        ' The wmass reader loads from the shared report folder when it is made.
-        BS_yjkout_base.yjkfilespath = folder
-        Dim wmass As New wmassObject(folder)
-        If Not wmass.IsPass(Path.Combine(folder, "model.yjk")) Then
+        ' The wmass reader loads the wmass.out beside the model path it is made from.
+        Dim model = Path.Combine(folder, "model.yjk")
+        Dim wmass As New wmassObject(model)
+        If Not wmass.IsPass(model) Then
             Console.Error.WriteLine("no wmass.out in " & folder)
             Return 1
         End If

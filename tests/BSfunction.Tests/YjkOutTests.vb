@@ -30,8 +30,8 @@ Public Class ReportFolder
 End Class
 
 ''' <summary>
-''' The readers that load from the shared BS_yjkout_base.yjkfilespath; kept in one class so that
-''' they never run at the same time.
+''' The readers of the reports in a model's folder (wmass.out, WDISP.OUT, REVIEW\v02q.out), made from
+''' a model path in that folder.
 ''' </summary>
 Public Class YjkReportFolderTests
     Private Shared ReadOnly Gbk As Encoding = Encoding.GetEncoding(936)
@@ -42,8 +42,7 @@ Public Class YjkReportFolderTests
             f.Write("wmass.out", Gbk, " 结构中框架为二道地震防线", " X方向的基本周期:   1.2345", " Y方向的基本周期:   1.0876",
                     " The total mass and material quantity for the 1 Floor", " 第 1 层   1250.5吨",
                     " The total mass and material quantity for the 2 Floor", " 第 2 层   1180.0吨")
-            BS_yjkout_base.yjkfilespath = f.Path
-            Dim wmass As New wmassObject(f.Path)
+            Dim wmass As New wmassObject(Path.Combine(f.Path, "model.yjk"))
             Dim xp As String = "", yp As String = "", frame As String = "", steel As String = "", wall As String = ""
             wmass.get_Periodic(xp, yp)
             wmass.get_KZDJ(frame, steel, wall)
@@ -58,7 +57,6 @@ Public Class YjkReportFolderTests
     Public Sub IsPassLooksBesideTheModelPath()
         Using f As New ReportFolder, other As New ReportFolder
             f.Write("WDISP.OUT", Gbk, "PM2.5")
-            BS_yjkout_base.yjkfilespath = f.Path
             Dim wdisp As New wdispObject(f.Path)
             Assert.True(wdisp.IsPass(Path.Combine(f.Path, "model.yjk")))
             Assert.False(wdisp.IsPass(Path.Combine(other.Path, "model.yjk")))
@@ -69,11 +67,29 @@ Public Class YjkReportFolderTests
     Public Sub WdispGivesHeightsAndDriftsOfAPm25Table()
         Using f As New ReportFolder
             f.Write("WDISP.OUT", Gbk, "PM2.5 楼层位移", "1.00  3.0Μ/1 2.50 0.80 1.20 ", "2.00  6.0Μ/2 4.10 0.60 0.90 ")
-            BS_yjkout_base.yjkfilespath = f.Path
             Dim flr, height, maxdis, drift, maxflrdis As New List(Of String)
-            Call New wdispObject(f.Path).get_Disp("", flr, height, maxdis, drift, maxflrdis)
+            Call New wdispObject(Path.Combine(f.Path, "model.yjk")).get_Disp("", flr, height, maxdis, drift, maxflrdis)
             Assert.Equal({"3.0", "6.0"}, height)
             Assert.Equal({"0.80", "0.60"}, drift)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReadersLoadTheReportsBesideTheModelTheyAreMadeFrom()
+        Using f As New ReportFolder
+            f.Write("wmass.out", Gbk, " 考虑扭转藕联时的计算振型个数:15 ")
+            f.Write("WDISP.OUT", Gbk, "PM2.5 楼层位移", "1.00  3.0Μ/1 2.50 0.80 1.20 ")
+            f.Write("REVIEW/v02q.out", Gbk, " 框架柱风倾覆力矩百分比", "    1     1   2.0E+02   1.0E+03   3.0E+02   1.0E+03")
+            Dim model = Path.Combine(f.Path, "model.yjk")
+            Dim wmass As New wmassObject(model)
+            Assert.True(wmass.IsPass(model))
+            Assert.Equal("15", wmass.get_DXSnumber())
+            Dim flr, height, maxdis, drift, maxflrdis As New List(Of String)
+            Call New wdispObject(model).get_Disp("", flr, height, maxdis, drift, maxflrdis)
+            Assert.Equal({"3.0"}, height)
+            Dim vflr, cmx, tmx, rx, cmy, tmy, ry As New List(Of String)
+            Call New v02qObject(model).Get柱风倾覆力矩占比(vflr, cmx, tmx, rx, cmy, tmy, ry)
+            Assert.Equal({"20", "30"}, {rx.Single(), ry.Single()})
         End Using
     End Sub
 
@@ -81,8 +97,7 @@ Public Class YjkReportFolderTests
     Public Sub StructureFeatureNeedsTheYjkRegistrationState()
         Using f As New ReportFolder
             f.Write("wmass.out", Gbk, " 结构特性数据")
-            BS_yjkout_base.yjkfilespath = f.Path
-            Assert.Throws(Of NotSupportedException)(Function() New wmassObject(f.Path).get_JGTX())
+            Assert.Throws(Of NotSupportedException)(Function() New wmassObject(Path.Combine(f.Path, "model.yjk")).get_JGTX())
         End Using
     End Sub
 End Class

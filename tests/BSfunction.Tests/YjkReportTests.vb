@@ -15,7 +15,6 @@ End Module
 Partial Public Class YjkReportFolderTests
     <Fact>
     Public Sub WmassGivesStiffnessShearCapacityAndV02Factors()
-        BS_yjkout_base.yjkfilespath = DataPath("model")
         Dim wmass As New wmassObject(DataPath("model", "model.yjk"))
         Assert.True(wmass.get_Calc地震())
         Assert.Contains("0.2V0", wmass.get_wmasstextAll())
@@ -36,7 +35,6 @@ Partial Public Class YjkReportFolderTests
 
     <Fact>
     Public Sub WdispGivesDisplacementRatiosAndThePerTowerTable()
-        BS_yjkout_base.yjkfilespath = DataPath("model")
         Dim wdisp As New wdispObject(DataPath("model", "model.yjk"))
         Dim flr As New List(Of String), wyb As New List(Of Double), cjwyb As New List(Of Double)
         wdisp.get_WYB("X 方向地震作用下的楼层最大位移   工况", flr, wyb, cjwyb)
@@ -52,7 +50,6 @@ Partial Public Class YjkReportFolderTests
 
     <Fact>
     Public Sub V02qGivesTheColumnShareOfTheWindOverturningMoment()
-        BS_yjkout_base.yjkfilespath = DataPath("model")
         Dim v02q As New v02qObject(DataPath("model", "model.yjk"))
         Assert.True(v02q.IsPass(DataPath("model", "model.yjk")))
         Dim flr, cmx, tmx, rx, cmy, tmy, ry As New List(Of String)
@@ -151,7 +148,6 @@ End Class
 Partial Public Class YjkReportFolderTests
     <Fact>
     Public Sub V02qOverturningMomentsStartAtTheirTable()
-        BS_yjkout_base.yjkfilespath = DataPath("model")
         Dim v02q As New v02qObject(DataPath("model", "model.yjk"))
         Dim fx, fy, dx, dy, nx, ny As New List(Of String)
         v02q.get_OverturnM(fx, fy, dx, dy, nx, ny)
@@ -166,7 +162,6 @@ Partial Public Class YjkReportFolderTests
 
     <Fact>
     Public Sub V02qColumnShearsStartAtTheirTable()
-        BS_yjkout_base.yjkfilespath = DataPath("model")
         Dim v02q As New v02qObject(DataPath("model", "model.yjk"))
         Dim vx, vy, nx, ny As New List(Of String)
         v02q.get_V(vx, vy, nx, ny)
@@ -178,7 +173,6 @@ Partial Public Class YjkReportFolderTests
 
     <Fact>
     Public Sub V02qStoreyForcesAndShearsComeOnePerBlock()
-        BS_yjkout_base.yjkfilespath = DataPath("model")
         Dim v02q As New v02qObject(DataPath("model", "model.yjk"))
         Dim vx, vy, fx, fy As New List(Of List(Of String))
         v02q.get_FlrV(vx, vy, fx, fy)

@@ -665,7 +665,7 @@ Public Class BS_ModelData
     ''' above.
     ''' </summary>
     Public Sub ExtractDataFromOut(yjkFoldPath As String)
-        ' wmass.out、WDISP.OUT、REVIEW\v02q.out 从 BS_yjkout_base.yjkfilespath 读，wzq.out 从
+        ' wmass.out、WDISP.OUT、REVIEW\v02q.out 从 yjkFoldPath 所在的文件夹读，wzq.out 从
         ' yjkFoldPath & ".OUT" 读；报告或其中某段不存在时，对应属性保持原值
         yjkpath = yjkFoldPath
         bswmass = New yjk_out.wmassObject(yjkFoldPath)
@@ -768,13 +768,13 @@ Public Class BS_ModelData
     ''' </summary>
     Public Function Extract_WallPL_FromOut() As List(Of BS_WallPLObject)
         Dim li As New List(Of BS_WallPLObject)
-        ' 各层设计结果 wpj1.out、wpj2.out…（BS_yjkout_base.yjkfilespath 下，到第一个缺少的为止）中的
+        ' 各层设计结果 wpj1.out、wpj2.out…（yjkpath 所在的文件夹下，到第一个缺少的为止）中的
         ' 每片墙：墙号、所在层、墙厚、墙长、两端节点号，ftk 由墙的混凝土等级得到。墙的内力、组合值和
         ' 拉应力比不在这些报告里，留给调用方填
         Dim bso As New yjk_out.gengeralFunc
         Dim n = 1
-        While yjk_out.InspectFileExist(BS_yjkout_base.yjkfilespath & "\wpj" & n & ".out")
-            Dim wpj As New wpjObject(BS_yjkout_base.yjkfilespath & "\wpj" & n & ".out")
+        While yjk_out.InspectFileExist(yjk_out.getletter(yjkpath) & "\wpj" & n & ".out")
+            Dim wpj As New wpjObject(yjk_out.getletter(yjkpath) & "\wpj" & n & ".out")
             wpj.get_wpjtxt()
             Dim iid As New List(Of Integer), jid As New List(Of Integer)
             wpj.GetWallJTID(iid, jid)

@@ -262,8 +262,8 @@ Public Class v02qObject
     Public Function IsPass(iyjkpath As String) As Boolean Implements IcheckFlag.ispass
 
         Dim FileExist As Boolean
-        ' Existence is checked under getletter(iyjkpath), while loading uses yjkfilespath; the
-        ' result of InspectFileExist is passed through unchanged.
+        ' Existence is checked under getletter(iyjkpath), the folder that loading takes from
+        ' yjkpath; the result of InspectFileExist is passed through unchanged.
         FileExist = InspectFileExist(getletter(iyjkpath) & "\REVIEW\v02q.out")
         If FileExist = True Then
             Return True

@@ -164,8 +164,7 @@ Public Class wdispObject
     Public Function IsPass(iyjkpath As String) As Boolean Implements IcheckFlag.ispass
 
         Dim FileExist As Boolean
-        ' Checks for WDISP.OUT under getletter(iyjkpath), a path built separately from the
-        ' yjkfilespath used when loading.
+        ' Checks for WDISP.OUT under getletter(iyjkpath), the folder that loading takes from yjkpath.
         FileExist = InspectFileExist(getletter(iyjkpath) & "\WDISP.OUT")
         If FileExist = True Then
             Return True

@@ -284,8 +284,7 @@ Public Class wmassObject
     Public Function IsPass(iyjkpath As String) As Boolean Implements IcheckFlag.ispass
 
         Dim FileExist As Boolean
-        ' Existence is checked under getletter(iyjkpath) rather than under the yjkfilespath used
-        ' for loading.
+        ' Existence is checked under getletter(iyjkpath), the folder that loading takes from yjkpath.
         FileExist = InspectFileExist(getletter(iyjkpath) & "\wmass.out")
         If FileExist = True Then
             Return True
