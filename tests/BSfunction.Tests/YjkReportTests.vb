@@ -143,20 +143,20 @@ Public Class YjkReportTests
     End Sub
 End Class
 
-' Each v02q job starts its blocks at the lines holding its casename (the table heading); a block
-' runs on to the next such heading or the report's end, so rows of later tables follow its own.
+' Each v02q job reads blocks that start at the lines holding its casename (the table heading) and
+' end with that table, before the rows of later tables.
 Partial Public Class YjkReportFolderTests
     <Fact>
     Public Sub V02qOverturningMomentsStartAtTheirTable()
         Dim v02q As New v02qObject(DataPath("model", "model.yjk"))
         Dim fx, fy, dx, dy, nx, ny As New List(Of String)
         v02q.get_OverturnM(fx, fy, dx, dy, nx, ny)
-        Assert.Equal({"3", "2", "1"}, nx.Take(3))
-        Assert.Equal({"1.100E+03", "2.100E+03", "5.100E+03"}, fx.Take(3))
-        Assert.Equal({"1.200E+03", "2.200E+03", "5.200E+03"}, fy.Take(3))
+        Assert.Equal({"3", "2", "1"}, nx)
+        Assert.Equal({"1.100E+03", "2.100E+03", "5.100E+03"}, fx)
+        Assert.Equal({"1.200E+03", "2.200E+03", "5.200E+03"}, fy)
         ' Floor 3 has no 地震 columns: empty entries keep the lists aligned.
-        Assert.Equal({"", "1.800E+03", "4.800E+03"}, dx.Take(3))
-        Assert.Equal({"", "1.900E+03", "4.900E+03"}, dy.Take(3))
+        Assert.Equal({"", "1.800E+03", "4.800E+03"}, dx)
+        Assert.Equal({"", "1.900E+03", "4.900E+03"}, dy)
         Assert.Equal(nx, ny)
     End Sub
 
@@ -165,9 +165,9 @@ Partial Public Class YjkReportFolderTests
         Dim v02q As New v02qObject(DataPath("model", "model.yjk"))
         Dim vx, vy, nx, ny As New List(Of String)
         v02q.get_V(vx, vy, nx, ny)
-        Assert.Equal({"2", "1"}, nx.Take(2))
-        Assert.Equal({"1.200E+02", "2.300E+02"}, vx.Take(2))
-        Assert.Equal({"1.100E+02", "2.100E+02"}, vy.Take(2))
+        Assert.Equal({"2", "1"}, nx)
+        Assert.Equal({"1.200E+02", "2.300E+02"}, vx)
+        Assert.Equal({"1.100E+02", "2.100E+02"}, vy)
         Assert.Equal(nx, ny)
     End Sub
 

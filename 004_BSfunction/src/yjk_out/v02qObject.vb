@@ -85,8 +85,9 @@ Public Class v02qObject
                 Next
             End If
             ' Lines are joined with their line feeds kept (CR and tab runs are stripped), so under
-            ' Multiline each row is matched from its line start by the spaces between columns.
-            TempStr = Regex.Replace(TempStr, "\r+|\t+", "")
+            ' Multiline each row is matched from its line start by the spaces between columns. The
+            ' block ends with its table: at the first blank line after a row ending in an E-number.
+            TempStr = Regex.Replace(Regex.Replace(TempStr, "\r+|\t+", ""), "(?<=E[-+]\d+ *\n)\s*\n[\s\S]*", "")
             ' Row pattern: an optional 层塔号 prefix giving 楼层号 and 塔号, then 楼层数 as digits or ><,
             ' then six E-notation numbers. The 2nd number becomes 短肢墙风 (X), the 4th 框架Y, and the
             ' optional 3rd and 5th become 地震X and 地震Y. Under IgnorePatternWhitespace the literal
@@ -152,7 +153,7 @@ Public Class v02qObject
                     TempStr += v02qLines(j)
                 Next
             End If
-            TempStr = Regex.Replace(TempStr, "\r+|\t+", "")
+            TempStr = Regex.Replace(Regex.Replace(TempStr, "\r+|\t+", ""), "(?<=E[-+]\d+ *\n)\s*\n[\s\S]*", "")
             ' Five E-notation numbers follow the floor field; 剪力X is the optional 2nd and 剪力Y the
             ' optional 4th.
             Dim sr As String = "^\s+(层塔号:第(?<楼层号>\d+)层\s+第(?<塔号>\d+)塔( ))?(?<楼层数>\d+|><)\s+[-|\d|\.|\+]+E[-|+]\d+" & "\s+(?<剪力X>[-|\d|\.|\+]+E[-|+]\d+)?\s+[-|\d|\.|\+]+E[-|+]\d+\s+(?<剪力Y>[-|\d|\.|\+]+E[-|+]\d+)?\s+[-|\d|\.|\+]+E[-|+]\d+(?= )"
@@ -237,7 +238,7 @@ Public Class v02qObject
                     TempStr += v02qLines(j)
                 Next
             End If
-            TempStr = Regex.Replace(TempStr, "\r+|\t+", "")
+            TempStr = Regex.Replace(Regex.Replace(TempStr, "\r+|\t+", ""), "(?<=E[-+]\d+ *\n)\s*\n[\s\S]*", "")
             Dim sr As String = "^\s+(层塔号:第(?<楼层号>\d+)层\s+第(?<塔号>\d+)塔( ))?(?<楼层数>\d+|><)\s+(?<Fx>[-|\d|\.|\+]+E[-|+]\d+)" & "\s+(?<Fy>[-|\d|\.|\+]+E[-|+]\d+)?\s+[-|\d|\.|\+]+E[-|+]\d+\s+(?<Vx>[-|\d|\.|\+]+E[-|+]\d+)?\s+(?<Vy>[-|\d|\.|\+]+E[-|+]\d+)(?= )"
             oFXi = New List(Of String)
             oFYi = New List(Of String)
