@@ -43,9 +43,11 @@ Partial Public Class YjkReportFolderTests
         ' No PM2.5 tag: the per-tower table.
         Dim height, maxdis, drift, maxflrdis As New List(Of String)
         wdisp.get_Disp("", flr, height, maxdis, drift, maxflrdis)
-        Assert.Equal({"1", "1"}, flr)
-        Assert.Equal({"3.0", "3.5"}, height)
-        Assert.Equal({"0.80", "0.90"}, maxdis)
+        Assert.Equal({"1", "1", "2"}, flr)
+        Assert.Equal({"3.0", "3.5", "6.5"}, height)
+        Assert.Equal({"0.80", "0.90", "0.95"}, maxdis)
+        Assert.Equal({"0.35", "0.40", "0.30"}, drift)
+        Assert.Equal({"1.10", "1.20", "1.05"}, maxflrdis)
     End Sub
 
     <Fact>

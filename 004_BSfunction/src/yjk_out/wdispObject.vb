@@ -149,15 +149,15 @@ Public Class wdispObject
             For Each reg2g In Regex.Matches(tempFlr2, reg2, RegexOptions.Singleline)
 
 
-                ' RightToLeft makes each search return the last place in the text that matches for
-                ' the tower number in group 2.
-                tempdis = Regex.Match(tempFlr2, "(?<=第" & reg2g.Groups(2).Value & "塔(\D*).*?\r\n\s+\d+\.\d+(.+)?\s+\d+\.\d+\s+)\d+\.\d+(?=\s+)", RegexOptions.RightToLeft).Value
-                tempdrift = Regex.Match(tempFlr2, "(?<=第" & reg2g.Groups(2).Value & "塔(\D*).*\r\n\s+\d+\.\d+(.+)?\s+\d+\.\d+\s+\d+\.\d+\s+)\d+\.\d+(?=\s+)", RegexOptions.RightToLeft).Value
+                ' Each search starts at this floor's own 层塔号 line, so it reads the row below it.
+                tempdis = Regex.Match(tempFlr2.Substring(reg2g.Index), "(?<=第" & reg2g.Groups(2).Value & "塔(\D*).*?\r\n\s+\d+\.\d+(.+)?\s+\d+\.\d+\s+)\d+\.\d+(?=\s+)").Value
+                tempdrift = Regex.Match(tempFlr2.Substring(reg2g.Index), "(?<=第" & reg2g.Groups(2).Value & "塔(\D*).*\r\n\s+\d+\.\d+(.+)?\s+\d+\.\d+\s+\d+\.\d+\s+)\d+\.\d+(?=\s+)").Value
                 flrstri.Add(reg2g.Groups(3).Value)
                 Flr.Add(reg2g.Groups(1).Value)
                 oheight.Add(reg2g.Groups(5).Value)
                 omaxdis.Add(tempdis)
                 odrift.Add(tempdrift)
+                omaxFlrdis.Add(Regex.Match(tempFlr2.Substring(reg2g.Index), "(?<=第" & reg2g.Groups(2).Value & "塔(\D*).*\r\n\s+\d+\.\d+(.+)?\s+\d+\.\d+\s+\d+\.\d+\s+\d+\.\d+\s+)\d+\.\d+(?=\s+)").Value)
             Next
         End If
     End Sub
