@@ -173,7 +173,7 @@ Public Class YjkReportFileTests
     <Fact>
     Public Sub FoundationQuantitiesGoToTheDatabase()
         Using f As New ReportFolder
-            f.Write("model.OUT/基础工程量.TXT", Encoding.GetEncoding(936), "汇总信息", "全部底板(不含局部放大) 包含的承台混凝土体积为 :", "  356.8",
+            f.Write("model.OUT/基础工程量.TXT", Encoding.GetEncoding(936), "   汇总信息", "全部底板(不含局部放大) 包含的承台混凝土体积为 :", "  356.8",
                     "全部承台钢筋重量 =", "12.5", "全部承台钢筋重量 =", "3.25", "汇总信息", "全部承台钢筋重量 =", "100")
             sqlite_helper.dbpath = Path.Combine(f.Path, "figures.db3")
             Dim q As New 基础工程量Object(Path.Combine(f.Path, "model"))

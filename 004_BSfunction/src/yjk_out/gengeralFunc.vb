@@ -953,14 +953,14 @@ Public Class 基础工程量Object
     End Sub
 
     ''' <summary>
-    ''' The range runs from the first summary heading up to, but not including, the second, so the
-    ''' file needs at least two such headings.
+    ''' The range runs from the first line holding the summary heading up to, but not including, the
+    ''' second, so the file needs at least two such lines.
     ''' </summary>
     Public Sub get_outtext()
 
         Dim text() As String = System.IO.File.ReadAllLines(_outpath, System.Text.Encoding.GetEncoding(936))
         Dim txtlist = text.ToList
-        Dim s2 = New BSfunction.ListObject().AllIndexof(txtlist, "汇总信息")
+        Dim s2 = Enumerable.Range(0, txtlist.Count).Where(Function(i) txtlist(i).Contains("汇总信息")).ToList
         Dim s3 = txtlist.GetRange(s2(0), s2(1) - s2(0))
 
         outtxt = s3.ToArray
