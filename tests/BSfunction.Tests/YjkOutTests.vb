@@ -152,6 +152,22 @@ Public Class YjkReportFileTests
     End Sub
 
     <Fact>
+    Public Sub WwnlColumnsSkipOtherLinesAndWallMomentsKeepTheSeismicMinimum()
+        Using f As New ReportFolder
+            Dim file = f.Write("wwnl.out", Encoding.GetEncoding(936), "Data= AxialForce", "  N-C=1", "OUTPUT-END", "内力组合控制值/步,定义号:  1", "Joint=7", "  M",
+                               "MAX= N/M= 100/12.5", "t=2", "t=1 a b 1.1 c 2.2", "t=2 a b 1.3 c 2.6",
+                               "MIN= N/M= -80/-9.5", "t=1", "t=1 a b -1.2 c -2.4", "t=2 a b -1.0 c -2.0", "OUTPUT-END")
+            Dim wwnl As New wwnlObject(file)
+            Dim dl, ll, ex, ey As New List(Of String)
+            wwnl.Get柱内力标准值(New List(Of String) From {"7"}, dl, ll, ex, ey)
+            Assert.Empty(dl)
+            Dim ee As New List(Of String)
+            wwnl.Get墙内力M标准值(New List(Of String), dl, ll, ee)
+            Assert.Equal({"12.5,-9.5", "2.6,-2.4"}, {dl.Single(), ee.Single()})
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub WbmbGivesRebarRatioOfTheRequestedBoundaryColumns()
         Using f As New ReportFolder
             Dim file = f.Write("wbmb.out", Encoding.ASCII, "Atotl=1200 mm2", "Area= No=12  Ang= 0  B= 200  H= 400",

@@ -51,7 +51,7 @@ Public Class wwnlObject
                     ' A joint line counts only when it contains the indented "Joint=" tag and the
                     ' text after "=" in its second single-space field is one of the ids in Cid.
                     ' Joints not in Cid add nothing to the output lists.
-                    If Wwnltxt(j).Contains("      Joint=") And Cid.Contains(Wwnltxt(j).Split(" ")(1).Split("=")(1)) Then
+                    If Wwnltxt(j).Contains("      Joint=") AndAlso Cid.Contains(Wwnltxt(j).Split(" ")(1).Split("=")(1)) Then
                         jmax_idx = j + 1
                         jmin_idx = j + 4
                         ' The step tags come from the first single-space field, after "=". tmax is
@@ -455,6 +455,7 @@ outoforderN:
                                     nstep_min = nstep_min_str_(0).Split("=")(1)
                                     qnl.M_DL_MIN = aa_min(2).Split("/")(1)
                                     qnl.M_LL_MIN = Wwnltxt(k + nstep_min + 1).Split(" ")(3)
+                                    qnl.MQX_EXEY_MIN = Wwnltxt(k + nstep_min + 1).Split(" ")(5)
 
                                 End If
 
