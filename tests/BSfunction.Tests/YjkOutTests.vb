@@ -54,6 +54,21 @@ Public Class YjkReportFolderTests
     End Sub
 
     <Fact>
+    Public Sub WmassGivesTheTotalMassAndTheShearCoefficientsOfTheTowers()
+        Using f As New ReportFolder
+            f.Write("wmass.out", Gbk, " AND SHOW:分塔刚心", " 1 地震剪力系数为 0.032 0.028   地震剪力系数为 0.050",
+                    " The total mass and material quantity for the 1 Floor", " 总质量(不包括地下室层数)2430.5吨")
+            Dim wmass As New wmassObject(Path.Combine(f.Path, "model.yjk"))
+            Dim mass As String = ""
+            wmass.get_MassAll(mass)
+            Dim x As New List(Of Double), y As New List(Of Double)
+            wmass.get_RatX1(x, y)
+            Assert.Equal("2430.5", mass)
+            Assert.Equal({0.032, 0.028}, {x.Single(), y.Single()})
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub IsPassLooksBesideTheModelPath()
         Using f As New ReportFolder, other As New ReportFolder
             f.Write("WDISP.OUT", Gbk, "PM2.5")

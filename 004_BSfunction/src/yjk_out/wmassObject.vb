@@ -93,7 +93,7 @@ Public Class wmassObject
     End Sub
     Public Sub get_MassAll(ByRef Mass As String)
         Dim masstext As String = masstextMassAndMaterial(wmassContent)
-        Mass = Regex.Match(masstext, "(?<=( )总质量(\(不包括地下室层数\))?+)\d+\.?\d?(?=吨)", RegexOptions.Compiled Or RegexOptions.CultureInvariant).Value
+        Mass = Regex.Match(masstext, "(?<=( )总质量(\(不包括地下室层数\))?)\d+\.?\d?(?=吨)", RegexOptions.Compiled Or RegexOptions.CultureInvariant).Value
     End Sub
     ''' <summary>
     ''' Always returns 1; results come back only through the two ByRef lists, both read from rows of
@@ -246,7 +246,7 @@ Public Class wmassObject
 
             ' Each Add converts the String result to Double, so a result that is not a number
             ' throws InvalidCastException.
-            oRatx1list.Add(getRegexmatch_String(wmassContent, "(?<=\d+\s+地震剪力系数为\s+)\d+\.\d+(?=\s+)):地震剪力系数为+\s\d+\.\d+", RegexOptions.Compiled Or RegexOptions.CultureInvariant))
+            oRatx1list.Add(getRegexmatch_String(wmassContent, "(?<=\d+\s+地震剪力系数为\s+)\d+\.\d+(?=\s+)|:地震剪力系数为+\s\d+\.\d+", RegexOptions.Compiled Or RegexOptions.CultureInvariant))
             oRaty1list.Add(getRegexmatch_String(wmassContent, "(?<=地震剪力系数为\s+\d+\.\d+\s)\d+\.\d+(?=   地震剪力系数为+\s\d+\.\d+)", RegexOptions.Compiled Or RegexOptions.CultureInvariant))
             temptext = getRegexmatch_String(wmassContent, "(?<=" & "ANDSHOW" & ":分塔刚心、131.1-4条要求及小塔楼地震剪力系数放大系数  )", RegexOptions.Compiled Or RegexOptions.CultureInvariant)
         Else
