@@ -60,6 +60,11 @@ Public Class CalreVikTests
         L1 L1 1 THX1 Step 1 0 3 4
         L1 L1 1 THX1 Step 2 0 1 1
 
+        [Results JointDispl]
+        Obj Elm LoadCase StepType StepNum U1 U2
+        4 4 THX1 Step 1 0.012 -0.003
+        4 4 THX1 Step 2 -0.02 0.005
+
         [Results Hinge]
         Obj Dist AssignHinge GenHinge LoadCase StepType StepNum U2State
         B1 0 H1 H1-1 THX1 Max 0 -3
@@ -86,6 +91,14 @@ Public Class CalreVikTests
         Call New POST(Linked()).get_Link_FandDis_HistoryCase_U2("THX1", "L1", fmax, dismax)
         Assert.Equal(5.0, fmax, 9)
         Assert.Equal(0.01, dismax, 9)
+    End Sub
+
+    <Fact>
+    Public Sub PeakDisplacementsAreThoseOfThePointNamed()
+        Dim disx As List(Of Double) = Nothing, disy As List(Of Double) = Nothing
+        Dim points As New List(Of List(Of String)) From {New List(Of String) From {"1"}, New List(Of String) From {"0.004"}, New List(Of String) From {"4"}}
+        Call New POST(Linked()).get_PointDisplace_His_ByCase(points, disx, disy, "THX1")
+        Assert.Equal({0.012, 0.005}, {disx.Single(), disy.Single()})
     End Sub
 
     <Fact>

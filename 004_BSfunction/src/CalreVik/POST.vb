@@ -394,7 +394,8 @@ Public Class POST
                     ''  获取距离
                     Dim datax As Double
                     Dim datay As Double
-                    .GetCoordCartesian(pointdatay, datax, datay, pointdatay)
+                    Dim dataz As Double
+                    .GetCoordCartesian(pointdatay, datax, datay, dataz)
                     ''   遍历所有点
                     Pointname = pointdatay
                     DistB = Math.Abs(datax - pointdatax)
