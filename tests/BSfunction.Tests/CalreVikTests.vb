@@ -102,6 +102,14 @@ Public Class CalreVikTests
     End Sub
 
     <Fact>
+    Public Sub GroupNamesComeBackFiltered()
+        Dim n As Integer, names = {"GD1", "THX001", "GD2", "ALL"}
+        Call New General().FilterGDName(n, names)
+        Assert.Equal(3, n)
+        Assert.Equal({"THX001", "GD1", "GD2"}, names)
+    End Sub
+
+    <Fact>
     Public Sub WenStiffnessIsYieldOverK1()
         Dim ke As Double, prop As String = ""
         Assert.True(New Prop(Linked()).get_WEN_Ke("L1", ke, prop))

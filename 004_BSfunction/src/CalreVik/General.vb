@@ -186,6 +186,7 @@ Public Class General
         Next
         gdnumber = gdnumber1
         Array.Resize(filteredname, gdnumber1)
+        gdname = filteredname
     End Sub
 End Class
 End Namespace
