@@ -106,7 +106,7 @@ namespace CSI
             {
                 if (line.StartsWith("[") && line.TrimEnd().EndsWith("]"))
                 {
-                    t = this[line.Trim().Trim('[', ']')]; header = true;
+                    t = this[line.Trim().Substring(1, line.Trim().Length - 2)]; header = true;
                 }
                 else if (line.Trim().Length == 0) t = null;
                 else if (t != null && header) { t.Fields.AddRange(line.Split('\t').Select(f => f.Trim())); header = false; }

@@ -35,6 +35,18 @@ Public Class BsetabsTests
     End Sub
 
     <Fact>
+    Public Sub HingeStatesOfOneCaseComeFromTheirBracketedTable()
+        Dim etabs = Opened("
+            [Hinge Results - 09 - States-[10-Plastic Rotation]]
+            OutputCase Story FrameWall UniqueName StepType Hinge HingeState HingeStatus
+            EX F1 B1 12 Max H1 C->D Collapse
+            DEAD F1 B1 12 Max H1 A->B Elastic")
+        Dim story, frame, unique, steps, hinge, state, status As New List(Of String)
+        Call New DataBaseTable(etabs).getHingeState("EX", story, frame, unique, steps, hinge, state, status)
+        Assert.Equal({"B1", "C->D"}, {frame.Single(), state.Single()})
+    End Sub
+
+    <Fact>
     Public Sub StoryForcesOfOneCaseComeFromTheDisplayTable()
         Dim etabs = Opened("
             [Story Forces]
