@@ -85,9 +85,8 @@ Public Class v02qObject
                 Next
             End If
             ' Lines are joined with their line feeds kept (CR and tab runs are stripped), so under
-            ' Multiline each row is matched from its line start by the spaces between columns. The
-            ' block ends with its table: at the first blank line after a row ending in an E-number.
-            TempStr = Regex.Replace(Regex.Replace(TempStr, "\r+|\t+", ""), "(?<=E[-+]\d+ *\n)\s*\n[\s\S]*", "")
+            ' Multiline each row is matched from its line start by the spaces between columns.
+            TempStr = OwnTable(TempStr)
             ' Row pattern: an optional 层塔号 prefix giving 楼层号 and 塔号, then 楼层数 as digits or ><,
             ' then six E-notation numbers. The 2nd number becomes 短肢墙风 (X), the 4th 框架Y, and the
             ' optional 3rd and 5th become 地震X and 地震Y. Under IgnorePatternWhitespace the literal
@@ -153,7 +152,7 @@ Public Class v02qObject
                     TempStr += v02qLines(j)
                 Next
             End If
-            TempStr = Regex.Replace(Regex.Replace(TempStr, "\r+|\t+", ""), "(?<=E[-+]\d+ *\n)\s*\n[\s\S]*", "")
+            TempStr = OwnTable(TempStr)
             ' Five E-notation numbers follow the floor field; 剪力X is the optional 2nd and 剪力Y the
             ' optional 4th.
             Dim sr As String = "^\s+(层塔号:第(?<楼层号>\d+)层\s+第(?<塔号>\d+)塔( ))?(?<楼层数>\d+|><)\s+[-|\d|\.|\+]+E[-|+]\d+" & "\s+(?<剪力X>[-|\d|\.|\+]+E[-|+]\d+)?\s+[-|\d|\.|\+]+E[-|+]\d+\s+(?<剪力Y>[-|\d|\.|\+]+E[-|+]\d+)?\s+[-|\d|\.|\+]+E[-|+]\d+(?= )"
@@ -238,7 +237,7 @@ Public Class v02qObject
                     TempStr += v02qLines(j)
                 Next
             End If
-            TempStr = Regex.Replace(Regex.Replace(TempStr, "\r+|\t+", ""), "(?<=E[-+]\d+ *\n)\s*\n[\s\S]*", "")
+            TempStr = OwnTable(TempStr)
             Dim sr As String = "^\s+(层塔号:第(?<楼层号>\d+)层\s+第(?<塔号>\d+)塔( ))?(?<楼层数>\d+|><)\s+(?<Fx>[-|\d|\.|\+]+E[-|+]\d+)" & "\s+(?<Fy>[-|\d|\.|\+]+E[-|+]\d+)?\s+[-|\d|\.|\+]+E[-|+]\d+\s+(?<Vx>[-|\d|\.|\+]+E[-|+]\d+)?\s+(?<Vy>[-|\d|\.|\+]+E[-|+]\d+)(?= )"
             oFXi = New List(Of String)
             oFYi = New List(Of String)
@@ -260,6 +259,13 @@ Public Class v02qObject
         Next
 
     End Sub
+    ''' <summary>
+    ''' A case block with its CR and tab runs stripped, cut so that it ends with its own table: at
+    ''' the first blank line after a row ending in an E-number.
+    ''' </summary>
+    Private Shared Function OwnTable(block As String) As String
+        Return Regex.Replace(Regex.Replace(block, "\r+|\t+", ""), "(?<=E[-+]\d+ *\n)\s*\n[\s\S]*", "")
+    End Function
     Public Function IsPass(iyjkpath As String) As Boolean Implements IcheckFlag.ispass
 
         Dim FileExist As Boolean

@@ -150,14 +150,15 @@ Public Class wdispObject
 
 
                 ' Each search starts at this floor's own 层塔号 line, so it reads the row below it.
-                tempdis = Regex.Match(tempFlr2.Substring(reg2g.Index), "(?<=第" & reg2g.Groups(2).Value & "塔(\D*).*?\r\n\s+\d+\.\d+(.+)?\s+\d+\.\d+\s+)\d+\.\d+(?=\s+)").Value
-                tempdrift = Regex.Match(tempFlr2.Substring(reg2g.Index), "(?<=第" & reg2g.Groups(2).Value & "塔(\D*).*\r\n\s+\d+\.\d+(.+)?\s+\d+\.\d+\s+\d+\.\d+\s+)\d+\.\d+(?=\s+)").Value
+                Dim ownRows = tempFlr2.Substring(reg2g.Index)
+                tempdis = Regex.Match(ownRows, "(?<=第" & reg2g.Groups(2).Value & "塔(\D*).*?\r\n\s+\d+\.\d+(.+)?\s+\d+\.\d+\s+)\d+\.\d+(?=\s+)").Value
+                tempdrift = Regex.Match(ownRows, "(?<=第" & reg2g.Groups(2).Value & "塔(\D*).*\r\n\s+\d+\.\d+(.+)?\s+\d+\.\d+\s+\d+\.\d+\s+)\d+\.\d+(?=\s+)").Value
                 flrstri.Add(reg2g.Groups(3).Value)
                 Flr.Add(reg2g.Groups(1).Value)
                 oheight.Add(reg2g.Groups(5).Value)
                 omaxdis.Add(tempdis)
                 odrift.Add(tempdrift)
-                omaxFlrdis.Add(Regex.Match(tempFlr2.Substring(reg2g.Index), "(?<=第" & reg2g.Groups(2).Value & "塔(\D*).*\r\n\s+\d+\.\d+(.+)?\s+\d+\.\d+\s+\d+\.\d+\s+\d+\.\d+\s+)\d+\.\d+(?=\s+)").Value)
+                omaxFlrdis.Add(Regex.Match(ownRows, "(?<=第" & reg2g.Groups(2).Value & "塔(\D*).*\r\n\s+\d+\.\d+(.+)?\s+\d+\.\d+\s+\d+\.\d+\s+\d+\.\d+\s+)\d+\.\d+(?=\s+)").Value)
             Next
         End If
     End Sub
