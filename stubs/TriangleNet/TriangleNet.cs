@@ -2,7 +2,8 @@
 // contours (outlines and holes) is meshed by NetTopologySuite's conforming Delaunay triangulation,
 // with the contours as constraints; triangles outside the outlines or inside a hole are dropped, and
 // triangles larger than QualityOptions.MaximumArea or with an angle below MinimumAngle are refined by
-// inserting points (a bounded number of rounds; the angle with no more points than the start had).
+// inserting points (a bounded number of rounds; the angle with no more points than the start had,
+// and not where NetTopologySuite gives up on those points).
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -144,14 +145,28 @@ namespace TriangleNet.Meshing
             // added fewer points than the contours and the grid gave.
             int angleBudget = sites.Count;
             List<Coordinate[]> kept = null;
+            var angled = new HashSet<Coordinate>();
             for (int round = 0; round < Rounds; round++)
             {
                 var builder = new ConformingDelaunayTriangulationBuilder { Tolerance = 1e-9 };
                 builder.SetSites(factory.CreateMultiPointFromCoords(sites.ToArray()));
                 builder.Constraints = factory.CreateMultiLineString(segments.ToArray());
+                GeometryCollection triangles;
+                try { triangles = builder.GetTriangles(factory); }
+                catch (Exception) when (angled.Count > 0)
+                {
+                    // NetTopologySuite gives up where circumcentres crowd a corner sharper than the minimum
+                    // angle, or a side; the angles there stay as they are: the last circumcentres are
+                    // taken out and no more are tried.
+                    sites.RemoveAll(angled.Contains);
+                    angled.Clear();
+                    angleBudget = 0;
+                    continue;
+                }
+                angled.Clear();
                 kept = new List<Coordinate[]>();
                 var added = new List<Coordinate>();
-                foreach (var g in builder.GetTriangles(factory).Geometries)
+                foreach (var g in triangles.Geometries)
                 {
                     var c = g.Coordinates;
                     var t = new[] { c[0], c[1], c[2] };
@@ -163,6 +178,7 @@ namespace TriangleNet.Meshing
                              && sites.All(s => s.Distance(cc) > 1e-6 * (1 + Math.Sqrt(Area(t)))))
                     {
                         added.Add(cc);
+                        angled.Add(cc);
                         angleBudget--;
                     }
                 }

@@ -87,6 +87,17 @@ public class GeometryTests
     }
 
     [Fact]
+    public void AnOutlineWithACornerSharperThanTheMinimumAngleIsMeshed()
+    {
+        var mesh = (Mesh)Solve(@"
+            sharp = CreatePolygonByVetex_211a462a
+            sharp.points = [(0,0,0), (10,0,0), (10,3,0)]
+            sharp.size = 2")("sharp", 0).Single();
+        Assert.Equal(15, Area(mesh), 6);
+        Assert.All(Triangles(mesh), t => Assert.InRange(Vector3d.CrossProduct(t[1] - t[0], t[2] - t[0]).Length / 2, 0, 4 + 1e-9));
+    }
+
+    [Fact]
     public void MeshOffsetRunsOnlyWhenAskedAndClosesASolid()
     {
         var result = Solve(@"
