@@ -3,13 +3,15 @@
 // with the contours as constraints; triangles outside the outlines or inside a hole are dropped, and
 // triangles larger than QualityOptions.MaximumArea or with an angle below MinimumAngle are refined by
 // inserting points (a bounded number of rounds; the angle with no more points than the start had,
-// and not where NetTopologySuite gives up on those points).
+// and not where NetTopologySuite gives up on those points). Every point NetTopologySuite is handed,
+// its own split points too, is rounded to a power-of-two grid so that its orientation tests are exact.
 using System;
 using System.Collections.Generic;
 using System.Linq;
 using NetTopologySuite.Geometries;
 using Polygon = TriangleNet.Geometry.Polygon;
 using Triangle = TriangleNet.Topology.Triangle;
+using QuadEdgeVertex = NetTopologySuite.Triangulate.QuadEdge.Vertex;
 using NetTopologySuite.Triangulate;
 using TriangleNet.Geometry;
 using TriangleNet.Meshing;
@@ -94,38 +96,46 @@ namespace TriangleNet.Meshing
         public static TriangleNet.Mesh Run(Polygon polygon, QualityOptions quality)
         {
             var factory = new GeometryFactory();
-            var outlines = polygon.Contours.Where(c => !c.hole).Select(c => Ring(c.contour)).ToList();
-            var holes = polygon.Contours.Where(c => c.hole).Select(c => Ring(c.contour)).ToList();
+            // Every point handed to NetTopologySuite lies on a grid of a 2^-25 part of the extent, so that
+            // its orientation tests, made in plain floating point, are exact; a contour is the ring of its
+            // points as they are handed on.
+            var extent = new Envelope();
+            foreach (var (contour, _) in polygon.Contours) foreach (var v in contour.Points) extent.ExpandToInclude(v.X, v.Y);
+            double q = Math.Pow(2, Math.Ceiling(Math.Log(Math.Max(extent.Width, extent.Height), 2)) - 25);
+            Coordinate Snap(double x, double y) => new Coordinate(Math.Round(x / q) * q, Math.Round(y / q) * q);
+            var outlines = new List<Coordinate[]>();
+            var holes = new List<Coordinate[]>();
             bool Inside(Coordinate p) =>
                 outlines.Any(r => NetTopologySuite.Algorithm.PointLocation.IsInRing(p, r)) &&
                 !holes.Any(r => NetTopologySuite.Algorithm.PointLocation.IsInRing(p, r));
 
-            // The given vertices keep their marks.
+            // The given vertices keep their marks and coordinates.
             var known = new Dictionary<Coordinate, Vertex>();
             foreach (var (contour, _) in polygon.Contours)
                 foreach (var v in contour.Points)
-                    if (!known.ContainsKey(new Coordinate(v.X, v.Y))) known[new Coordinate(v.X, v.Y)] = v;
+                    if (!known.ContainsKey(Snap(v.X, v.Y))) known[Snap(v.X, v.Y)] = v;
 
             var maxArea = quality?.MaximumArea ?? 0;
             var minAngle = quality?.MinimumAngle ?? 0;
             var segments = new List<LineString>();
             var sites = new List<Coordinate>(known.Keys);
-            var all = outlines.Concat(holes).ToList();
             double h = maxArea > 0 ? Math.Sqrt(maxArea) : 0;
-            foreach (var ring in all)
+            foreach (var (contour, hole) in polygon.Contours.OrderBy(c => c.hole))
             {
                 // Long sides are split at once into pieces no longer than the grid step.
+                var ring = Ring(contour.Points.Select(v => Snap(v.X, v.Y)).ToList());
                 var points = new List<Coordinate>();
                 for (int i = 0; i + 1 < ring.Length; i++)
                 {
                     var a = ring[i];
                     var b = ring[i + 1];
                     int n = h > 0 ? Math.Max(1, (int)Math.Ceiling(a.Distance(b) / h)) : 1;
-                    for (int k = 0; k < n; k++) points.Add(new Coordinate(a.X + (b.X - a.X) * k / n, a.Y + (b.Y - a.Y) * k / n));
+                    for (int k = 0; k < n; k++) points.Add(Snap(a.X + (b.X - a.X) * k / n, a.Y + (b.Y - a.Y) * k / n));
                 }
                 points.Add(points[0].Copy());
                 sites.AddRange(points);
                 segments.Add(factory.CreateLineString(points.ToArray()));
+                (hole ? holes : outlines).Add(points.ToArray());
             }
             if (h > 0)
             {
@@ -136,7 +146,7 @@ namespace TriangleNet.Meshing
                 for (double x = env.MinX + h / 2; x < env.MaxX; x += h)
                     for (double y = env.MinY + h / 2; y < env.MaxY; y += h)
                     {
-                        var c = new Coordinate(x, y);
+                        var c = Snap(x, y);
                         if (Inside(c) && boundary.Distance(factory.CreatePoint(c)) > h / 2) sites.Add(c);
                     }
             }
@@ -148,11 +158,19 @@ namespace TriangleNet.Meshing
             var angled = new HashSet<Coordinate>();
             for (int round = 0; round < Rounds; round++)
             {
-                var builder = new ConformingDelaunayTriangulationBuilder { Tolerance = 1e-9 };
-                builder.SetSites(factory.CreateMultiPointFromCoords(sites.ToArray()));
-                builder.Constraints = factory.CreateMultiLineString(segments.ToArray());
+                // As ConformingDelaunayTriangulationBuilder does it, with the points that split a contour on the grid.
+                var ends = new SortedDictionary<Coordinate, QuadEdgeVertex>();
+                foreach (var c in segments.SelectMany(l => l.Coordinates)) ends[c] = new ConstraintVertex(c);
+                var cdt = new ConformingDelaunayTriangulator(sites.Distinct().OrderBy(c => c).Where(c => !ends.ContainsKey(c)).Select(c => new ConstraintVertex(c)), 1e-9)
+                { SplitPointFinder = new GridSplitPointFinder { Snap = Snap } };
+                cdt.SetConstraints(segments.SelectMany(l => l.Coordinates.Zip(l.Coordinates.Skip(1), (a, b) => new Segment(a, b))).ToList(), ends.Values.ToList());
                 GeometryCollection triangles;
-                try { triangles = builder.GetTriangles(factory); }
+                try
+                {
+                    cdt.FormInitialDelaunay();
+                    cdt.EnforceConstraints();
+                    triangles = cdt.Subdivision.GetTriangles(factory);
+                }
                 catch (Exception) when (angled.Count > 0)
                 {
                     // NetTopologySuite gives up where circumcentres crowd a corner sharper than the minimum
@@ -173,8 +191,8 @@ namespace TriangleNet.Meshing
                     var centroid = new Coordinate((t[0].X + t[1].X + t[2].X) / 3, (t[0].Y + t[1].Y + t[2].Y) / 3);
                     if (!Inside(centroid)) continue;
                     kept.Add(t);
-                    if (maxArea > 0 && Area(t) > maxArea) added.Add(centroid);
-                    else if (minAngle > 0 && angleBudget > 0 && MinAngle(t) < minAngle && Circumcentre(t) is Coordinate cc && Inside(cc)
+                    if (maxArea > 0 && Area(t) > maxArea) added.Add(Snap(centroid.X, centroid.Y));
+                    else if (minAngle > 0 && angleBudget > 0 && MinAngle(t) < minAngle && Circumcentre(t) is Coordinate c0 && Snap(c0.X, c0.Y) is Coordinate cc && Inside(cc)
                              && sites.All(s => s.Distance(cc) > 1e-6 * (1 + Math.Sqrt(Area(t)))))
                     {
                         added.Add(cc);
@@ -208,9 +226,18 @@ namespace TriangleNet.Meshing
             return mesh;
         }
 
-        static Coordinate[] Ring(Contour contour)
+        class GridSplitPointFinder : IConstraintSplitPointFinder
         {
-            var c = contour.Points.Select(v => new Coordinate(v.X, v.Y)).ToList();
+            public Func<double, double, Coordinate> Snap;
+            public Coordinate FindSplitPoint(Segment seg, Coordinate encroachPt)
+            {
+                var p = new NonEncroachingSplitPointFinder().FindSplitPoint(seg, encroachPt);
+                return Snap(p.X, p.Y);
+            }
+        }
+
+        static Coordinate[] Ring(List<Coordinate> c)
+        {
             if (!c[0].Equals2D(c[c.Count - 1])) c.Add(c[0].Copy());
             return c.ToArray();
         }

@@ -87,14 +87,22 @@ public class GeometryTests
     }
 
     [Fact]
-    public void AnOutlineWithACornerSharperThanTheMinimumAngleIsMeshed()
+    public void OutlinesThatNetTopologySuiteFindsHardAreMeshedWithinTheSize()
     {
-        var mesh = (Mesh)Solve(@"
+        // A corner sharper than the minimum angle, and slanted sides split finely.
+        var result = Solve(@"
             sharp = CreatePolygonByVetex_211a462a
             sharp.points = [(0,0,0), (10,0,0), (10,3,0)]
-            sharp.size = 2")("sharp", 0).Single();
-        Assert.Equal(15, Area(mesh), 6);
-        Assert.All(Triangles(mesh), t => Assert.InRange(Vector3d.CrossProduct(t[1] - t[0], t[2] - t[0]).Length / 2, 0, 4 + 1e-9));
+            sharp.size = 2
+            tri = CreatePolygonByVetex_211a462a
+            tri.points = [(0,0,0), (10,0,0), (5,8,0)]
+            tri.size = 0.25");
+        foreach (var (id, area, size) in new[] { ("sharp", 15.0, 2.0), ("tri", 40, 0.25) })
+        {
+            var mesh = (Mesh)result(id, 0).Single();
+            Assert.Equal(area, Area(mesh), 6);
+            Assert.All(Triangles(mesh), t => Assert.InRange(Vector3d.CrossProduct(t[1] - t[0], t[2] - t[0]).Length / 2, 0, size * size + 1e-9));
+        }
     }
 
     [Fact]
