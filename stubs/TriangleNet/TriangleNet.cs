@@ -140,11 +140,9 @@ namespace TriangleNet.Meshing
             if (h > 0)
             {
                 // A grid of step sqrt(MaximumArea) inside the region, kept half a step off the contours.
-                var env = new Envelope();
-                foreach (var ring in outlines) foreach (var c in ring) env.ExpandToInclude(c);
                 var boundary = factory.CreateMultiLineString(segments.ToArray());
-                for (double x = env.MinX + h / 2; x < env.MaxX; x += h)
-                    for (double y = env.MinY + h / 2; y < env.MaxY; y += h)
+                for (double x = extent.MinX + h / 2; x < extent.MaxX; x += h)
+                    for (double y = extent.MinY + h / 2; y < extent.MaxY; y += h)
                     {
                         var c = Snap(x, y);
                         if (Inside(c) && boundary.Distance(factory.CreatePoint(c)) > h / 2) sites.Add(c);
