@@ -16,18 +16,20 @@ Public Class BS_Link
     Private att As String
     Public Property Fmax As Double
         Get
-            Return _Fmax
+            Return MyBase.Fmax
         End Get
         Set(value As Double)
             _Fmax = value
+            MyBase.Fmax = value
         End Set
     End Property
     Public Property Dmax As Double
         Get
-            Return _Dmax
+            Return MyBase.Dmax
         End Get
         Set(value As Double)
             _Dmax = value
+            MyBase.Dmax = value
         End Set
     End Property
     Public Property LinkwithAttri As String
@@ -39,13 +41,13 @@ Public Class BS_Link
         End Set
     End Property
     ''' <summary>
-    ''' f and d default to 0.0 and go straight into the backing fields; the attribute always starts
+    ''' f and d default to 0.0 and go into the backing fields and the base values; the attribute always starts
     ''' as "NA" until LinkwithAttri is set.
     ''' </summary>
     Public Sub New(link As String, sec As String, j1 As ptBase, j2 As ptBase, Optional f As Double = 0.0#, Optional d As Double = 0.0#)
         MyBase.New(link, sec, j1, j2)
-        _Fmax = f
-        _Dmax = d
+        Fmax = f
+        Dmax = d
         att = "NA"
     End Sub
 End Class
