@@ -28,7 +28,9 @@ Public Class BSDrawing
         If isfill Then
             graph.FillPolygon(Brushes.Blue, transptF.ToArray())
         Else
-            graph.DrawPolygon(New Pen(New SolidBrush(Color.Red), penwidth), transptF.ToArray())
+            Using redPen As New Pen(Color.Red, penwidth)
+                graph.DrawPolygon(redPen, transptF.ToArray())
+            End Using
         End If
     End Sub
     Public Function RatioCalc(picbox As PictureBox, ptf As List(Of PointF))
