@@ -97,6 +97,7 @@ Public Class UtilityTests
         Assert.Equal(names, lo.Flatten(lo.listChop1(names, 2)))
         Assert.Equal({"b", "d"}, lo.TransposeList(lo.SplitListByLength(names, 2))(1))
         Assert.Equal({"x", "y", "z"}, lo.sortByKey(New List(Of String) From {"z", "x", "y"}, New List(Of Double) From {3, 1, 2}))
+        Assert.Equal({"a", "b", "c"}, lo.sortByKey(New List(Of String) From {"b", "a", "c"}, New List(Of Double) From {2, 1, 2}))
         Assert.Equal(5.0, lo.AbsMax(New List(Of Double) From {2, -5, 4}))
         Assert.Equal({"1", "3"}, lo.AllIndexof(New List(Of String) From {"n", "a", "b", "a"}, "a"))
     End Sub

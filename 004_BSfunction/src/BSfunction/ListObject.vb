@@ -14,23 +14,21 @@ Public Class ListObject
     End Function
 
     Public Function sortByKey(listtosort As List(Of String), keytosort As List(Of Double)) As List(Of String)
-        Dim dicesort As New Dictionary(Of Double, String)
+        Dim dicesort As New List(Of KeyValuePair(Of Double, String))
         For i = 0 To listtosort.Count - 1
-            dicesort.Add(keytosort(i), listtosort(i))
+            dicesort.Add(New KeyValuePair(Of Double, String)(keytosort(i), listtosort(i)))
         Next
-        Dim OrderDictionary = From entry In dicesort Order By (entry.Key) Descending
-        Dim sorted_Dictionary As SortedDictionary(Of Double, String) = New SortedDictionary(Of Double, String)(OrderDictionary.ToDictionary(Function(e) e.Key, Function(e) e.Value))
-        Return sorted_Dictionary.Values.ToList
+        Dim sorted_Dictionary As List(Of KeyValuePair(Of Double, String)) = dicesort.OrderBy(Function(e) e.Key).ToList
+        Return sorted_Dictionary.Select(Function(e) e.Value).ToList
     End Function
 
     Public Function sortByKey_db(listtosort As List(Of Double), keytosort As List(Of Double)) As List(Of Double)
-        Dim dicesort As New Dictionary(Of Double, Double)
+        Dim dicesort As New List(Of KeyValuePair(Of Double, Double))
         For i = 0 To listtosort.Count - 1
-            dicesort.Add(keytosort(i), listtosort(i))
+            dicesort.Add(New KeyValuePair(Of Double, Double)(keytosort(i), listtosort(i)))
         Next
-        Dim OrderDictionary = From entry In dicesort Order By (entry.Key) Descending
-        Dim sorted_Dictionary As SortedDictionary(Of Double, Double) = New SortedDictionary(Of Double, Double)(OrderDictionary.ToDictionary(Function(e) e.Key, Function(e) e.Value))
-        Return sorted_Dictionary.Values.ToList
+        Dim sorted_Dictionary As List(Of KeyValuePair(Of Double, Double)) = dicesort.OrderBy(Function(e) e.Key).ToList
+        Return sorted_Dictionary.Select(Function(e) e.Value).ToList
     End Function
 
     Public Function Unique(a As List(Of String))
