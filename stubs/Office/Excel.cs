@@ -58,7 +58,7 @@ namespace Microsoft.Office.Interop.Excel
             }
         }
 
-        public void Close() => owner.Books.Remove(this);
+        public void Close(object SaveChanges = null) => owner.Books.Remove(this);
     }
 
     public class Sheets

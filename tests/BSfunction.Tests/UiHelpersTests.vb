@@ -36,6 +36,9 @@ Public Class UiHelpersTests
             Dim sheet = package.Workbook.Worksheets(1)
             Assert.Equal({"Floor", "Drift", "1", "1/800"}, {sheet.Cells(1, 1).Text, sheet.Cells(1, 2).Text, sheet.Cells(2, 1).Text, sheet.Cells(2, 2).Text})
         End Using
+        Dim filled As New ListView
+        Call New ListViewObject().多模型数据填表(filled, New List(Of List(Of String)) From {New List(Of String) From {"Floor", "Drift"}, New List(Of String) From {"1", "1/800"}})
+        Assert.Equal({"1", "1/800"}, filled.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))
     End Sub
 
     <Fact>

@@ -35,11 +35,11 @@ Public Class ListViewObject
         '调试信息,代码运行时可在立即窗口显示
         Debug.WriteLine(data.Count - 1)
         For i = 1 To data.Count - 1
-            ' The new item's own text is "", so data(i)(k) becomes subitem k + 1. With headers
-            ' {"A","B"} and the row {"1","2"}, the row reads "", "1", "2".
+            ' The new item's own text takes data(i)(0), so data(i)(k) becomes subitem k. With headers
+            ' {"A","B"} and the row {"1","2"}, the row reads "1", "2".
             listview.Items.Add("")
             For k = 0 To data(i).Count - 1
-                listview.Items(i - 1).SubItems.Add(data(i)(k))
+                If k = 0 Then listview.Items(i - 1).Text = data(i)(k) Else listview.Items(i - 1).SubItems.Add(data(i)(k))
             Next
         Next
 
@@ -110,6 +110,16 @@ Public Class ListViewObject
             Threading.Thread.CurrentThread.Join(1000)
             Return True
         Catch ex As Exception
+            Try
+                If MyBook IsNot Nothing Then MyBook.Close(False)
+                mExcelApp.Quit()
+                If MySheet IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(MySheet)
+                If MySheets IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(MySheets)
+                If MyBook IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(MyBook)
+                If MyBooks IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(MyBooks)
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(mExcelApp)
+            Catch
+            End Try
             Return False
         End Try
     End Function
