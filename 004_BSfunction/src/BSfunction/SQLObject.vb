@@ -39,12 +39,15 @@ Public Class SQLObject
         Dim selectCmd = "select distinct(""" & colname.Replace("""", """""") & """) from """ & tablename.Replace("""", """""") & """"
         Dim cmd As SQLiteCommand
         cmd = New SQLiteCommand(selectCmd, connection)
-        Dim rd As SQLiteDataReader = cmd.ExecuteReader()
-        Dim returnValue As New List(Of String)
-        While rd.Read
-            returnValue.Add(rd(colname))
-        End While
-        Return returnValue
+        Using cmd
+            Using rd As SQLiteDataReader = cmd.ExecuteReader()
+                Dim returnValue As New List(Of String)
+                While rd.Read
+                    returnValue.Add(rd(colname))
+                End While
+                Return returnValue
+            End Using
+        End Using
     End Function
 
     Public Function getTableColumnName(tbName As String) As List(Of String)
