@@ -122,7 +122,7 @@ Public Class CalreVikTests
         Dim frame, cases, assign, gen, state, status As New List(Of String)
         Call New BS_SAP_DATAtable(Linked()).getHingeState("THX1", frame, cases, assign, gen, state, status)
         Assert.Equal({"3", "2", "0"}, state)
-        Assert.Equal({"the point reached the B value for the hinge ", "the point reached the A value for the hinge "}, status)
+        Assert.Equal({"the point reached the B value for the hinge ", "the point reached the A value for the hinge ", ""}, status)
     End Sub
 
     <Fact>

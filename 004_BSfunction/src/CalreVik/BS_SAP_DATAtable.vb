@@ -64,8 +64,8 @@ Public Class BS_SAP_DATAtable
         Dim HTS As New List(Of String)
         For j = 0 To HingeState.Count - 1
             ' The text is compared numerically with 1 to 7 and mapped to a description. Any other
-            ' value, such as 0, adds nothing, so HingeStatus can be shorter than HingeState and
-            ' their indexes then stop matching.
+            ' value, such as 0, adds an empty entry, so HingeStatus keeps the same length as
+            ' HingeState and their indexes match.
             If HingeState(j) = 1 Then
                 HTS.Add("used to be elastic, but now behaves plastically ")
 
@@ -84,6 +84,8 @@ Public Class BS_SAP_DATAtable
                 HTS.Add("the point reached the E value for the hinge ")
             ElseIf HingeState(j) = 7 Then
                 HTS.Add("the point is beyond the E value for the hinge ")
+            Else
+                HTS.Add("")
             End If
         Next
         HingeStatus = HTS
