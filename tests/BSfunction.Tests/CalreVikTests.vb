@@ -82,7 +82,7 @@ Public Class CalreVikTests
     Public Sub LinkSap2kGivesTheOpenModelForFrameQueries()
         Dim frame As New Frame(Linked())
         Assert.Equal(3.0, frame.get_FrameLength("C1"))
-        Assert.Equal({2, 1}, {frame.getFrameType("C1"), frame.getFrameType("B1")})
+        Assert.Equal({2, 1, 1}, {frame.getFrameType("C1"), frame.getFrameType("B1"), frame.getFrameType("B2")})
     End Sub
 
     <Fact>

@@ -111,40 +111,40 @@ Public Class Frame
     End Function
 
     ''' <summary>
-    ''' A frame counts as a column when both ends have exactly the same X; Y and Z both land in the
+    ''' A frame counts as a column when both ends have exactly the same X and Y; Z lands in the
     ''' throwaway sa. Because the test is exact Double equality, ends that differ by any rounding
     ''' amount are not columns.
     ''' </summary>
     Public Function iscolumn(ByVal framename As String) As Boolean
-        Dim i, j, sa As Double
+        Dim i, j, sa, yi, yj As Double
         Dim ret As Integer
         Dim s1, s2 As String
         ret = mSapModel.FrameObj.GetPoints(framename, s1, s2)
-        ret = mSapModel.PointObj.GetCoordCartesian(s1, i, sa, sa)
+        ret = mSapModel.PointObj.GetCoordCartesian(s1, i, yi, sa)
         '获取节点2
-        ret = mSapModel.PointObj.GetCoordCartesian(s2, j, sa, sa)
-        If i = j Then
+        ret = mSapModel.PointObj.GetCoordCartesian(s2, j, yj, sa)
+        If i = j AndAlso yi = yj Then
 
             Return True
         End If
         Return False
     End Function
     ''' <summary>
-    ''' The X test comes first, so a short frame whose ends share X still returns 2. Example: ends
+    ''' The X and Y test comes first, so a short frame whose ends share X and Y still returns 2. Example: ends
     ''' (0,0,0) and (4,0,0) give 1, (2,0,0) and (2,0,3) give 2, and (0,0,0) and (0.3,0,0) give 0.
     ''' </summary>
     Public Function getFrameType(ByVal framename As String) As Integer
         'get sap frame type
         '1-梁，2-柱，0-其它
-        Dim i, j, sa As Double
+        Dim i, j, sa, yi, yj As Double
         Dim ret As Integer
         Dim s1, s2 As String
         ' get point1
         ret = mSapModel.FrameObj.GetPoints(framename, s1, s2)
-        ret = mSapModel.PointObj.GetCoordCartesian(s1, i, sa, sa)
+        ret = mSapModel.PointObj.GetCoordCartesian(s1, i, yi, sa)
         '获取节点2
-        ret = mSapModel.PointObj.GetCoordCartesian(s2, j, sa, sa)
-        If i = j Then
+        ret = mSapModel.PointObj.GetCoordCartesian(s2, j, yj, sa)
+        If i = j AndAlso yi = yj Then
             Return 2
         ElseIf get_FrameLength(framename) < 0.5 Then
             Return 0
