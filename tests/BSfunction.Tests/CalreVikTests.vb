@@ -202,6 +202,7 @@ Public Class CalreVikTests
             Assert.Equal({"THX1"}, cb.Items.Cast(Of String))
             fill.HistoryCase_Combobox(cb)
             Assert.Equal({"THX1"}, cb.Items.Cast(Of String))
+            Assert.Equal({"THX1"}, New Load(sap).getHistorycase2())
             fill.AllMat_Combobox(cb, TYPE:=2)
             Assert.Equal({"C30", "HRB400", "HRB500", "HRB335", "Q345", "Q390", "Q420"}, cb.Items.Cast(Of String))
         End Using

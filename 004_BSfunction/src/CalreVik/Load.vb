@@ -18,9 +18,8 @@ Public Class Load
         '2：非线性时程
         Dim mynum, i As Integer
         ' Counts names from Func.GetNameList that start with "TH" and are shorter than six
-        ' characters ("THX01" counts, "THX001" does not), then copies them in order. ReDim(i)
-        ' makes i + 1 slots, so the returned array ends with one unset entry. A name shorter than
-        ' two characters makes Substring throw.
+        ' characters ("THX01" counts, "THX001" does not), then copies them in order. ReDim(i - 1)
+        ' makes exactly i slots, so the returned array holds only the matching names.
         Dim Name(), lnkname() As String
         Dim Strname(), PyType(), ThType() As String
         Dim loadname As String
@@ -30,15 +29,15 @@ Public Class Load
         mSapModel.Func.GetNameList(mynum, Name)
         i = 0
         For Each loadname In Name
-            If loadname.Substring(0, 2) = "TH" AndAlso loadname.Length < 6 Then
+            If loadname.StartsWith("TH", StringComparison.Ordinal) AndAlso loadname.Length < 6 Then
                 i += 1
             End If
         Next
         Count = 0
 
-        ReDim Strname(i), PyType(i), ThType(i)
+        ReDim Strname(i - 1), PyType(i - 1), ThType(i - 1)
         For Each loadname In Name
-            If loadname.Substring(0, 2) = "TH" AndAlso loadname.Length < 6 Then
+            If loadname.StartsWith("TH", StringComparison.Ordinal) AndAlso loadname.Length < 6 Then
                 Strname(Count) = loadname
                 Count = Count + 1
             End If
@@ -51,8 +50,8 @@ Public Class Load
     ''' </summary>
     ''' <returns></returns>
     Function getHistorycase2() As List(Of String)
-        ' Filters TH names the same way, but the list returned is the load cases selected for
-        ' display, not the filtered names. Hiscase(0) throws when no name qualifies.
+        ' Filters TH names the same way, selects each of them for output and returns the
+        ' filtered names.
         Dim Name As String()
         Dim Strname As String()
         Dim PyType As String()
@@ -64,15 +63,17 @@ Public Class Load
         Dim i As Integer
         Dim Ret, Ncase, sn As Integer
         For i = 0 To N - 1
-            If Name(i).Substring(0, 2) = "TH" AndAlso Name(i).Length < 6 Then
+            If Name(i).StartsWith("TH", StringComparison.Ordinal) AndAlso Name(i).Length < 6 Then
                 Hiscase.Add(Name(i))
             End If
         Next
-        Ret = mSapModel.Results.Setup.GetCaseSelectedForOutput(Hiscase(0))
+        For Each hc In Hiscase
+            Ret = mSapModel.Results.Setup.SetCaseSelectedForOutput(hc)
+        Next
 
         Ret = mSapModel.Results.GetLoadCasesSelectedForDisplay(Ncase, Strname)
         Dim th As New List(Of String)
-        For Each thst In Strname
+        For Each thst In Hiscase
             th.Add(thst)
         Next
 

@@ -167,14 +167,12 @@ Public Class POST
         '查找X向的时程工况
         Dim Fxcase As New List(Of String)
         Dim Fyase As New List(Of String)
-        ' Case names come from the cases currently selected for display (see getHistorycase2), not
-        ' from every case in the model.
+        ' Case names are the time-history names that getHistorycase2 filters.
         Dim Hiscase = New Load(mSapModel).getHistorycase2()
         For j = 0 To Hiscase.Count - 1
             ' A case counts as X when its name starts with "TH" and its third character is X, and
             ' as Y when that character is Y. So "THX01" goes to X, "THY2" goes to Y, and "DEAD"
-            ' goes to neither. A name shorter than two characters, or exactly "TH", makes
-            ' Substring throw.
+            ' goes to neither. A name that is exactly "TH" makes Substring throw.
             If Hiscase(j).Substring(0, 2) = "TH" AndAlso Hiscase(j).Substring(2, 1) = "X" Then
                 Fxcase.Add(Hiscase(j))
             ElseIf Hiscase(j).Substring(0, 2) = "TH" AndAlso Hiscase(j).Substring(2, 1) = "Y" Then

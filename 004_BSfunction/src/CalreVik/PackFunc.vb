@@ -13,16 +13,14 @@ Public Class PackFunc
 #Region "简化1次以上代码的函数"
 
     ''' <summary>
-    ''' Adds the history cases of Load.get_historycase (its unset last slot is left out).
+    ''' Adds the history cases of Load.get_historycase.
     ''' </summary>
     Public Sub HistoryCase_Combobox(ByVal cb As UIComboBox, Optional ByVal selectedindex As Integer = 0, Optional ByVal clean As Boolean = True)
         If clean Then
             cb.Items.Clear()
         End If
         For Each x As String In New Load(mSapModel).get_historycase()
-            If x IsNot Nothing Then
-                cb.Items.Add(x)
-            End If
+            cb.Items.Add(x)
         Next
         cb.SelectedIndex = selectedindex
     End Sub
