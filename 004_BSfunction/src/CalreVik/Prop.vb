@@ -126,10 +126,10 @@ Public Class Prop
         '先复制属性
         mSapModel.LinkObj.GetProperty(linknm, lnkpname)
         Dim newlnkpname, propnm As String
-        ' The existing property is renamed twice, "D1" → "D1_BS" → "TZD1_BS", and all later calls
-        ' here work on that final name.
+        ' The existing property is copied to "D1_BS" and the copy renamed to "TZD1_BS"; all later
+        ' calls here work on that final name.
         newlnkpname = lnkpname & "_BS"
-        mSapModel.PropLink.ChangeName(lnkpname, newlnkpname)
+        mSapModel.PropLink.SetPDuplicate(lnkpname, newlnkpname)
         propnm = "TZ" & newlnkpname
         mSapModel.PropLink.ChangeName(newlnkpname, propnm)
         Dim E1, A1, A2, U1, U2, G12, Nu12, TransTLength, MinWLength, Tyield As Double
@@ -152,21 +152,21 @@ Public Class Prop
         '赋值WEN模型属性
         mSapModel.PropLink.SetNLPlasticWen(propnm, E1, A1, A2, U1, U2, G12, Nu12, TransTLength, MinWLength)
         mSapModel.PropLink.DesignProcedure_1(propnm, 0, 3, AssNo, Fi, Fj, Fk, AR)
-        ' The link is pointed at the renamed property by its new name.
+        ' The link is pointed at the copied property by its new name.
         mSapModel.LinkObj.SetProperty(linknm, propnm)
 
 
     End Sub
     ''' <summary>
-    ''' Duplicates the link's property under newlinkpropname, then renames newlinkpropname &amp;
-    ''' "_BS" to "TZ" &amp; newlinkpropname and hands that name back, so "D2" comes back as "TZD2".
+    ''' Duplicates the link's property under newlinkpropname, then renames newlinkpropname
+    ''' to "TZ" &amp; newlinkpropname and hands that name back, so "D2" comes back as "TZD2".
     ''' </summary>
     Sub LinkPropDuplicate(ByVal linkname As String, ByRef newlinkpropname As String)
         Dim lnkpname As String
         mSapModel.LinkObj.GetProperty(linkname, lnkpname)
         mSapModel.PropLink.SetPDuplicate(lnkpname, newlinkpropname)
+        mSapModel.PropLink.ChangeName(newlinkpropname, "TZ" & newlinkpropname)
         newlinkpropname = "TZ" & newlinkpropname
-        mSapModel.PropLink.ChangeName(newlinkpropname & "_BS", newlinkpropname)
 
     End Sub
 
