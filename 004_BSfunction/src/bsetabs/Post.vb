@@ -120,6 +120,9 @@ Public Class POST
         ' as an object name.
         ret = Mymodel.Results.LinkForce(Linkname, histype, NumberResults, Obj, Elm, Uniquename, Loadcase, Steptype, stepnum,
                                         F1, F2, F3, M1, M2, M3)
+        If ret > 0 Then
+            Exit Sub
+        End If
 
         ' The ByRef value is copied to a local because a VB lambda cannot use a ByRef parameter.
         Dim fmaxcur As Double = Fmax
@@ -177,6 +180,9 @@ Public Class POST
 
         ret = Mymodel.Results.LinkForce(Linkname, Histype, NumberResults, Obj, Elm, Uniquename, Loadcase, Steptype, stepnum,
                                         F1, F2, F3, M1, M2, M3)
+        If ret > 0 Then
+            Exit Sub
+        End If
 
         Dim fmaxcur As Double = Fmax
         Dim fmaxlog As List(Of Double) = F2.ToList.FindAll(Function(x) Math.Abs(x) > fmaxcur)
@@ -229,6 +235,9 @@ Public Class POST
 
         ret = Mymodel.Results.LinkForce(linkname, Histype, NumberResults, Obj, Elm, Uniquename, Loadcase, Steptype, stepnum,
                                         F1, F2, F3, M1, M2, M3)
+        If ret > 0 Then
+            Exit Sub
+        End If
 
         Dim fmaxcur As Double = Fmax
         Dim fmaxlog As List(Of Double) = F3.ToList.FindAll(Function(x) Math.Abs(x) > fmaxcur)
