@@ -280,11 +280,10 @@ Public Class wpjObject
         For id = 0 To bso.Part_list_Beam.Count - 1
             If Not bso.Part_list_Beam(id).beam_part_kz Is Nothing Then
                 ' Takes the text after the last "@" as the spacing, so "d8@100" gives 100. With no
-                ' "@" the whole text is converted. This runs before the gj check, so even a
-                ' skipped beam must carry numeric text here, or the conversion throws
-                ' InvalidCastException.
-                jzBeamGjj = Right(bso.Part_list_Beam(id).beam_part_kz.zbhgj1, Len(bso.Part_list_Beam(id).beam_part_kz.zbhgj1) - (InStrRev(bso.Part_list_Beam(id).beam_part_kz.zbhgj1, "@")))
+                ' "@" the whole text is converted. This runs only for beams that pass the gj
+                ' check.
                 If bso.Part_list_Beam(id).beam_part_kz.gj <> 0 Then
+                    jzBeamGjj = Right(bso.Part_list_Beam(id).beam_part_kz.zbhgj1, Len(bso.Part_list_Beam(id).beam_part_kz.zbhgj1) - (InStrRev(bso.Part_list_Beam(id).beam_part_kz.zbhgj1, "@")))
                     wBeamID.Add(bso.bm_list(id).bm_id)
                     ' Stirrup value over spacing, times width, over 100. For example, 1.0 / 100 *
                     ' 250 / 100 = 0.025.
@@ -311,8 +310,8 @@ Public Class wpjObject
         ' at least as many entries.
         For id = 0 To Me.bso.bm_list.Count - 1
             If Not bso.Part_list_Beam(id).beam_part_kz Is Nothing Then
-                jzBeamGjj = Right(bso.Part_list_Beam(id).beam_part_kz.zbhgj1, Len(bso.Part_list_Beam(id).beam_part_kz.zbhgj1) - (InStrRev(bso.Part_list_Beam(id).beam_part_kz.zbhgj1, "@")))
                 If bso.Part_list_Beam(id).beam_part_kz.gj <> 0 Then
+                    jzBeamGjj = Right(bso.Part_list_Beam(id).beam_part_kz.zbhgj1, Len(bso.Part_list_Beam(id).beam_part_kz.zbhgj1) - (InStrRev(bso.Part_list_Beam(id).beam_part_kz.zbhgj1, "@")))
                     BeamID.Add(bso.bm_list(id).bm_id)
                     crs.Add((bso.Part_list_Beam(id).beam_part_kz.gj / CDbl(jzBeamGjj) * CDbl(bso.Part_list_Beam(id).beam_part_kz.width) / CDbl(100)).ToString)
                 End If
@@ -397,10 +396,10 @@ Public Class wpjObject
                     ' Storeys are matched on kernal_d_max, and each match adds one height. A wall
                     ' can therefore get zero or several Wheight entries, and Wheight need not line
                     ' up with wallid.
-                    If Me.bso.story_list(idc).kernal_d_max = Me.bso.Wall_list(id).kernal_d_max Then
+                    If idc < Me.bso.story_list.Count - 1 AndAlso Me.bso.story_list(idc).kernal_d_max = Me.bso.Wall_list(id).kernal_d_max Then
                         Dim aaaverage As Double
                         ' Averages the matched storey with the next one, so idc + 1 must exist; a
-                        ' match on the last storey throws ArgumentOutOfRangeException. For
+                        ' match on the last storey adds no height. For
                         ' example, heights 3000 and 3600 average to 3300, which is reported as 3.3
                         ' after dividing by 1000.
                         aaaverage = (Me.bso.story_list(idc).h + Me.bso.story_list(idc + 1).h) / 2
@@ -464,8 +463,8 @@ Public Class wpjObject
 
         For id = 0 To Me.bso.col_list.Count - 1
 
-            ' No null check here, unlike the ratio methods, so a Nothing Column_part_kz throws.
-            If bso.part_list_Col(id).Column_part_kz.concrete_level <> 0 Then
+            ' A column whose Column_part_kz is Nothing is skipped.
+            If bso.part_list_Col(id).Column_part_kz IsNot Nothing AndAlso bso.part_list_Col(id).Column_part_kz.concrete_level <> 0 Then
 
                 Cid.Add(bso.col_list(id).col_id)
                 ' INFO gets at most one entry: the first column's grade, and only when that grade
@@ -491,8 +490,8 @@ Public Class wpjObject
 
         For id = 0 To Me.bso.Wall_list.Count - 1
 
-            ' Reads part_list_Wa at each Wall_list position without a null check.
-            If Me.bso.part_list_Wa(id).Wall_part_kz.concrete_level <> 0 Then
+            ' Reads part_list_Wa at each Wall_list position, skipping a Nothing Wall_part_kz.
+            If Me.bso.part_list_Wa(id).Wall_part_kz IsNot Nothing AndAlso Me.bso.part_list_Wa(id).Wall_part_kz.concrete_level <> 0 Then
 
                 WID.Add(bso.Wall_list(id).Wall_id)
 

@@ -94,6 +94,13 @@ Public Class YjkReportTests
         Dim bid, crs As New List(Of String)
         wpj.Get连梁箍筋面积配筋率(bid, crs)
         Assert.Equal({"5", "0.025"}, {bid.Single(), crs.Single()})
+        Dim top = TempPath(".out")
+        File.WriteAllLines(top, {" 第 2 层  层高=3600", " N-WC=4 T*L=180*2 H=3600 Rcc=30"}, Encoding.GetEncoding(936))
+        Dim topWall As New wpjObject(top)
+        topWall.get_wpjtxt()
+        wallid.Clear()
+        Assert.True(topWall.Get墙厚高层高aa(wallid, thick, length, wheight, aa))
+        Assert.Equal({"4"}, wallid)
     End Sub
 
     <Fact>

@@ -780,7 +780,7 @@ Public Class BS_ModelData
             Dim iid As New List(Of Integer), jid As New List(Of Integer)
             wpj.GetWallJTID(iid, jid)
             For i = 0 To wpj.bso.Wall_list.Count - 1
-                ' 墙厚、墙长直接取自 bso：Get墙厚高层高aa 在最上一层的墙上会越界
+                ' 墙厚、墙长直接取自 bso：Get墙厚高层高aa 不给最上一层的墙层高
                 li.Add(New BS_WallPLObject With {
                     .wallid = wpj.bso.Wall_list(i).Wall_id, .Floor = CInt(wpj.bso.Wall_list(i).kernal_d_max),
                     .Thick = wpj.bso.Wall_part_list(i).Wall_kz.thick, .Length = wpj.bso.mesh_Wall(i).len,
