@@ -142,7 +142,7 @@ Public Class DynaObject
                 For n As Integer = 1 To tokens.Length - 1
                     Debug.Print(tokens(n))
                 Next
-                ReadDynaSpec_GFP = tokens(1)
+                ReadDynaSpec_GFP = If(tokens.Length > 1, tokens(1), "")
             Else
                 For n As Integer = 0 To tokens.Length - 1
                     Debug.Print(tokens(n))
