@@ -90,11 +90,11 @@ Public Class Frame
     End Function
 
     ''' <summary>
-    ''' A frame counts as a column when both ends have exactly the same X (as in CalreVik).
+    ''' A frame counts as a column when both ends have exactly the same X and Y (as in CalreVik).
     ''' </summary>
     Public Function iscolumn(framename As String) As Boolean
         Dim p = Ends(framename)
-        Return p(0) = p(3)
+        Return p(0) = p(3) AndAlso p(1) = p(4)
     End Function
 
     ''' <summary>
