@@ -19,6 +19,9 @@ using Wpf.Ui.Controls;
 
 namespace NortaFen.WPF;
 
+/// <summary>
+/// Extends IGH_Component with an open state plus Show and Close calls.
+/// </summary>
 public interface IWpfComponent : IGH_Component
 {
     /// <summary>
