@@ -8,8 +8,6 @@ Namespace BSStructure
 Public Class BS_Link
     Inherits BS_FrameBase
     Public Property sphereUuid As Integer
-    Private _Fmax As Double
-    Private _Dmax As Double
     ''' <summary>
     ''' Backing field of LinkwithAttri.
     ''' </summary>
@@ -19,7 +17,6 @@ Public Class BS_Link
             Return MyBase.Fmax
         End Get
         Set(value As Double)
-            _Fmax = value
             MyBase.Fmax = value
         End Set
     End Property
@@ -28,7 +25,6 @@ Public Class BS_Link
             Return MyBase.Dmax
         End Get
         Set(value As Double)
-            _Dmax = value
             MyBase.Dmax = value
         End Set
     End Property
@@ -41,7 +37,7 @@ Public Class BS_Link
         End Set
     End Property
     ''' <summary>
-    ''' f and d default to 0.0 and go into the backing fields and the base values; the attribute always starts
+    ''' f and d default to 0.0 and go into the base values; the attribute always starts
     ''' as "NA" until LinkwithAttri is set.
     ''' </summary>
     Public Sub New(link As String, sec As String, j1 As ptBase, j2 As ptBase, Optional f As Double = 0.0#, Optional d As Double = 0.0#)

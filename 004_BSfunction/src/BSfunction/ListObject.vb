@@ -18,8 +18,7 @@ Public Class ListObject
         For i = 0 To listtosort.Count - 1
             dicesort.Add(New KeyValuePair(Of Double, String)(keytosort(i), listtosort(i)))
         Next
-        Dim sorted_Dictionary As List(Of KeyValuePair(Of Double, String)) = dicesort.OrderBy(Function(e) e.Key).ToList
-        Return sorted_Dictionary.Select(Function(e) e.Value).ToList
+        Return dicesort.OrderBy(Function(e) e.Key).Select(Function(e) e.Value).ToList
     End Function
 
     Public Function sortByKey_db(listtosort As List(Of Double), keytosort As List(Of Double)) As List(Of Double)
@@ -27,8 +26,7 @@ Public Class ListObject
         For i = 0 To listtosort.Count - 1
             dicesort.Add(New KeyValuePair(Of Double, Double)(keytosort(i), listtosort(i)))
         Next
-        Dim sorted_Dictionary As List(Of KeyValuePair(Of Double, Double)) = dicesort.OrderBy(Function(e) e.Key).ToList
-        Return sorted_Dictionary.Select(Function(e) e.Value).ToList
+        Return dicesort.OrderBy(Function(e) e.Key).Select(Function(e) e.Value).ToList
     End Function
 
     Public Function Unique(a As List(Of String))
