@@ -415,21 +415,20 @@ namespace NortaFen
 
             foreach (var linestep in myresult)
             {
-
+                int shellindex = 0;
                 foreach (var item in linestep)
                 {
 
                     // Example: for a record of 32 values, the four groups of eight become eight
-                    // lists of four, so branch {p;k} collects the k-th value of every group.
+                    // lists of four, so branch {t;s;k} collects the k-th value of every group.
                     List<List<double>> Areaoutput = item.SplitByLength(8).Transpose(); //每8个分隔开，然后再转置
 
                     int innerPathindex = 0;
 
                     foreach (var innerLine in Areaoutput)
                     {
-                        // The path has only two indexes, the running shell counter and the
-                        // transposed row. No time step index is part of it.
-                        GH_Path gh_path1 = new GH_Path(new int[] { pathindex, innerPathindex });
+                        // As in FrameResult: {time step; shell; transposed row}.
+                        GH_Path gh_path1 = new GH_Path(new int[] { pathindex, shellindex, innerPathindex });
 
 
 
@@ -441,12 +440,9 @@ namespace NortaFen
                         innerPathindex++;
                     }
 
-                    // pathindex advances once per shell, not once per time step, so shells of
-                    // every time step are numbered one after another. With 3 shells and 2 steps,
-                    // the second step fills {3;*} to {5;*}, so the returned time list does not map
-                    // one-to-one onto the first path index.
-                    pathindex++;
+                    shellindex++;
                 }
+                pathindex++;
 
             }
 

@@ -33,14 +33,15 @@ public class OpenSeesTests
             sp = Steel01Decontruc
             sp.steel01 = steel.result
             concrete = GenConcrete01
+            concrete.epsilonCo = 0.0025
             cp = Concrete01Decontruc
             cp.concrete01 = concrete.result");
         var steel = new[] { "fy", "e0", "b", "a1", "a2", "a3", "a4", "rho" }.Select(o => (double)Item(c["sp"], o));
         // a1..a4 are OpenSees' defaults (no isotropic hardening), as GenSteel01 gives none.
         Assert.Equal(new[] { 345, 206000, 0.001, 0, 55, 0, 55, 7.85e-6 }, steel);
-        // GenConcrete01's defaults are in Concrete01's order (fpc, epsc0, fpcu, epsU) and come back by meaning.
+        // Each GenConcrete01 input comes back under its own name.
         var concrete = new[] { "fp", "fu", "epsilonco", "epsiloncu", "rho" }.Select(o => (double)Item(c["cp"], o));
-        Assert.Equal(new[] { 35, 15, 0.002, 0.0033, 2.5e-6 }, concrete);
+        Assert.Equal(new[] { 35, 15, 0.0025, 0.0033, 2.5e-6 }, concrete);
     }
 
     [Fact]
@@ -221,8 +222,10 @@ public class OpenSeesTests
             Assert.Equal(new object[] { 40d, 0d, 0d, 0d, 0d, 0d, -40d, 0d, 0d, 0d, 0d, 0d, 80d }, Output(c["section"], "myout").Take(13));
 
             // Shell values in groups of eight (one per Gauss point), transposed: row k holds value k of each point.
+            // Branches are {time step; shell; row}: wind's one step holds both shells.
             var stresses = c["area"].Params.Output[0].VolatileData;
-            Assert.Equal(8, stresses.PathCount);
+            Assert.Equal(16, stresses.PathCount);
+            Assert.Equal(new[] { 0 }, stresses.Paths.Select(p => p[0]).Distinct());
             Assert.Equal(new object[] { 3d, 33d }, stresses.get_Branch(stresses.Paths[0]).Cast<IGH_Goo>().Select(g => g.ScriptVariable()));
         }
     }

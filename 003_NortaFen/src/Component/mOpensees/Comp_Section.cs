@@ -40,12 +40,12 @@ namespace NortaFen.Component.mOpensees
         public static tgkMaterial_Concrete01 GenConcrete01(
             string matName = "concrete01",
             double fpco = 35,
-            double fpcu=0.002,
-            double epsilonCo = 15.0,
+            double fpcu = 15.0,
+            double epsilonCo = 0.002,
             double epsilonCu = 0.0033,
             double rho = 2.50e-06)
         {
-            return new tgkMaterial_Concrete01(matName, fpco, fpcu, epsilonCo, epsilonCu, rho);
+            return new tgkMaterial_Concrete01(matName, fpco, epsilonCo, fpcu, epsilonCu, rho);
         }
 
         public static tgkMaterial_Steel01 GenSteel01(string matName = "steel01", double fy = 235, double e0 = 206000, double b=0.001, double rho=7.85e-06)

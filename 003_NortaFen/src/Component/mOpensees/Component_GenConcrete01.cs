@@ -66,13 +66,13 @@ public sealed class Component_GenConcrete01 : GH_Component
             ArchiToolkitResources.Get("NortaFen.Component.mOpensees.Component_GenConcrete01.fpco.Description"),
             GH_ParamAccess.item);
         global::Grasshopper.Kernel.Parameters.Param_Number param_fpcu = new global::Grasshopper.Kernel.Parameters.Param_Number();
-        param_fpcu.SetPersistentData(0.002);
+        param_fpcu.SetPersistentData(15);
         pManager.AddParameter(param_fpcu, ArchiToolkitResources.Get("NortaFen.Component.mOpensees.Component_GenConcrete01.fpcu.Name"),
             ArchiToolkitResources.Get("NortaFen.Component.mOpensees.Component_GenConcrete01.fpcu.Nickname"),
             ArchiToolkitResources.Get("NortaFen.Component.mOpensees.Component_GenConcrete01.fpcu.Description"),
             GH_ParamAccess.item);
         global::Grasshopper.Kernel.Parameters.Param_Number param_epscoo = new global::Grasshopper.Kernel.Parameters.Param_Number();
-        param_epscoo.SetPersistentData(15);
+        param_epscoo.SetPersistentData(0.002);
         pManager.AddParameter(param_epscoo, ArchiToolkitResources.Get("NortaFen.Component.mOpensees.Component_GenConcrete01.epsilonCo.Name"),
             ArchiToolkitResources.Get("NortaFen.Component.mOpensees.Component_GenConcrete01.epsilonCo.Nickname"),
             ArchiToolkitResources.Get("NortaFen.Component.mOpensees.Component_GenConcrete01.epsilonCo.Description"),
