@@ -334,6 +334,9 @@ public class SapTests
             verify.runIt = true
             idle = Component_VerifySections
             idle.sapmodel = open.result
+            notsap = Component_VerifySections
+            notsap.sapmodel = eopen.result
+            notsap.runIt = true
             save = Component_SAPOExportFile
             save.sapmodel = verify.result
             save.file = ""{Temp("design.txt")}""
@@ -347,6 +350,7 @@ public class SapTests
         Assert.Equal(new object[] { "2" }, Output(c["verify"], "names"));
         Assert.Equal(new object[] { 0 }, Output(c["idle"], "num"));
         Assert.Empty(Output(c["idle"], "result"));
+        Assert.Empty(c["notsap"].RuntimeMessages(GH_RuntimeMessageLevel.Error));
     }
 
     [Fact]

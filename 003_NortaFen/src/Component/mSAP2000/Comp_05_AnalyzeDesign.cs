@@ -397,7 +397,8 @@ namespace NortaFen.Component.mSAP2000
         /// response combination name, clears the deflection flag on all of them, then sets it on
         /// each requested name, so earlier choices do not linger. Example: with model combos A, B
         /// and C and combos = [B], A ends off, B on and C off. Returns null when the input is
-        /// missing, runIt is false, combos is invalid, or the model has no combinations.
+        /// missing or not a SAP2000 model, runIt is false, combos is invalid, or the model has no
+        /// combinations.
         /// </summary>
         public static object SAPSetComboDeflection(Io<object> sapmodel, ref List<string> combos, bool runIt = false)
         {
@@ -408,6 +409,7 @@ namespace NortaFen.Component.mSAP2000
             }
 
             var mysapmodel = mApplication.CastToSAPModel(sapmodel);
+            if (mysapmodel is null) return null;
             int number = 0;
             string[] comboNames = null;
             mysapmodel.RespCombo.GetNameList(ref number, ref comboNames);
@@ -438,6 +440,7 @@ namespace NortaFen.Component.mSAP2000
             }
 
             var mysapmodel = mApplication.CastToSAPModel(sapmodel);
+            if (mysapmodel is null) return null;
             int number = 0;
             string[] comboNames = null;
             mysapmodel.RespCombo.GetNameList(ref number, ref comboNames);
@@ -467,6 +470,7 @@ namespace NortaFen.Component.mSAP2000
             }
 
             var mysapmodel = mApplication.CastToSAPModel(sapmodel);
+            if (mysapmodel is null) return null;
             if (!group.IsValid())
             {
                 mysapmodel.DesignSteel.SetGroup("All", true);
@@ -498,6 +502,7 @@ namespace NortaFen.Component.mSAP2000
             }
 
             var mysapmodel = mApplication.CastToSAPModel(sapmodel);
+            if (mysapmodel is null) { num = 0; names = null; return null; }
             int number = 0;
             string[] sectionNames = null;
             mysapmodel.DesignSteel.VerifySections(ref number, ref sectionNames);
