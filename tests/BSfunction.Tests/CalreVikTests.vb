@@ -60,11 +60,6 @@ Public Class CalreVikTests
         L1 L1 1 THX1 Step 1 0 3 4
         L1 L1 1 THX1 Step 2 0 1 1
 
-        [Results JointDispl]
-        Obj Elm LoadCase StepType StepNum U1 U2
-        4 4 THX1 Step 1 0.012 -0.003
-        4 4 THX1 Step 2 -0.02 0.005
-
         [Results Hinge]
         Obj Dist AssignHinge GenHinge LoadCase StepType StepNum U2State
         B1 0 H1 H1-1 THX1 Max 0 -3
@@ -91,13 +86,29 @@ Public Class CalreVikTests
         Call New POST(Linked()).get_Link_FandDis_HistoryCase_U2("THX1", "L1", fmax, dismax)
         Assert.Equal(5.0, fmax, 9)
         Assert.Equal(0.01, dismax, 9)
+        Call New POST(Linked()).get_Link_FandDis_HistoryCase_U3("THX1", "L1", fmax, dismax)
+        Assert.Equal({4.0, 0.008}, {fmax, dismax})
     End Sub
 
     <Fact>
     Public Sub PeakDisplacementsAreThoseOfThePointNamed()
         Dim disx As List(Of Double) = Nothing, disy As List(Of Double) = Nothing
-        Dim points As New List(Of List(Of String)) From {New List(Of String) From {"1"}, New List(Of String) From {"0.004"}, New List(Of String) From {"4"}}
-        Call New POST(Linked()).get_PointDisplace_His_ByCase(points, disx, disy, "THX1")
+        Dim points As New List(Of List(Of String)) From {New List(Of String) From {"1"}, New List(Of String) From {"0.004"}, New List(Of String) From {"P4"}}
+        Dim sap = New General().linkSAP2k()
+        Assert.Equal(0, sap.File.OpenFile(ModelFile("
+            [Point Objects]
+            Name X Y Z
+            P4 4 0 0
+
+            [Load Cases]
+            Name Type Status
+            THX1 LinearHistory 4
+
+            [Results JointDispl]
+            Obj Elm LoadCase StepType StepNum U1 U2
+            P4 P4 THX1 Step 1 0.012 -0.003
+            P4 P4 THX1 Step 2 -0.02 0.005")))
+        Call New POST(sap).get_PointDisplace_His_ByCase(points, disx, disy, "THX1")
         Assert.Equal({0.012, 0.005}, {disx.Single(), disy.Single()})
     End Sub
 
@@ -138,6 +149,7 @@ Public Class CalreVikTests
                              states, statuses, hinges, frames)
         Assert.Equal({"3", "4"}, hinge.hingeStateList)
         Assert.Equal({"b", "d"}, hinge.hingeStatusList)
+        Assert.Equal({"c", "d"}, statuses(0)(1))
         Assert.Equal({"F1"}, frames)
     End Sub
 
@@ -159,8 +171,15 @@ Public Class CalreVikTests
 
     <Fact>
     Public Sub PointsAreFoundOnLinesAreasAndFloors()
-        Dim point As New Point(Linked())
+        Dim sap = Linked()
+        Dim point As New Point(sap)
         Assert.True(point.Point_is_on_Line2("0", "0", "0", "4", "0", "3", "5", 0.001))
+        ' L1 runs in the XZ plane; a link with one joint is skipped.
+        Dim onejoint As String = ""
+        sap.LinkObj.AddByPoint("2", "", onejoint, True)
+        Dim onLine = point.Point_is_on_Line({onejoint, "L1"}.ToList, "5", 0.001)
+        Assert.Null(onLine(0))
+        Assert.Equal({"L1", "True"}, CType(onLine(1), List(Of String)))
         Assert.False(point.Point_is_on_Line2("0", "0", "0", "4", "0", "0", "5", 0.001))
         Assert.Equal({True, True, False}, {point.Point_is_on_Area("W1", "5"), point.Point_is_on_Area("W1", "3"), point.Point_is_on_Area("W1", "6", 0.001)})
         Dim floors As List(Of List(Of String)) = point.PointGroupByZ({"1", "2", "3", "4"}.ToList, {0.0, 3.0}.ToList)
@@ -251,5 +270,13 @@ Public Class CalreVikTests
                              states, statuses, hinges, frames)
         Assert.Equal({"Unactive", "H1"}, hinges.Select(Function(h) h(0)))
         Assert.Equal({"3"}, hinge.hingeStateList)
+        ' A trailing Unactive hinge keeps the active hinge's entry.
+        hinge.DealMaxMinData(New List(Of List(Of String)) From {New List(Of String) From {"F1"}},
+                             New List(Of List(Of String)) From {New List(Of String) From {"H1", "Unactive"}},
+                             New List(Of List(Of String)) From {New List(Of String) From {"1", "3"}},
+                             New List(Of List(Of String)) From {New List(Of String) From {"a", "b"}},
+                             states, statuses, hinges, frames)
+        Assert.Equal({"Unactive", "H1"}, hinges.Select(Function(h) h(0)))
+        Assert.Equal({"1", "3"}, states(1)(0))
     End Sub
 End Class

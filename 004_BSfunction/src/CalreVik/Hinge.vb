@@ -265,7 +265,7 @@ Public Class Hinge
             Dim outGroupstatei As List(Of List(Of String))
             Dim outGroupstatusi As List(Of List(Of String))
             Dim outhingei As List(Of String)
-            Dim outframei As List(Of String)
+            Dim outframei As List(Of String) = Nothing
             Dim collisti As List(Of String)
             Dim collisti2 As List(Of String)
             Dim hingeisting As New List(Of String)
@@ -289,6 +289,7 @@ Public Class Hinge
                     ' 2, 4, 5} gives pairs (1, 3) and (2, 4) and max states 3 and 4.
                     For k = 0 To Fix(groupedState(i).Count / 2) - 1     'State  按组合筛选出的组合最大最小值
                         collisti = New List(Of String)
+                        collisti2 = New List(Of String)
                         collisti.Add(groupedState(i)(2 * k))
                         collisti.Add(groupedState(i)(2 * k + 1)) 'MaxState
                         collisti2.Add(groupedStatus(i)(2 * k))
@@ -300,33 +301,35 @@ Public Class Hinge
                     Next
                 Else
                     ' An Unactive hinge is appended to all outputs straight away, with empty state
-                    ' and status lists.
-                    outhingei = New List(Of String)
-                    outGroupstatei = New List(Of List(Of String))
-                    outGroupstatusi = New List(Of List(Of String))
-                    outframei = New List(Of String)
-                    outhingei.Add(groupedGenhinge(i)(j))
-                    outframei.Add(groupedFrame(i)(0))
-                    outGroupstatei.Add(New List(Of String))
-                    outGroupstatusi.Add(New List(Of String))
+                    ' and status lists of its own, so the frame's active lists stay as they are.
+                    Dim unactivehingei As New List(Of String)
+                    Dim unactivestatei As New List(Of List(Of String))
+                    Dim unactivestatusi As New List(Of List(Of String))
+                    Dim unactiveframei As New List(Of String)
+                    unactivehingei.Add(groupedGenhinge(i)(j))
+                    unactiveframei.Add(groupedFrame(i)(0))
+                    unactivestatei.Add(New List(Of String))
+                    unactivestatusi.Add(New List(Of String))
                     hingeisting.Add("")
                     hingestatusting.Add("")
-                    OutGroupedState.Add(outGroupstatei)
-                    OutGroupedStatus.Add(outGroupstatusi)
+                    OutGroupedState.Add(unactivestatei)
+                    OutGroupedStatus.Add(unactivestatusi)
 
-                    OutHinge.Add(outhingei)
-                    OutFrame.Add(outframei(0))
+                    OutHinge.Add(unactivehingei)
+                    OutFrame.Add(unactiveframei(0))
                 End If
 
 
             Next
-            ' After the hinge loop the lists of the frame's last hinge are appended. Each frame
-            ' therefore adds one entry here in addition to those of its Unactive hinges.
-            OutGroupedState.Add(outGroupstatei)
-            OutGroupedStatus.Add(outGroupstatusi)
+            ' After the hinge loop the lists of the frame's last active hinge are appended, once
+            ' per frame that has one, beside the entries of its Unactive hinges.
+            If outframei IsNot Nothing Then
+                OutGroupedState.Add(outGroupstatei)
+                OutGroupedStatus.Add(outGroupstatusi)
 
-            OutHinge.Add(outhingei)
-            OutFrame.Add(outframei(0))
+                OutHinge.Add(outhingei)
+                OutFrame.Add(outframei(0))
+            End If
             collisti3.Add(hingeisting) '铰点梁铰状态
             collisti3.Add(hingestatusting) '铰点梁铰状态
             ' Overwritten per frame, so after the call these hold the last frame's values.

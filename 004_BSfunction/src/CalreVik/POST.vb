@@ -107,7 +107,8 @@ Public Class POST
         Dismax = DismaxL.Max
     End Sub
     Sub get_Link_FandDis_HistoryCase_U3(ByVal hiscase As String, ByVal linkname As String, ByRef Fmax As Double, ByRef Dismax As Double, Optional ByVal Histype As Integer = 0)
-        ' Same read again, but here force combines P with T and displacement combines U1 with U3.
+        ' Same read again, but here force and displacement are the magnitudes along the link's
+        ' local 3 axis, V3 and U3.
         Dim NumberResults As Integer
         Dim Obj(), Elm(), LoadCase() As String
         Dim ElmStep(), U1(), U2(), U3(), R1(), R2(), R3(), P(), V2(), V3(), T(), M2(), M3() As Double
@@ -120,10 +121,9 @@ Public Class POST
         ReDim DismaxL(NumberResults - 1)
         For i = 0 To NumberResults - 1
             With mSapModel.Results
-                ' sqrt(P² + T²) per row, so the sign is lost and the maximum is the largest
-                ' magnitude.
-                FmaxL(i) = Math.Sqrt(P(i) ^ 2 + T(i) ^ 2)
-                DismaxL(i) = Math.Sqrt(U1(i) ^ 2 + U3(i) ^ 2)
+                ' |V3| per row, so the sign is lost and the maximum is the largest magnitude.
+                FmaxL(i) = Math.Abs(V3(i))
+                DismaxL(i) = Math.Abs(U3(i))
             End With
         Next
         Fmax = FmaxL.Max
@@ -369,7 +369,7 @@ Public Class POST
         Dim NumberResults, reulttype, count, pointcount As Integer
         Dim Obj(), Elm(), LoadCase() As String
         Dim ObjSta(), ElmSta(), U1(), U2(), U3(), R1(), R2(), R3() As Double
-        Dim pointdatax, pointdatay, DistB As Double
+        Dim pointdatax, DistB As Double
         Dim Pointname As String
         Dim Modalar As Integer  '读取集中修改系数：用于搜寻结构坐标范围内的所有分离模型
         pointcount = 0
@@ -386,16 +386,15 @@ Public Class POST
             Modalar = 0
             For Each Modaln In ModalAr_G
                 pointdatax = item
-                pointdatay = pointar(2)(Modalar)   '' 获取目标工程的点对应的模型名称，用于搜寻目标点
+                Pointname = pointar(2)(Modalar)   '' 获取目标工程的点对应的模型名称，用于搜寻目标点
                 ''  须循环查找其中的真正的模型,找到目标
                 With mSapModel.PointObj
                     ''  获取距离
                     Dim datax As Double
                     Dim datay As Double
                     Dim dataz As Double
-                    .GetCoordCartesian(pointdatay, datax, datay, dataz)
+                    .GetCoordCartesian(Pointname, datax, datay, dataz)
                     ''   遍历所有点
-                    Pointname = pointdatay
                     DistB = Math.Abs(datax - pointdatax)
 
                     ' A point matches when its X coordinate is within 100 of the target, for

@@ -32,9 +32,10 @@ Public Class Point
 
     ''' <summary>
     ''' Tests the point against the line through each link's end joints. It returns an Object array
-    ''' with one {link name, "True" or "False"} list per entry. The names go to LinkObj.GetPoints,
-    ''' so linelist must hold link objects. The ratios must agree within diff under a strict
-    ''' less-than, so the default diff of 0 yields "False" for every link.
+    ''' with one {link name, "True" or "False"} list per entry (Nothing for a link whose ends
+    ''' coincide). The names go to LinkObj.GetPoints, so linelist must hold link objects. The ratios
+    ''' must agree within diff under a strict less-than, so the default diff of 0 yields "False" for
+    ''' every link.
     ''' </summary>
     Public Function Point_is_on_Line(ByVal linelist As List(Of String), ByVal pointname As String, Optional diff As Double = 0.0)
         '判断点是不是位于该结构线上
@@ -53,15 +54,16 @@ Public Class Point
             retcode = mSapModel.PointObj.GetCoordCartesian(Pnm1, x1, y1, z1)
             retcode = mSapModel.PointObj.GetCoordCartesian(Pnm2, x2, y2, z2)
             Dim v0 As Double = Sqrt(Pow(x1 - x2, 2) + Pow(y1 - y2, 2) + Pow(z1 - z2, 2))     '向量长度
-            ' Coincident ends end the whole call at once, leaving this entry and all later entries
-            ' Nothing.
-            If v0 < 0.001 Then Return flag     '如果向量为0，表明端点重合，无法确定方向
+            ' Coincident ends leave this entry Nothing and go on to the next link.
+            If v0 < 0.001 Then Continue For     '如果向量为0，表明端点重合，无法确定方向
             '过点1，2的方程:(x-x1)/(x2-x1)=(y-y1)/(y2-y1)=(z-z1)/(z2-z1)  '使用点方向式将 点px，py 代入方程，满足相等则推断位于直线上
             Dim v01 As Double = (px - x1) / (x2 - x1)               '使用比例分别求出三个轴上的比例系数
             Dim v02 As Double = (py - y1) / (y2 - y1)
             Dim v03 As Double = (pz - z1) / (z2 - z1)
+            ' 0/0 (NaN): the line keeps that coordinate and so does the point, so that axis is left out.
+            Dim v = {v01, v02, v03}.Where(Function(t) Not Double.IsNaN(t)).ToList()
             Try
-                If Abs(v01 - v02) < diff And Abs(v01 - v03) < diff Then
+                If v.All(Function(t) Abs(t - v(0)) < diff) Then
                     y = "True"
                     flag(i) = New List(Of String) From {linelist(i), y}
                 Else

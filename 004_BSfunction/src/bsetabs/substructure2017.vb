@@ -438,7 +438,7 @@ Public Class Point
     ''' <summary>
     ''' For each link of linelist, {link name, "True" or "False"}: whether the point lies on the line
     ''' through the link's ends, its three coordinate ratios agreeing within diff (strictly), as in
-    ''' CalreVik. A link whose ends coincide ends the call, leaving that entry and later ones Nothing.
+    ''' CalreVik. A link whose ends coincide is left Nothing.
     ''' </summary>
     Public Function Point_is_on_Line(linelist As List(Of String), pointname As String, Optional diff As Double = 0)
         Dim flag(linelist.Count - 1) As Object
@@ -447,11 +447,12 @@ Public Class Point
             Dim n1, n2 As String
             sapmodel.LinkObj.GetPoints(linelist(i), n1, n2)
             Dim a = GetPointCoord(n1), b = GetPointCoord(n2)
-            If Math.Sqrt((a(0) - b(0)) ^ 2 + (a(1) - b(1)) ^ 2 + (a(2) - b(2)) ^ 2) < 0.001 Then Return flag
+            If Math.Sqrt((a(0) - b(0)) ^ 2 + (a(1) - b(1)) ^ 2 + (a(2) - b(2)) ^ 2) < 0.001 Then Continue For
             Dim v1 As Double = (p(0) - a(0)) / (b(0) - a(0))
             Dim v2 As Double = (p(1) - a(1)) / (b(1) - a(1))
             Dim v3 As Double = (p(2) - a(2)) / (b(2) - a(2))
-            flag(i) = New List(Of String) From {linelist(i), If(Math.Abs(v1 - v2) < diff And Math.Abs(v1 - v3) < diff, "True", "False")}
+            Dim v = {v1, v2, v3}.Where(Function(t) Not Double.IsNaN(t)).ToList()
+            flag(i) = New List(Of String) From {linelist(i), If(v.All(Function(t) Math.Abs(t - v(0)) < diff), "True", "False")}
         Next
         Return flag
 
