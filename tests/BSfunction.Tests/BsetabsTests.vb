@@ -79,6 +79,28 @@ Public Class BsetabsTests
     End Sub
 
     <Fact>
+    Public Sub LinkPeaksAreTheLargestInMagnitude()
+        Dim etabs = Opened("
+            [Load Cases]
+            Name Type
+            TH1 LinearHistory
+
+            [Results LinkForce]
+            Obj Elm PointElm LoadCase StepType StepNum P V2 V3
+            L1 L1 1 TH1 Step 1 0 6 0
+            L1 L1 1 TH1 Step 2 0 2 8
+
+            [Results LinkDeformation]
+            Obj Elm LoadCase StepType StepNum U1 U2 U3
+            L1 L1 TH1 Step 1 0 0.003 0
+            L1 L1 TH1 Step 2 0 -0.001 0.004")
+        Dim fmax, dismax As Double, dir As String = ""
+        Call New POST(etabs).get_Link_FandDis_HistoryCase_U2U3("TH1", "L1", fmax, dismax, dir)
+        Assert.Equal(10.0, fmax, 9)
+        Assert.Equal(0.005, dismax, 9)
+    End Sub
+
+    <Fact>
     Public Sub DamperDirectionsAreTheLinkDegreesOfFreedom()
         Dim etabs = Opened("
             [Link Properties]

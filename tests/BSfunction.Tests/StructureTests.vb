@@ -25,5 +25,9 @@ Public Class ModelCenterTests
         Dim groups = New BS_Model_Center().BeamGourpObjectByFloor(beams, New List(Of Integer) From {1, 3})
         Assert.Equal({"B1", "B3"}, groups(0).Select(Function(b) b.name))
         Assert.Empty(groups(1))
+        Dim center As New BS_Model_Center With {.bsModelData = New BS_ModelData}
+        center.CleanAllObject()
+        center.addObject(ilinkobj:={New BS_Link("L1", "D1", New ptBase(0, 0, 0), New ptBase(0, 0, 3))})
+        Assert.Single(center.linkobj)
     End Sub
 End Class

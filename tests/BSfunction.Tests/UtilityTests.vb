@@ -56,7 +56,6 @@ Public Class UtilityTests
     Public Sub GridIsReadByRowsAndSavedAsAWorkbook()
         Using grid As New UIDataGridView With {.AllowUserToAddRows = False}
             DataGridViewObject.InitialDVnew(grid, New List(Of String) From {"Floor", "Drift"}, New List(Of String) From {"F1", "F2"})
-            grid.RowCount = 2
             DataGridViewObject.AddDataTnew(grid, 0, New List(Of Integer) From {1, 2})
             DataGridViewObject.AddDataTnew(grid, 1, New List(Of String) From {"1/800", "1/900"})
             Dim rows = New DataGridViewObject().GetDataByRows(grid)

@@ -66,6 +66,12 @@ Public Class YjkReportFolderTests
             Assert.Equal("2430.5", mass)
             Assert.Equal({0.032, 0.028}, {x.Single(), y.Single()})
         End Using
+        Using f As New ReportFolder
+            f.Write("wmass.out", Gbk, " I SHOW:分塔刚心、131.1-4条要求及小塔楼地震剪力系数放大系数  1.00", " 1 地震剪力系数为 0.041 0.036   地震剪力系数为 0.050")
+            Dim x As New List(Of Double), y As New List(Of Double)
+            Call New wmassObject(Path.Combine(f.Path, "model.yjk")).get_RatX1(x, y)
+            Assert.Equal({0.041, 0.036}, {x.Single(), y.Single()})
+        End Using
     End Sub
 
     <Fact>
@@ -204,7 +210,7 @@ Public Class YjkReportFileTests
     <Fact>
     Public Sub FoundationQuantitiesGoToTheDatabase()
         Using f As New ReportFolder
-            f.Write("model.OUT/基础工程量.TXT", Encoding.GetEncoding(936), "   汇总信息", "全部底板(不含局部放大) 包含的承台混凝土体积为 :", "  356.8",
+            f.Write("model.OUT/基础工程量.TXT", Encoding.GetEncoding(936), "   汇总信息", "全部底板(不含局部放大) 包含的承台混凝土体积为 :", "  356.8", "",
                     "全部承台钢筋重量 =", "12.5", "全部承台钢筋重量 =", "3.25", "汇总信息", "全部承台钢筋重量 =", "100")
             sqlite_helper.dbpath = Path.Combine(f.Path, "figures.db3")
             Dim q As New 基础工程量Object(Path.Combine(f.Path, "model"))

@@ -143,8 +143,8 @@ Public Class BS_Model_Center
 
     End Sub
     ''' <summary>
-    ''' Gives the floor and the five element lists fresh empty instances so that later addObject
-    ''' calls can append. linkobj and bsModelData are not reset here.
+    ''' Gives the floor and the six element lists fresh empty instances so that later addObject
+    ''' calls can append. bsModelData is not reset here.
     ''' </summary>
     Public Sub CleanAllObject()
         floorobj = New BS_Floor
@@ -153,6 +153,7 @@ Public Class BS_Model_Center
         slabobj = New List(Of BS_AreaBase)
         wallobj = New List(Of BS_AreaBase)
         braceobj = New List(Of BS_Brace)
+        linkobj = New List(Of BS_Link)
     End Sub
     ''' <summary>
     ''' Whether yjkpath holds dtlmodel.sdb.

@@ -25,8 +25,9 @@ Public Class DataGridViewObject
         If dv.ColumnCount <= ColumnIdex Then
             Throw New Exception("Column index beyond Column counts")
         End If
+        If addedData.Count >= dv.RowCount Then dv.RowCount = addedData.Count
         For Each cell In dv.Rows
-            cell.Cells(ColumnIdex).Value = addedData(cell.Index).ToString
+            If cell.Index < addedData.Count Then cell.Cells(ColumnIdex).Value = addedData(cell.Index).ToString
         Next
     End Sub
     Public Shared Function GetDatanew(Of T)(udv As UIDataGridView, n As Integer) As List(Of T)
@@ -111,7 +112,7 @@ Public Class DataGridViewObject
             dv.RowCount = addedData.Count
         End If
         For Each cell In dv.Rows
-            cell.Cells(ColumnIdex).Value = addedData(cell.Index).ToString
+            If cell.Index < addedData.Count Then cell.Cells(ColumnIdex).Value = addedData(cell.Index).ToString
         Next
 
     End Sub
@@ -126,7 +127,7 @@ Public Class DataGridViewObject
             dv.RowCount = addedData.Count
         End If
         For Each cell In dv.Rows
-            cell.Cells(ColumnIdex).Value = addedData(cell.Index)
+            If cell.Index < addedData.Count Then cell.Cells(ColumnIdex).Value = addedData(cell.Index)
         Next
 
     End Sub
@@ -140,7 +141,7 @@ Public Class DataGridViewObject
             dv.RowCount = addedData.Count
         End If
         For Each cell In dv.Rows
-            cell.Cells(ColumnIdex).Value = addedData(cell.Index).ToString
+            If cell.Index < addedData.Count Then cell.Cells(ColumnIdex).Value = addedData(cell.Index).ToString
         Next
     End Sub
 

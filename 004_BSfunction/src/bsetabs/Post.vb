@@ -83,9 +83,9 @@ Public Class POST
 
     ''' <summary>
     ''' Fmax and Dismax are both input and output. The incoming value is a magnitude threshold, and
-    ''' the output is the last result, in result order, whose absolute value exceeds it, with its
-    ''' sign kept. For example, Fmax 0 and F1 {3, -5, 2} give 2, not -5. If no entry exceeds the
-    ''' threshold, the input value is left unchanged.
+    ''' the output is the result of largest magnitude above it, with its sign kept. For example,
+    ''' Fmax 0 and F1 {3, -5, 2} give -5. If no entry exceeds the threshold, the input value is left
+    ''' unchanged.
     ''' </summary>
     Public Sub get_Link_FandDis_HistoryCase_U1(ByVal Hiscase As String, ByVal Linkname As String,
                                                ByRef Fmax As Double, ByRef Dismax As Double, Optional histype As Integer = 0)
@@ -128,7 +128,7 @@ Public Class POST
         Dim fmaxcur As Double = Fmax
         Dim fmaxlog As List(Of Double) = F1.ToList.FindAll(Function(x) Math.Abs(x) > fmaxcur)
         If fmaxlog.Count > 0 Then
-            Fmax = fmaxlog(fmaxlog.Count - 1)
+            Fmax = fmaxlog.OrderBy(Function(x) Math.Abs(x)).Last()
         End If
 
         ' The same output arrays and NumberResults are reused, so the deformation call overwrites
@@ -141,7 +141,7 @@ Public Class POST
         ' therefore come from different result rows.
         Dim dismaxlog As List(Of Double) = u1.ToList.FindAll(Function(x) Math.Abs(x) > dismaxcur)
         If dismaxlog.Count > 0 Then
-            Dismax = dismaxlog(dismaxlog.Count - 1)
+            Dismax = dismaxlog.OrderBy(Function(x) Math.Abs(x)).Last()
         End If
     End Sub
 
@@ -187,7 +187,7 @@ Public Class POST
         Dim fmaxcur As Double = Fmax
         Dim fmaxlog As List(Of Double) = F2.ToList.FindAll(Function(x) Math.Abs(x) > fmaxcur)
         If fmaxlog.Count > 0 Then
-            Fmax = fmaxlog(fmaxlog.Count - 1)
+            Fmax = fmaxlog.OrderBy(Function(x) Math.Abs(x)).Last()
         End If
 
         ret = Mymodel.Results.LinkDeformation(Linkname, Histype, NumberResults, Obj, Elm, Loadcase, Steptype, stepnum,
@@ -196,7 +196,7 @@ Public Class POST
         Dim dismaxcur As Double = Dismax
         Dim dismaxlog As List(Of Double) = u2.ToList.FindAll(Function(x) Math.Abs(x) > dismaxcur)
         If dismaxlog.Count > 0 Then
-            Dismax = dismaxlog(dismaxlog.Count - 1)
+            Dismax = dismaxlog.OrderBy(Function(x) Math.Abs(x)).Last()
         End If
     End Sub
 
@@ -242,7 +242,7 @@ Public Class POST
         Dim fmaxcur As Double = Fmax
         Dim fmaxlog As List(Of Double) = F3.ToList.FindAll(Function(x) Math.Abs(x) > fmaxcur)
         If fmaxlog.Count > 0 Then
-            Fmax = fmaxlog(fmaxlog.Count - 1)
+            Fmax = fmaxlog.OrderBy(Function(x) Math.Abs(x)).Last()
         End If
 
         ret = Mymodel.Results.LinkDeformation(linkname, Histype, NumberResults, Obj, Elm, Loadcase, Steptype, stepnum,
@@ -251,7 +251,7 @@ Public Class POST
         Dim dismaxcur As Double = Dismax
         Dim dismaxlog As List(Of Double) = u3.ToList.FindAll(Function(x) Math.Abs(x) > dismaxcur)
         If dismaxlog.Count > 0 Then
-            Dismax = dismaxlog(dismaxlog.Count - 1)
+            Dismax = dismaxlog.OrderBy(Function(x) Math.Abs(x)).Last()
         End If
     End Sub
 

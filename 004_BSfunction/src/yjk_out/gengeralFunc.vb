@@ -690,25 +690,22 @@ Public Class gengeralFunc
         Return fa.ToArray
     End Function
     ''' <summary>
-    ''' The returned index is the match's position among non-blank lines plus the total number of
-    ''' blank lines in the whole array. It equals the true line index only when every blank line
-    ''' precedes the match. When nothing matches, the Integer result is 0, which cannot be told
-    ''' apart from a match at the start. With returnlast, it returns a distance from the end but
-    ''' still stops at the first match.
+    ''' The returned index is the line index of the first match. When nothing matches, the Integer
+    ''' result is 0, which cannot be told apart from a match at the start. With returnlast, it
+    ''' returns a distance from the end but still stops at the first match.
     ''' </summary>
     Public Function txtQuery(text As String(), keystr As String, Optional returnlast As Boolean = False) As Integer
         Dim s = 0
-        Dim ftext As String() = txtRemoveNull(text)
-        While s < ftext.Count
-            If _bsf.text.IsBetween(ftext(s), keystr, "") Then
+        While s < text.Count
+            If _bsf.text.IsBetween(text(s), keystr, "") Then
 
                 Dim index = s
                 If returnlast Then
-                    txtQuery = ftext.Count - index - 1 + text.Count - ftext.Count
+                    txtQuery = text.Count - index - 1
                     Exit Function
 
                 Else
-                    txtQuery = index + text.Count - ftext.Count
+                    txtQuery = index
                     Exit Function
 
                 End If
@@ -720,17 +717,15 @@ Public Class gengeralFunc
         Return Nothing
     End Function
     ''' <summary>
-    ''' Appends every match, adjusted by the same blank-line offset as txtQuery, to the caller's
-    ''' list; it always returns True.
+    ''' Appends the line index of every match to the caller's list; it always returns True.
     ''' </summary>
     Public Function txtQueryCount(text As String(), keystr As String, ByRef indexlist As List(Of Integer)) As Boolean
         Dim s = 0
-        Dim ftext As String() = txtRemoveNull(text)
-        While s < ftext.Count
-            If _bsf.text.IsBetween(ftext(s), keystr, "") Then
+        While s < text.Count
+            If _bsf.text.IsBetween(text(s), keystr, "") Then
 
                 Dim index = s
-                indexlist.Add(index + text.Count - ftext.Count)
+                indexlist.Add(index)
             End If
             s = s + 1
         End While

@@ -250,8 +250,8 @@ Public Class wmassObject
             oRaty1list.Add(getRegexmatch_String(wmassContent, "(?<=地震剪力系数为\s+\d+\.\d+\s)\d+\.\d+(?=   地震剪力系数为+\s\d+\.\d+)", RegexOptions.Compiled Or RegexOptions.CultureInvariant))
             temptext = getRegexmatch_String(wmassContent, "(?<=" & "ANDSHOW" & ":分塔刚心、131.1-4条要求及小塔楼地震剪力系数放大系数  )", RegexOptions.Compiled Or RegexOptions.CultureInvariant)
         Else
-            temptext = getRegexmatch_String(wmassContent, "(?<=" & "ISHOW" & ":分塔刚心、131.1-4条要求及小塔楼地震剪力系数放大系数  )", RegexOptions.Compiled Or RegexOptions.CultureInvariant)
-            oRatx1list.Add(getRegexmatch_String(temptext, "(?<=\s+地震剪力系数为\s+)\d+\.\d+(?=\s+)\D+\s\d+\.\d+", RegexOptions.Compiled Or RegexOptions.CultureInvariant))
+            temptext = getRegexmatch_String(wmassContent, "(?<=" & "I SHOW" & ":分塔刚心、131.1-4条要求及小塔楼地震剪力系数放大系数  )[\s\S]*", RegexOptions.Compiled Or RegexOptions.CultureInvariant)
+            oRatx1list.Add(getRegexmatch_String(temptext, "(?<=\s+地震剪力系数为\s+)\d+\.\d+(?=\s+\d+\.\d+)", RegexOptions.Compiled Or RegexOptions.CultureInvariant))
             oRaty1list.Add(getRegexmatch_String(temptext, "(?<=地震剪力系数为\s+\d+\.\d+\s)\d+\.\d+(?=   地震剪力系数为+\s\d+\.\d+)", RegexOptions.Compiled Or RegexOptions.CultureInvariant))
         End If
 
