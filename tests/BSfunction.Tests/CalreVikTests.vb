@@ -83,10 +83,11 @@ Public Class CalreVikTests
     <Fact>
     Public Sub LinkPeaksAreResultantsOfTheStoredSteps()
         Dim fmax, dismax As Double
-        Call New POST(Linked()).get_Link_FandDis_HistoryCase_U2("THX1", "L1", fmax, dismax)
+        Dim links As New POST(Linked())
+        links.get_Link_FandDis_HistoryCase_U2("THX1", "L1", fmax, dismax)
         Assert.Equal(5.0, fmax, 9)
         Assert.Equal(0.01, dismax, 9)
-        Call New POST(Linked()).get_Link_FandDis_HistoryCase_U3("THX1", "L1", fmax, dismax)
+        links.get_Link_FandDis_HistoryCase_U3("THX1", "L1", fmax, dismax)
         Assert.Equal({4.0, 0.008}, {fmax, dismax})
     End Sub
 
@@ -174,13 +175,13 @@ Public Class CalreVikTests
         Dim sap = Linked()
         Dim point As New Point(sap)
         Assert.True(point.Point_is_on_Line2("0", "0", "0", "4", "0", "3", "5", 0.001))
+        Assert.False(point.Point_is_on_Line2("0", "0", "0", "4", "0", "0", "5", 0.001))
         ' L1 runs in the XZ plane; a link with one joint is skipped.
         Dim onejoint As String = ""
         sap.LinkObj.AddByPoint("2", "", onejoint, True)
         Dim onLine = point.Point_is_on_Line({onejoint, "L1"}.ToList, "5", 0.001)
         Assert.Null(onLine(0))
         Assert.Equal({"L1", "True"}, CType(onLine(1), List(Of String)))
-        Assert.False(point.Point_is_on_Line2("0", "0", "0", "4", "0", "0", "5", 0.001))
         Assert.Equal({True, True, False}, {point.Point_is_on_Area("W1", "5"), point.Point_is_on_Area("W1", "3"), point.Point_is_on_Area("W1", "6", 0.001)})
         Dim floors As List(Of List(Of String)) = point.PointGroupByZ({"1", "2", "3", "4"}.ToList, {0.0, 3.0}.ToList)
         Assert.Equal({"1", "4"}, floors(0))
