@@ -50,6 +50,13 @@ Public Class CalreVikTests
         THX1
         THX001
 
+        [Selection]
+        ObjectType Name
+        1 5
+        2 B1
+        5 W1
+        7 L1
+
         [Results LinkDeformation]
         Obj Elm LoadCase StepType StepNum U1 U2 U3
         L1 L1 THX1 Step 1 0 0.006 0.008
@@ -75,8 +82,11 @@ Public Class CalreVikTests
 
     <Fact>
     Public Sub LinkSap2kGivesTheOpenModelForFrameQueries()
-        Dim frame As New Frame(Linked())
+        Dim sap = Linked()
+        Dim frame As New Frame(sap)
         Assert.Equal(3.0, frame.get_FrameLength("C1"))
+        ' Each kind's selection holds only the selected objects of that kind.
+        Assert.Equal({"B1", "L1", "W1", "5"}, {frame.get_SelectedFrame(), CType(New Link(sap).get_SelectedLink(), List(Of String)), New Area(sap).get_SelectedArea(), New Point(sap).get_SelectedPoint()}.Select(Function(l) l.Single()))
         Assert.Equal({2, 1, 1}, {frame.getFrameType("C1"), frame.getFrameType("B1"), frame.getFrameType("B2")})
     End Sub
 
@@ -223,6 +233,7 @@ Public Class CalreVikTests
             fill.HistoryCase_Combobox(cb)
             Assert.Equal({"THX1"}, cb.Items.Cast(Of String))
             Assert.Equal({"THX1"}, New Load(sap).getHistorycase2())
+            Assert.Equal({1, 0}, {New Load(sap).get_historycase(1).Length, New Load(sap).get_historycase(2).Length})
             fill.AllMat_Combobox(cb, TYPE:=2)
             Assert.Equal({"C30", "HRB400", "HRB500", "HRB335", "Q345", "Q390", "Q420"}, cb.Items.Cast(Of String))
         End Using

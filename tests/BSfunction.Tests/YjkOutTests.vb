@@ -56,7 +56,7 @@ Public Class YjkReportFolderTests
     <Fact>
     Public Sub WmassGivesTheTotalMassAndTheShearCoefficientsOfTheTowers()
         Using f As New ReportFolder
-            f.Write("wmass.out", Gbk, " AND SHOW:分塔刚心", " 1 地震剪力系数为 0.032 0.028   地震剪力系数为 0.050",
+            f.Write("wmass.out", Gbk, " AND SHOW:分塔刚心", " 1 地震剪力系数为 0.032 0.028   地震剪力系数为 0.050", " 水平地震作用(向+X)   0.85   1.25", " 风荷载作用(向+Y)   0.91   3.40",
                     " The total mass and material quantity for the 1 Floor", " 总质量(不包括地下室层数)2430.5吨")
             Dim wmass As New wmassObject(Path.Combine(f.Path, "model.yjk"))
             Dim mass As String = ""
@@ -65,6 +65,9 @@ Public Class YjkReportFolderTests
             wmass.get_RatX1(x, y)
             Assert.Equal("2430.5", mass)
             Assert.Equal({0.032, 0.028}, {x.Single(), y.Single()})
+            Dim sx As String = "", sy As String = "", wx As String = "", wy As String = ""
+            wmass.get_MrMovRatio(sx, sy, wx, wy)
+            Assert.Equal({"1.25", "3.40"}, {sx, wy})
         End Using
         Using f As New ReportFolder
             f.Write("wmass.out", Gbk, " I SHOW:分塔刚心、131.1-4条要求及小塔楼地震剪力系数放大系数  1.00", " 1 地震剪力系数为 0.041 0.036   地震剪力系数为 0.050")
@@ -176,15 +179,23 @@ Public Class YjkReportFileTests
     Public Sub WwnlColumnsSkipOtherLinesAndWallMomentsKeepTheSeismicMinimum()
         Using f As New ReportFolder
             Dim file = f.Write("wwnl.out", Encoding.GetEncoding(936), "Data= AxialForce", "  N-C=1", "OUTPUT-END", "内力组合控制值/步,定义号:  1", "Joint=7", "  M",
-                               "MAX= N/M= 100/12.5", "t=2", "t=1 a b 1.1 c 2.2", "t=2 a b 1.3 c 2.6",
-                               "MIN= N/M= -80/-9.5", "t=1", "t=1 a b -1.2 c -2.4", "t=2 a b -1.0 c -2.0", "OUTPUT-END")
+                               "MAX= N/M= 9/12.5", "t=2", "t=1 a 1 1.1 2 2.2 3 4", "t=2 a 5 1.3 6 2.6 7 8",
+                               "MIN= N/M= -80/-9.5", "t=1", "t=1 a -1 -1.2 -2 -2.4", "t=2 a -1 -1.0 -2 -2.0", "Joint=8", "  M",
+                               "MAX= N/M= 10/7.5", "t=2", "t=1 a 1 0.7 2 1.5 3 4", "t=2 a 4 0.9 5 1.8 7 8",
+                               "MIN= N/M= -70/-6.5", "t=1", "t=1 a -1 -1.1 -2 -2.1", "t=2 a -1 -1.0 -2 -2.0", "OUTPUT-END")
             Dim wwnl As New wwnlObject(file)
             Dim dl, ll, ex, ey As New List(Of String)
             wwnl.Get柱内力标准值(New List(Of String) From {"7"}, dl, ll, ex, ey)
             Assert.Empty(dl)
             Dim ee As New List(Of String)
             wwnl.Get墙内力M标准值(New List(Of String), dl, ll, ee)
-            Assert.Equal({"12.5,-9.5", "2.6,-2.4"}, {dl.Single(), ee.Single()})
+            Assert.Equal({"12.5,-9.5", "7.5,-6.5"}, dl)
+            Assert.Equal({"1.3,-1.2", "0.9,-1.1"}, ll)
+            Assert.Equal({"2.6,-2.4", "1.8,-2.1"}, ee)
+            ' The wall N keeps the larger N of the two joints, 10 over 9.
+            dl.Clear()
+            wwnl.Get墙内力N标准值(New List(Of String), dl, New List(Of String), New List(Of String))
+            Assert.StartsWith("N:1.00E+01,", dl.Single())
         End Using
     End Sub
 
@@ -232,6 +243,12 @@ Public Class YjkReportFileTests
     Public Sub DataFillPutsTheFillAtFloorsMissingFromTheData()
         Dim data = New gengeralFunc().DataFill(New List(Of String) From {"a", "c"}, New List(Of String) From {"1", "3"}, New List(Of String) From {"1", "2", "3"}, "-")
         Assert.Equal({"a", "-", "c"}, data)
+    End Sub
+
+    <Fact>
+    Public Sub ConcreteGradesGiveTheCodeDesignStrengthAndBetaC()
+        Dim g As New gengeralFunc
+        Assert.Equal({27.5, 35.9, 0.8, 1.0}, {g.conc2Fc("C60"), g.conc2Fc("C80"), g.concbetac("C80"), g.concbetac("C50")})
     End Sub
 
     <Fact>

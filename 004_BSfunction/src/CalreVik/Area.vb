@@ -13,8 +13,8 @@ Public Class Area
 
 
     ''' <summary>
-    ''' Every selected object name in selection order. ObjectType is not checked, so selected frames
-    ''' or joints also appear, and an empty selection gives an empty list.
+    ''' The names of the selected areas (ObjectType 5) in selection order; selected frames or joints
+    ''' are left out, and an empty selection gives an empty list.
     ''' </summary>
     Public Function get_SelectedArea() As List(Of String)
         Dim ret As Integer
@@ -24,7 +24,7 @@ Public Class Area
         ret = mSapModel.SelectObj.GetSelected(NumberItems, ObjectType, ObjectName)
         Dim list As New List(Of String)
         For i As Integer = 0 To NumberItems - 1
-            list.Add(ObjectName(i))
+            If ObjectType(i) = 5 Then list.Add(ObjectName(i))
         Next
         Return list
     End Function

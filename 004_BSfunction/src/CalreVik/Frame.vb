@@ -14,9 +14,8 @@ Public Class Frame
     End Sub
 
     ''' <summary>
-    ''' Returns every selected object name in selection order. ObjectType is not checked, so joints,
-    ''' areas or links selected along with the frames appear too. An empty selection gives an empty
-    ''' list.
+    ''' Returns the names of the selected frames (ObjectType 2) in selection order; joints, areas or
+    ''' links selected along with them are left out. An empty selection gives an empty list.
     ''' </summary>
     Public Function get_SelectedFrame() As List(Of String)
         Dim ret As Integer
@@ -26,7 +25,7 @@ Public Class Frame
         ret = mSapModel.SelectObj.GetSelected(NumberItems, ObjectType, ObjectName)
         Dim list As New List(Of String)
         For i = 0 To NumberItems - 1
-            list.Add(ObjectName(i))
+            If ObjectType(i) = 2 Then list.Add(ObjectName(i))
         Next
         Return list
     End Function

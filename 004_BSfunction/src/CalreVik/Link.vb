@@ -14,7 +14,7 @@ Public Class Link
     End Sub
 
     ''' <summary>
-    ''' Same query as Frame.get_SelectedFrame: every selected object name of any type, in selection
+    ''' Same query as Frame.get_SelectedFrame, for the selected links (ObjectType 7), in selection
     ''' order. It is returned as Object because no return type is declared. An empty selection gives
     ''' an empty list.
     ''' </summary>
@@ -26,7 +26,7 @@ Public Class Link
         ret = mSapModel.SelectObj.GetSelected(NumberItems, ObjectType, ObjectName)
         Dim list As New List(Of String)
         For i = 0 To NumberItems - 1
-            list.Add(ObjectName(i))
+            If ObjectType(i) = 7 Then list.Add(ObjectName(i))
         Next
         Return list
     End Function

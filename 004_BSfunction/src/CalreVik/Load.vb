@@ -19,7 +19,8 @@ Public Class Load
         Dim mynum, i As Integer
         ' Counts names from Func.GetNameList that start with "TH" and are shorter than six
         ' characters ("THX01" counts, "THX001" does not), then copies them in order. ReDim(i - 1)
-        ' makes exactly i slots, so the returned array holds only the matching names.
+        ' makes exactly i slots, so the returned array holds only the matching names. Type 1 or 2
+        ' first keeps only the names whose load case is a linear or a nonlinear history.
         Dim Name(), lnkname() As String
         Dim Strname(), PyType(), ThType() As String
         Dim loadname As String
@@ -27,6 +28,8 @@ Public Class Load
 
 
         mSapModel.Func.GetNameList(mynum, Name)
+        Dim casetype As eLoadCaseType, designtype As eLoadPatternType, subtype, designtypeoption, isauto As Integer
+        If type <> 0 Then Name = Array.FindAll(Name, Function(n) mSapModel.LoadCases.GetTypeOAPI_1(n, casetype, subtype, designtype, designtypeoption, isauto) = 0 AndAlso casetype = If(type = 1, eLoadCaseType.LinearHistory, eLoadCaseType.NonlinearHistory))
         i = 0
         For Each loadname In Name
             If loadname.StartsWith("TH", StringComparison.Ordinal) AndAlso loadname.Length < 6 Then

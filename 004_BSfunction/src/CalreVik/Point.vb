@@ -14,8 +14,8 @@ Public Class Point
     End Sub
 
     ''' <summary>
-    ''' Every selected object name of any type, in selection order. An empty selection gives an
-    ''' empty list.
+    ''' The names of the selected joints (ObjectType 1), in selection order. An empty selection gives
+    ''' an empty list.
     ''' </summary>
     Public Function get_SelectedPoint() As List(Of String)
         Dim ret As Integer
@@ -25,7 +25,7 @@ Public Class Point
         ret = mSapModel.SelectObj.GetSelected(NumberItems, ObjectType, ObjectName)
         Dim list As New List(Of String)
         For i = 0 To NumberItems - 1
-            list.Add(ObjectName(i))
+            If ObjectType(i) = 1 Then list.Add(ObjectName(i))
         Next
         Return list
     End Function

@@ -504,18 +504,18 @@ Public Class gengeralFunc
         End If
     End Function
     ''' <summary>
-    ''' Only the exact strings "C80" and "C50" take a computed value; every other grade, including
-    ''' lower-case spellings, returns 1.0.
+    ''' βc of the clause: 0.8 for the exact string "C80"; every other grade, including lower-case
+    ''' spellings, returns 1.0, as C50 does.
     ''' </summary>
     Public Function concbetac(conc As String) As Double
-        '规范GB50010-2010 6.2.6
+        '规范GB50010-2010 6.3.1
         '确定轴心抗压强度设计值的系数
         Dim a = conc2Fc(conc)
         Dim resutl As Double
         If conc = "C80" Then
-            resutl = 1 - 0.1 * (a - 72)
+            resutl = 0.8
         ElseIf conc = "C50" Then
-            resutl = 1 - 0.07 * (a - 32)
+            resutl = 1.0
         Else
             resutl = 1.0
         End If
@@ -547,19 +547,19 @@ Public Class gengeralFunc
             Case 45
                 Return 21.1
             Case 50
-                Return 23.5
+                Return 23.1
             Case 55
-                Return 25.9
+                Return 25.3
             Case 60
-                Return 28.3
+                Return 27.5
             Case 65
-                Return 30.4
+                Return 29.7
             Case 70
-                Return 32.4
+                Return 31.8
             Case 75
-                Return 34.6
+                Return 33.8
             Case 80
-                Return 36.8
+                Return 35.9
 
         End Select
     End Function

@@ -106,10 +106,10 @@ Public Class wmassObject
     End Function
 
     Public Function get_MrMovRatio(ByRef Sx As String, ByRef Sy As String, ByRef Wx As String, ByRef Wy As String) As Integer
-        Sx = Regex.Match(wmassContent, "(?<=水平地震作用\(向\+X\))(?<=\s+0\.\d+(\s0\.\d+)?\s+)\d?\.\d+").Value
-        Sy = Regex.Match(wmassContent, "(?<=水平地震作用\(向\+Y\))(?<=\s+0\.\d+(\s0\.\d+)?\s+)\d?\.\d+").Value
-        Wx = Regex.Match(wmassContent, "(?<=风荷载作用\(向\+X\))(?<=\s+0\.\d+(\s0\.\d+)?\s+)\d?\.\d+").Value
-        Wy = Regex.Match(wmassContent, "(?<=风荷载作用\(向\+Y\))(?<=\s+0\.\d+(\s0\.\d+)?\s+)\d?\.\d+").Value
+        Sx = Regex.Match(wmassContent, "(?<=水平地震作用\(向\+X\)\s+0\.\d+(\s0\.\d+)?\s+)\d?\.\d+").Value
+        Sy = Regex.Match(wmassContent, "(?<=水平地震作用\(向\+Y\)\s+0\.\d+(\s0\.\d+)?\s+)\d?\.\d+").Value
+        Wx = Regex.Match(wmassContent, "(?<=风荷载作用\(向\+X\)\s+0\.\d+(\s0\.\d+)?\s+)\d?\.\d+").Value
+        Wy = Regex.Match(wmassContent, "(?<=风荷载作用\(向\+Y\)\s+0\.\d+(\s0\.\d+)?\s+)\d?\.\d+").Value
         Return 1
     End Function
 

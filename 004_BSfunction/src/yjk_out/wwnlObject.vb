@@ -40,8 +40,8 @@ Public Class wwnlObject
         '189                 t=003       -10350.65 -20690.170  11344.730  3964.356  0.1093E-01 
         Dim jmax_idx, jmin_idx As Integer
         Dim tmin, tmax, fmin, fmax As String
-        ' One instance is shared by every joint the method matches. Values set for an earlier
-        ' joint stay in place and are only overwritten when the update conditions below hold.
+        ' Each matched joint starts from a new instance, so no value carries over from an earlier
+        ' joint.
         Dim dxljnlbzz_ As New dxljnlbzzType '单个构件内力设计值
         For i = 0 To Wwnltxt.Count - 1
             ' Only lines inside a block that starts with this marker are parsed. The inner scan
@@ -54,10 +54,12 @@ Public Class wwnlObject
                     If Wwnltxt(j).Contains("      Joint=") AndAlso Cid.Contains(Wwnltxt(j).Split(" ")(1).Split("=")(1)) Then
                         jmax_idx = j + 1
                         jmin_idx = j + 4
+                        dxljnlbzz_ = New dxljnlbzzType
                         ' The step tags come from the first single-space field, after "=". tmax is
-                        ' taken from the MAX row and tmin from the line just after the MIN row.
+                        ' taken from the line just after the MAX row and tmin from the line just
+                        ' after the MIN row.
                         tmax = Wwnltxt(jmax_idx).Split(" ")(0).Split("=")(1)
-                        tmin = Wwnltxt(jmin_idx + 1).Split(" ")(0).Split("=")(1)
+                        tmin = Wwnltxt(jmin_idx).Split(" ")(0).Split("=")(1)
                         fmax = Wwnltxt(jmax_idx).Split(" ")(1).Split("=")(1)
                         fmin = Wwnltxt(jmin_idx).Split(" ")(0).Split("=")(1)
                         ' Four passes over the same rows, one each for DL, LL, EX and EY, using
@@ -358,17 +360,17 @@ outoforderv:
                                     ee.Add(exstr)
                                 End If
                                 If dl.Count > 0 Then
-                                    ' The text between the N and M labels of the stored and new
-                                    ' strings is compared as strings. The new string replaces
-                                    ' index 0 when the stored text compares smaller. This is done
-                                    ' separately for dl, ll and ee.
-                                    If dl(0).Split("N:")(1).Split("M:")(0).Split("~")(0) < dlstr.Split("N:")(1).Split("M:")(0).Split("~")(0) Then
+                                    ' The first N value of the stored and new strings, read up to
+                                    ' the comma after "N:", is compared as a number. The new
+                                    ' string replaces index 0 when the stored value is smaller.
+                                    ' This is done separately for dl, ll and ee.
+                                    If Val(dl(0).Split(":"c)(1)) < Val(dlstr.Split(":"c)(1)) Then
                                         dl(0) = dlstr
                                     End If
-                                    If ll(0).Split("N:")(1).Split("M:")(0).Split("~")(0) < llstr.Split("N:")(1).Split("M:")(0).Split("~")(0) Then
+                                    If Val(ll(0).Split(":"c)(1)) < Val(llstr.Split(":"c)(1)) Then
                                         ll(0) = llstr
                                     End If
-                                    If ee(0).Split("N:")(1).Split("M:")(0).Split("~")(0) < exstr.Split("N:")(1).Split("M:")(0).Split("~")(0) Then
+                                    If Val(ee(0).Split(":"c)(1)) < Val(exstr.Split(":"c)(1)) Then
                                         ee(0) = exstr
                                     End If
                                 End If
@@ -387,7 +389,7 @@ outoforderN:
     ''' <summary>
     ''' Uses the same header and row walk as the N method, but keeps only moments. Per joint it
     ''' appends "max,min" to one decimal, the reverse of the min,max order in the column and shear
-    ''' methods. As in the other methods, one dqnlbzzType is shared across joints.
+    ''' methods. Each joint starts from a new dqnlbzzType, so each entry holds that joint's own values.
     ''' </summary>
     Public Sub Get墙内力M标准值(ByRef cid As List(Of String), ByRef dl As List(Of String), ByRef ll As List(Of String), ByRef Ee As List(Of String))
         Me.get_wwnltext()
@@ -403,6 +405,7 @@ outoforderN:
                 For j = i To Wwnltxt.Count - 1
                     If Wwnltxt(j).Contains("Joint=") Then
                         joint_idx_start = j + 1
+                        qnl = New dqnlbzzType
                         For k = joint_idx_start + 1 To Wwnltxt.Count - 1
                             If Wwnltxt(k).Contains("Joint=") Then
                                 Exit For '已到下一目标位置则结束
@@ -426,7 +429,7 @@ outoforderN:
                                     qnl.M_DL_MAX = aa(0).Split("/")(1)
                                     ' The LL and X-seismic moment maxima are replaced only when
                                     ' the stored value compares smaller, so they hold the largest
-                                    ' seen across joints.
+                                    ' seen in this joint.
                                     If qnl.M_LL_MAX < Wwnltxt(k + nstep_max + 1).Split(" ")(3) Then
                                         qnl.M_LL_MAX = Wwnltxt(k + nstep_max + 1).Split(" ")(3)
                                     End If

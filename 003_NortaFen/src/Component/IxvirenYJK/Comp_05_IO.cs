@@ -124,13 +124,14 @@ public static class Comp_05_IO
         //构建YDB
         DataFunc df = new();
         df.SetModel(DB);
-        // Each extra item is converted through IGH_Goo.CastTo to ItgkYJKObject. ToYJK then writes
-        // that object into the same DataFunc, so the exported file holds the base model plus these
-        // additions.
+        // Each extra item is converted through IGH_Goo.CastTo to ItgkYJKObject, or taken as it is
+        // when it is no goo. ToYJK then writes that object into the same DataFunc, so the exported
+        // file holds the base model plus these additions.
         if (addition.IsValid())
             foreach (var item in addition)
             {
-                var state = ((IGH_Goo)item).CastTo<ItgkYJKObject>(out var yobj);
+                ItgkYJKObject? yobj = null;
+                var state = item is IGH_Goo goo && goo.CastTo(out yobj);
                 if (state)
                 {
                     yobj?.ToYJK(df);
